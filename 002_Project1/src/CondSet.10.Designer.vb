@@ -1,0 +1,57 @@
+Partial Class CondSet
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents CircleThetaCorrectSitaHead2Text7 As System.Windows.Forms.TextBox
+    Public WithEvents CircleThetaCorrectSitaHead1Text7 As System.Windows.Forms.TextBox
+    Public WithEvents CircleThetaCorrectSita7Label As System.Windows.Forms.Label
+    Public WithEvents VCutFoldDouble_Auto_Radio As System.Windows.Forms.RadioButton
+    Public WithEvents VCutFoldDouble_Manual_Radio As System.Windows.Forms.RadioButton
+    Public WithEvents VCutFoldSingle_Auto_Radio As System.Windows.Forms.RadioButton
+    Public WithEvents VCutFoldSingle_Manual_Radio As System.Windows.Forms.RadioButton
+    Friend WithEvents VCutSingleSetting_Minus_PictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents VCutDoubleSetting_Minus_PictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents ArcCutSpeed_Flame As System.Windows.Forms.GroupBox
+    Friend WithEvents ArcCutSpeed_Label As System.Windows.Forms.Label
+    Friend WithEvents ArcCutSpeed_Check As System.Windows.Forms.CheckBox
+    Public WithEvents ArcCutSpeed_Text As System.Windows.Forms.TextBox
+    Friend WithEvents FluteSettingFrame As System.Windows.Forms.GroupBox
+    Friend WithEvents Flute_Check As System.Windows.Forms.CheckBox
+    Friend WithEvents Flute_Label1 As System.Windows.Forms.Label
+    Friend WithEvents FluteDeg_Text As System.Windows.Forms.TextBox
+    Friend WithEvents FluteDeg_Label As System.Windows.Forms.Label
+    Friend WithEvents Flute_Label2 As System.Windows.Forms.Label
+    Friend WithEvents FluteZPos_Text As System.Windows.Forms.TextBox
+    Friend WithEvents FlutePress_Text As System.Windows.Forms.TextBox
+    Friend WithEvents FluteZPos_Label As System.Windows.Forms.Label
+    Friend WithEvents FlutePress_Label As System.Windows.Forms.Label
+    Friend WithEvents FluteDegUnit_Label As System.Windows.Forms.Label
+    Friend WithEvents FluteZPosUnit_Label As System.Windows.Forms.Label
+    Friend WithEvents FlutePressUnit_Label As System.Windows.Forms.Label
+    Friend WithEvents Flute_Image As System.Windows.Forms.PictureBox
+    Public WithEvents MillingDrill_Frame As System.Windows.Forms.GroupBox
+    Friend WithEvents MillingDrill_PictureBox As System.Windows.Forms.PictureBox
+    Public WithEvents MillingDrill_Check As System.Windows.Forms.CheckBox
+    Public WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Public WithEvents MillingHatchSpace_Label As System.Windows.Forms.Label
+    Public WithEvents MillingHatchSpace_Text As System.Windows.Forms.TextBox
+    Public WithEvents MillingHatchSpaceUnit_Label As System.Windows.Forms.Label
+    Friend WithEvents MillingHatching_PictureBox As System.Windows.Forms.PictureBox
+    Public WithEvents MillingHatching_Check As System.Windows.Forms.CheckBox
+    Public WithEvents MillingHatchType_Label As System.Windows.Forms.Label
+    Public WithEvents MillingHatchType_ComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents Cond_LayerDataGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents CutConditionLayerSet_Label As System.Windows.Forms.Label
+    Friend WithEvents Cond_OutputOrderColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Cond_ShowIconColumn As System.Windows.Forms.DataGridViewImageColumn
+    Friend WithEvents Cond_OutputIconColumn As System.Windows.Forms.DataGridViewImageColumn
+    Friend WithEvents Cond_ColorColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Cond_LayerNameColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Cond_OutputConditionColumn As System.Windows.Forms.DataGridViewComboBoxColumn
+    Public WithEvents MillingHatchRemain_Check As System.Windows.Forms.CheckBox
+    Friend WithEvents MillingContour_PictureBox As PictureBox
+    Public WithEvents Label3 As Label
+    Public WithEvents Label2 As Label
+    Public WithEvents Label4 As Label
+    Public WithEvents Label5 As Label
+    Friend WithEvents FluteSpeedUnit_Label As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,66 @@
+Partial Friend Class MDIForm1
+    Inherits System.Windows.Forms.Form
+#Region "Windows フォーム デザイナで生成されたコード "
+
+    Public WithEvents down_move_view_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents move_view_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents view_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents outpurotta_out_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents outscreen_out_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents outset_out_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents init_order_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents singleoutset_out_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents vectorset_out_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents divideline_out_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents start_out_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents bar8 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents outfile_out_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents out_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tombo_recognition_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents wark_view_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents cutenv_config_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents henshin_config_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents env_config_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents fig_config_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents DBaccess_config_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents DBprint_config_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents DBbackUp_config_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents LayerSetting_config_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents config_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents overlap_window_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents lineup_window_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents icon_window_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents window As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents help_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents about_camlink As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents help_help_menu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MainMenu1 As System.Windows.Forms.MenuStrip
+    Public WithEvents Tombo As System.Windows.Forms.ToolStripButton
+    Public WithEvents Swark As System.Windows.Forms.ToolStripButton
+    Public WithEvents Cplot As System.Windows.Forms.ToolStripButton
+    Public WithEvents Smove As System.Windows.Forms.ToolStripButton
+    Public WithEvents Szoomw As System.Windows.Forms.ToolStripButton
+    Public WithEvents Szoome As System.Windows.Forms.ToolStripButton
+    Public WithEvents Szoomm As System.Windows.Forms.ToolStripButton
+    Public WithEvents Szoomp As System.Windows.Forms.ToolStripButton
+    Public WithEvents Ckoment As System.Windows.Forms.ToolStripButton
+    Public WithEvents Cgroupdel As System.Windows.Forms.ToolStripButton
+    Public WithEvents Cgroup As System.Windows.Forms.ToolStripButton
+    Public WithEvents Chaichi As System.Windows.Forms.ToolStripButton
+    Public WithEvents Cen As System.Windows.Forms.ToolStripButton
+    Public WithEvents Cmirror As System.Windows.Forms.ToolStripButton
+    Public WithEvents Ckaiten As System.Windows.Forms.ToolStripButton
+    Public WithEvents Ccopy As System.Windows.Forms.ToolStripButton
+    Public WithEvents Cmove As System.Windows.Forms.ToolStripButton
+    Public WithEvents Past As System.Windows.Forms.ToolStripButton
+    Public WithEvents Copy As System.Windows.Forms.ToolStripButton
+    Public WithEvents Cut As System.Windows.Forms.ToolStripButton
+    Public WithEvents Redo As System.Windows.Forms.ToolStripButton
+    Public WithEvents Undo As System.Windows.Forms.ToolStripButton
+    Public WithEvents Ssave As System.Windows.Forms.ToolStripButton
+    Public WithEvents Smopen As System.Windows.Forms.ToolStripButton
+    Public WithEvents Shopen As System.Windows.Forms.ToolStripButton
+    Public WithEvents Sdopen As System.Windows.Forms.ToolStripButton
+    Public WithEvents Snew As System.Windows.Forms.ToolStripButton
+#End Region
+End Class

@@ -1,0 +1,54 @@
+Partial Class MakeCondition
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Cancel_Button As System.Windows.Forms.Button
+    Friend WithEvents OK_Button As System.Windows.Forms.Button
+    Public WithEvents MakeCondBlade_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondTool_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondStation_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondRepeatCut_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondSpeed_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondPress_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondZSpeed_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondStation_ComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents MakeCondRepeatCut_Text As System.Windows.Forms.TextBox
+    Public WithEvents MakeCondPressUnit_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondTool_ComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents MakeCondBlade_ComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents MakeCondSpeed_Text As System.Windows.Forms.TextBox
+    Public WithEvents MakeCondPress_Text As System.Windows.Forms.TextBox
+    Public WithEvents MakeCondZSpeed_Text As System.Windows.Forms.TextBox
+    Public WithEvents MakeCondCutDir_ComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents MakeCondRpm_Text As System.Windows.Forms.TextBox
+    Public WithEvents MakeCondWork_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondCutDir_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondRpm_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondWork_Text As System.Windows.Forms.TextBox
+    Public WithEvents MakeCondWorkUnit_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondSpeedUnit_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondZSpeedUnit_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondRpmUnit_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondMarkoff_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondMarkoff_Text As System.Windows.Forms.TextBox
+    Public WithEvents MakeCondMarkoffUnit_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondZpos_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondZpos_Text As System.Windows.Forms.TextBox
+    Public WithEvents MakeCondZposUnit_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCond1timeZpos_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCond1timeZpos_Text As System.Windows.Forms.TextBox
+    Friend WithEvents MakeCondTimes_button As System.Windows.Forms.RadioButton
+    Friend WithEvents MakeCond1timeZ_button As System.Windows.Forms.RadioButton
+    Friend WithEvents MakeCondZcalc As System.Windows.Forms.GroupBox
+    Friend WithEvents MakeCondZpos_PictureBox As System.Windows.Forms.PictureBox
+    Public WithEvents MakeCondA_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondB_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondC_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCond1timeZposUnit_Label As System.Windows.Forms.Label
+    Friend WithEvents MakeCondPressTime_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondVUncutUnit_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondVUncut_Text As System.Windows.Forms.TextBox
+    Public WithEvents MakeCondVUncut_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondVOffsetUnit_Label As System.Windows.Forms.Label
+    Public WithEvents MakeCondVOffset_Text As System.Windows.Forms.TextBox
+    Public WithEvents MakeCondVOffset_Label As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,70 @@
+Partial Class Setup
+    Inherits System.Windows.Forms.Form
+#Region "Windows フォーム デザイナーで生成されたコード "
+
+    Friend WithEvents CommunicationSetting_TabPage As System.Windows.Forms.TabPage
+    Public WithEvents Parity_Frame As System.Windows.Forms.GroupBox
+    Public WithEvents ParityEven_Option As System.Windows.Forms.RadioButton
+    Public WithEvents ParityOdd_Option As System.Windows.Forms.RadioButton
+    Public WithEvents ParityNon_Option As System.Windows.Forms.RadioButton
+    Public WithEvents Stopbit_Frame As System.Windows.Forms.GroupBox
+    Public WithEvents Stopbit2_Option As System.Windows.Forms.RadioButton
+    Public WithEvents Stopbit15_Option As System.Windows.Forms.RadioButton
+    Public WithEvents Stopbit1_Option As System.Windows.Forms.RadioButton
+    Public WithEvents Databit_Frame As System.Windows.Forms.GroupBox
+    Public WithEvents Databit8_Option As System.Windows.Forms.RadioButton
+    Public WithEvents Databit7_Option As System.Windows.Forms.RadioButton
+    Public WithEvents Baudrate_Frame As System.Windows.Forms.GroupBox
+    Public WithEvents Baudrate19200_Option As System.Windows.Forms.RadioButton
+    Public WithEvents Baudrate9600_Option As System.Windows.Forms.RadioButton
+    Public WithEvents Baudrate4800_Option As System.Windows.Forms.RadioButton
+    Public WithEvents Baudrate2400_Option As System.Windows.Forms.RadioButton
+    Public WithEvents Baudrate1200_Option As System.Windows.Forms.RadioButton
+    Public WithEvents Handshake_Check As System.Windows.Forms.CheckBox
+    Public WithEvents PortType_Combo As System.Windows.Forms.ComboBox
+    Public WithEvents PortTypeCombo_Label As System.Windows.Forms.Label
+    Friend WithEvents IPAddress_TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents IPAddress_CheckBox As System.Windows.Forms.CheckBox
+    Public WithEvents PortName_Label As System.Windows.Forms.Label
+    Public WithEvents PortName_Combo As System.Windows.Forms.ComboBox
+    Public WithEvents ZPosSetMethod_Frame As System.Windows.Forms.GroupBox
+    Public WithEvents ZPosSetFeltTop0_RadioButton As System.Windows.Forms.RadioButton
+    Public WithEvents ZPosSetMediaTop0_RadioButton As System.Windows.Forms.RadioButton
+    Friend WithEvents ZPosSetMethod_PictureBox As System.Windows.Forms.PictureBox
+    Public WithEvents Baudrate38400_Option As System.Windows.Forms.RadioButton
+    Public WithEvents SettingOutput_Frame As System.Windows.Forms.GroupBox
+    Public WithEvents MakeLineDis_Text As System.Windows.Forms.TextBox
+    Public WithEvents MakeLineDisMUnit_Label As System.Windows.Forms.Label
+    Public WithEvents MakeLineDisMicroUnit_Label As System.Windows.Forms.Label
+    Public WithEvents SamePointWidth_Label As System.Windows.Forms.Label
+    Public WithEvents MakeLineDis_Label As System.Windows.Forms.Label
+    Public WithEvents MakeLineDeg_Label As System.Windows.Forms.Label
+    Public WithEvents MakeLineDegUnit_Label As System.Windows.Forms.Label
+    Public WithEvents MakeLineDeg_Text As System.Windows.Forms.TextBox
+    Friend WithEvents SettingMenuIconsize As System.Windows.Forms.GroupBox
+    Friend WithEvents MenuIcon_Large As System.Windows.Forms.RadioButton
+    Friend WithEvents MenuIcon_small As System.Windows.Forms.RadioButton
+    Friend WithEvents DXFBlack_CutCondID As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DXFBlack_OutPut As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DXFRed_CutCondID As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DXFRed_OutPut As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DXFYellow_CutCondID As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DXFYellow_OutPut As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DXFGreen_CutCondID As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DXFGreen_OutPut As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DXFCyan_CutCondID As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DXFCyan_OutPut As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DXFBlue_CutCondID As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DXFBlue_OutPut As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DXFMagenta_CutCondID As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DXFMagenta_OutPut As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DXFOther_Color As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DXFOther_CutCondID As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DXFOther_OutPut As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents TextLayer_Color As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents TextLayer_Divide As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DimentionLayer_Color As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DimentionLayer_Divide As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Comment_Color As System.Windows.Forms.DataGridViewTextBoxColumn
+#End Region
+End Class
