@@ -67,7 +67,8 @@ namespace TelriVik.Launcher {
                 process.StartInfo.RedirectStandardOutput = true;
                 process.StartInfo.FileName = appName;
                 process.StartInfo.Arguments = arg;
-                process.StartInfo.WorkingDirectory = directory;
+                // Monoは末尾が\の作業フォルダでは子プロセスを起動できないため、末尾の\を除く
+                process.StartInfo.WorkingDirectory = (directory == null) ? null : directory.TrimEnd('\\');
                 process.StartInfo.CreateNoWindow = isWindowdisp;
                 process.Start ();
                 if (isWaitExit)

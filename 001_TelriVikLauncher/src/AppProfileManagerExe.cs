@@ -90,9 +90,8 @@ namespace TelriVik.Launcher
 				regAcc = new RegFileAccess();
 				regAcc.Read1Line(InitData.Instance.ProductsInfoDirPath + "\\" + AbComConst.REG_KEY_BINDIR, encoding, out binpath);
 				
-				//ここで、プロファイルマネージャを起動するだけで処理が終わるので終了ステータスを返していないが、
-				//後に実行処理が増えた場合は、ここでちゃんとチェックすること。
-				AppExecute(binpath + "\\AppProfileManager\\" + i_batFileName, i_batArg, binpath + "\\AppProfileManager", false, true);
+				//プロファイルマネージャを起動する(終了は待たない)
+				ret = AppExecute(binpath + "\\AppProfileManager\\" + i_batFileName, i_batArg, binpath + "\\AppProfileManager", false, true);
 			}
 			catch(EllerenException e)
 			{

@@ -140,5 +140,67 @@ namespace TelriVik.Launcher
                 throw inex;
             }
         }
+
+        /// <summary>
+        /// XML設定の保存処理
+        /// (ファイル内の他の設定要素は残し、UpdateLaunchCtrl要素だけを書き換える)
+        /// </summary>
+        /// <param name="xmlpath">XMLファイルパス</param>
+        /// <param name="xml">起動XML設定クラス</param>
+        public override void SaveXml(string xmlpath, LauncherSettingXml xml)
+        {
+            // 例外生成
+            EllerenException inex = new EllerenException(i_className + "(SaveXml)");
+
+            try
+            {
+                if (xml == null)
+                {
+                    inex.SetParameter(EllerenException.OUT_MODE_ERROUT, "Argument is null.");
+                    throw inex;
+                }
+
+                XmlDocument doc = new XmlDocument();
+                if (System.IO.File.Exists(xmlpath))
+                {
+                    doc.Load(xmlpath);
+                }
+                if (doc.DocumentElement == null)
+                {
+                    doc.AppendChild(doc.CreateXmlDeclaration("1.0", "utf-8", null));
+                    doc.AppendChild(doc.CreateElement(XML_ROOTNAME));
+                }
+                XmlElement root = doc.DocumentElement;
+
+                foreach (XmlNode old in root.SelectNodes(XML_TAG_UPDATELAUNCHCTRL))
+                {
+                    root.RemoveChild(old);
+                }
+
+                foreach (UpdateLaunchCtrl ctrl in xml.UpdateLaunchCtrls)
+                {
+                    XmlElement elm = doc.CreateElement(XML_TAG_UPDATELAUNCHCTRL);
+                    elm.AppendChild(doc.CreateElement(XML_TAG_PRODUCTNAME)).InnerText = ctrl.ProductName;
+                    elm.AppendChild(doc.CreateElement(XML_TAG_ISWAIT)).InnerText = ctrl.IsWait.ToString();
+                    elm.AppendChild(doc.CreateElement(XML_TAG_LAUNCHORDER)).InnerText = ctrl.LaunchOrder.ToString();
+                    elm.AppendChild(doc.CreateElement(XML_TAG_UPDATEDIR)).InnerText = ctrl.UpdateDir;
+                    elm.AppendChild(doc.CreateElement(XML_TAG_ISSEARCHSUBDIR)).InnerText = ctrl.IsSearchDir.ToString();
+                    elm.AppendChild(doc.CreateElement(XML_TAG_UPDATERNAME)).InnerText = ctrl.UpdaterName;
+                    elm.AppendChild(doc.CreateElement(XML_TAG_ISOWNER)).InnerText = ctrl.IsOwner.ToString();
+                    root.AppendChild(elm);
+                }
+
+                doc.Save(xmlpath);
+            }
+            catch (EllerenException e)
+            {
+                throw e;
+            }
+            catch (System.Exception ex)
+            {
+                inex.SetParameter(ex.Message);
+                throw inex;
+            }
+        }
     }
 }

@@ -200,7 +200,7 @@ Partial Friend Class CondSet
     ''' first, so any value above MaxParam is reported as above the maximum, even when MaxParam is
     ''' below MinParam.
     ''' </summary>
-    Private Function checkParam(ByVal setParam As Single, ByVal MaxParam As Single, ByVal MinParam As Single, ByRef MaxOrMin As Boolean) As Boolean
+    Friend Shared Function checkParam(ByVal setParam As Single, ByVal MaxParam As Single, ByVal MinParam As Single, ByRef MaxOrMin As Boolean) As Boolean
         checkParam = False
         If setParam > MaxParam Then
             MaxOrMin = True

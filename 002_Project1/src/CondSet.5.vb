@@ -26,16 +26,16 @@ Partial Friend Class CondSet
             toolIndex = getToolDataIndexFromName(Conditions_DataGrid.Item(Tool_Column.Index, changedRow).Value)
             ' An unknown tool name leaves the whole row unfilled in name mode.
             If toolIndex = -1 Then Exit Sub
-            If M_main.CFGFileData.Tool.ToolData.Item(toolIndex).BladeSet Then
+            If M_main.CFGFileData.Tool.ToolData(toolIndex).BladeSet Then
                 Conditions_DataGrid(Blade_Column.Index, changedRow).Value = getBladeNameFromID(
                     My.Forms.AddCutConditionDialog.setMakeCondBladeID)
                 Call Conditions_DataGrid_SetgrdJoken(Blade_Column.Index, changedRow)
             End If
-            If M_main.CFGFileData.Tool.ToolData.Item(toolIndex).PressSet Then
+            If M_main.CFGFileData.Tool.ToolData(toolIndex).PressSet Then
                 Conditions_DataGrid(Press_Column.Index, changedRow).Value = My.Forms.AddCutConditionDialog.setMakeCondPressParam
                 Call Conditions_DataGrid_SetgrdJoken(Press_Column.Index, changedRow)
             End If
-            If M_main.CFGFileData.Tool.ToolData.Item(toolIndex).ZPosSet Then
+            If M_main.CFGFileData.Tool.ToolData(toolIndex).ZPosSet Then
 
                 stepCount = My.Forms.AddCutConditionDialog.setMakeCondRepeatCutParam
                 ZPosWorkParam = My.Forms.AddCutConditionDialog.setMakeCondWorkParam
@@ -113,29 +113,29 @@ Partial Friend Class CondSet
                 Conditions_DataGrid(ZPos_Column.Index, changedRow).Value = ZPosViewParam
                 Call Conditions_DataGrid_SetgrdJoken(ZPos_Column.Index, changedRow)
             End If
-            If M_main.CFGFileData.Tool.ToolData.Item(toolIndex).SpeedSet Then
+            If M_main.CFGFileData.Tool.ToolData(toolIndex).SpeedSet Then
                 Conditions_DataGrid(Speed_Column.Index, changedRow).Value = ChangeSpeedUnit_mmToPlotterUnit(My.Forms.AddCutConditionDialog.setMakeCondSpeedParam)
                 Call Conditions_DataGrid_SetgrdJoken(Speed_Column.Index, changedRow)
             End If
-            If M_main.CFGFileData.Tool.ToolData.Item(toolIndex).CuttingCountSet Then
+            If M_main.CFGFileData.Tool.ToolData(toolIndex).CuttingCountSet Then
                 ' Each generated row is given a count of 1.
                 Conditions_DataGrid(CuttingCount_Column.Index, changedRow).Value = 1
                 Call Conditions_DataGrid_SetgrdJoken(CuttingCount_Column.Index, changedRow)
             End If
-            If M_main.CFGFileData.Tool.ToolData.Item(toolIndex).UpDownCutSet Then
+            If M_main.CFGFileData.Tool.ToolData(toolIndex).UpDownCutSet Then
                 Conditions_DataGrid(UpDownCut_Column.Index, changedRow).Value = GetCutDirName(My.Forms.AddCutConditionDialog.setMakeCondCurDirID)
                 Call Conditions_DataGrid_SetgrdJoken(UpDownCut_Column.Index, changedRow)
             End If
-            If M_main.CFGFileData.Tool.ToolData.Item(toolIndex).RpmSet Then
+            If M_main.CFGFileData.Tool.ToolData(toolIndex).RpmSet Then
                 Conditions_DataGrid(Rpm_Column.Index, changedRow).Value = My.Forms.AddCutConditionDialog.setMakeCondRpmParam
                 Call Conditions_DataGrid_SetgrdJoken(Rpm_Column.Index, changedRow)
             End If
-            If M_main.CFGFileData.Tool.ToolData.Item(toolIndex).ZSpeedSet Then
+            If M_main.CFGFileData.Tool.ToolData(toolIndex).ZSpeedSet Then
                 Conditions_DataGrid(ZSpeed_Column.Index, changedRow).Value = My.Forms.AddCutConditionDialog.setMakeCondZSpeedParam
                 Call Conditions_DataGrid_SetgrdJoken(ZSpeed_Column.Index, changedRow)
             End If
 
-            If M_main.CFGFileData.Tool.ToolData.Item(toolIndex).VUncutSet Then
+            If M_main.CFGFileData.Tool.ToolData(toolIndex).VUncutSet Then
                 stepCount = My.Forms.AddCutConditionDialog.setMakeCondRepeatCutParam
                 ZPosWorkParam = My.Forms.AddCutConditionDialog.setMakeCondWorkParam
                 ZPosMarkoffParam = My.Forms.AddCutConditionDialog.setMakeCondMarkoffParam
@@ -193,7 +193,7 @@ Partial Friend Class CondSet
                 Conditions_DataGrid(VUncut_Column.Index, changedRow).Value = ZPosViewParam
                 Call Conditions_DataGrid_SetgrdJoken(VUncut_Column.Index, changedRow)
             End If
-            If M_main.CFGFileData.Tool.ToolData.Item(toolIndex).VOffsetSet Then
+            If M_main.CFGFileData.Tool.ToolData(toolIndex).VOffsetSet Then
                 Conditions_DataGrid(VOffset_Column.Index, changedRow).Value = My.Forms.AddCutConditionDialog.setMakeCondVOffsetParam
                 Call Conditions_DataGrid_SetgrdJoken(VOffset_Column.Index, changedRow)
             End If

@@ -28,6 +28,7 @@ Friend Class Draw1
 	Dim Shoseix1 As Single
 	Dim Shoseiy1 As Single
 	Dim TextRad As Single
+	Const PIx2 As Double = 2 * System.Math.PI
 	Dim iLayerID As Short
 
 	Dim DrawScaleHeight As Single
@@ -447,7 +448,7 @@ Friend Class Draw1
 
             ' Sweeps under 1° are drawn as one straight chord between the end points.
             If dSa < dRisometer Then
-                EDrawObjGraphic.DrawLine(pPenObj, ToPixelsX(RightX, ScaleMode.Millimeters), ToPixelsY(RightY, ScaleMode.Millimeters), ToPixelsX(LeftX, ScaleMode.Millimeters), ToPixelsY(LeftY, ScaleMode.Millimeters))
+                EDrawObjGraphic.DrawLine(pPenObj, CSng(ToPixelsX(RightX, ScaleMode.Millimeters)), CSng(ToPixelsY(RightY, ScaleMode.Millimeters)), CSng(ToPixelsX(LeftX, ScaleMode.Millimeters)), CSng(ToPixelsY(LeftY, ScaleMode.Millimeters)))
             Else
 
                 ' Number of whole 1° chords, then one closing line to the exact end. A sweep of
@@ -462,16 +463,16 @@ Friend Class Draw1
                     If Inc > PIx2 Then Inc = Inc - PIx2
                     RightX = CSng(dRadius * Math.Cos(Inc) + CenX)
                     RightY = CSng(CenY - dRadius * Math.Sin(Inc))
-                    EDrawObjGraphic.DrawLine(pPenObj, ToPixelsX(PreRightX, ScaleMode.Millimeters), ToPixelsY(PreRightY, ScaleMode.Millimeters), ToPixelsX(RightX, ScaleMode.Millimeters), ToPixelsY(RightY, ScaleMode.Millimeters))
+                    EDrawObjGraphic.DrawLine(pPenObj, CSng(ToPixelsX(PreRightX, ScaleMode.Millimeters)), CSng(ToPixelsY(PreRightY, ScaleMode.Millimeters)), CSng(ToPixelsX(RightX, ScaleMode.Millimeters)), CSng(ToPixelsY(RightY, ScaleMode.Millimeters)))
                     PreRightX = RightX
                     PreRightY = RightY
                 Next i
-                EDrawObjGraphic.DrawLine(pPenObj, ToPixelsX(PreRightX, ScaleMode.Millimeters), ToPixelsY(PreRightY, ScaleMode.Millimeters), ToPixelsX(LeftX, ScaleMode.Millimeters), ToPixelsY(LeftY, ScaleMode.Millimeters))
+                EDrawObjGraphic.DrawLine(pPenObj, CSng(ToPixelsX(PreRightX, ScaleMode.Millimeters)), CSng(ToPixelsY(PreRightY, ScaleMode.Millimeters)), CSng(ToPixelsX(LeftX, ScaleMode.Millimeters)), CSng(ToPixelsY(LeftY, ScaleMode.Millimeters)))
             End If
 
         Else
 
-            EDrawObjGraphic.DrawArc(pPenObj, ToPixelsX(CenX - dRadius, ScaleMode.Millimeters), ToPixelsY(CenY - dRadius, ScaleMode.Millimeters), ToPixelsX(dRadius * 2, ScaleMode.Millimeters), ToPixelsY(dRadius * 2, ScaleMode.Millimeters), -Stx, Stx - Etx)
+            EDrawObjGraphic.DrawArc(pPenObj, CSng(ToPixelsX(CenX - dRadius, ScaleMode.Millimeters)), CSng(ToPixelsY(CenY - dRadius, ScaleMode.Millimeters)), CSng(ToPixelsX(dRadius * 2, ScaleMode.Millimeters)), CSng(ToPixelsY(dRadius * 2, ScaleMode.Millimeters)), -Stx, Stx - Etx)
         End If
 
 L0:
@@ -511,7 +512,7 @@ L0:
         Sy2 = CSng(sy + Linf * System.Math.Sin(Iangle))
 
         ' A zero-length line at the first outline point.
-        EDrawObjGraphic.DrawLine(pPenObj, ToPixelsX(Sx2, ScaleMode.Millimeters), ToPixelsY(DrawScaleHeight - Sy2, ScaleMode.Millimeters), ToPixelsX(Sx2, ScaleMode.Millimeters), ToPixelsY(DrawScaleHeight - Sy2, ScaleMode.Millimeters))
+        EDrawObjGraphic.DrawLine(pPenObj, CSng(ToPixelsX(Sx2, ScaleMode.Millimeters)), CSng(ToPixelsY(DrawScaleHeight - Sy2, ScaleMode.Millimeters)), CSng(ToPixelsX(Sx2, ScaleMode.Millimeters)), CSng(ToPixelsY(DrawScaleHeight - Sy2, ScaleMode.Millimeters)))
 
         ' 108 steps of Pugen add up to about 2π (108 × 0.058177643 ≈ 6.2832), which closes the
         ' outline.
@@ -523,7 +524,7 @@ L0:
             By3 = Sy2
             Sx2 = CSng(sx + Linf * System.Math.Cos(Iangle + (i * Pugen)))
             Sy2 = CSng(sy + Linf * System.Math.Sin(Iangle + (i * Pugen)))
-            EDrawObjGraphic.DrawLine(pPenObj, ToPixelsX(Bx3, ScaleMode.Millimeters), ToPixelsY(DrawScaleHeight - By3, ScaleMode.Millimeters), ToPixelsX(Sx2, ScaleMode.Millimeters), ToPixelsY(DrawScaleHeight - Sy2, ScaleMode.Millimeters))
+            EDrawObjGraphic.DrawLine(pPenObj, CSng(ToPixelsX(Bx3, ScaleMode.Millimeters)), CSng(ToPixelsY(DrawScaleHeight - By3, ScaleMode.Millimeters)), CSng(ToPixelsX(Sx2, ScaleMode.Millimeters)), CSng(ToPixelsY(DrawScaleHeight - Sy2, ScaleMode.Millimeters)))
 
         Next i
 
@@ -577,14 +578,14 @@ L0:
                     If (Bx2 < DrawScaleWidth Or Sx2 < DrawScaleWidth) Then
                         If (By2 > 0! Or Sy2 > 0!) Then
                             If (By2 < DrawScaleHeight Or Sy2 < DrawScaleHeight) Then
-                                EDrawObjGraphic.DrawLine(pPenObj, ToPixelsX(Bx2, ScaleMode.Millimeters), ToPixelsY(By2, ScaleMode.Millimeters), ToPixelsX(Sx2, ScaleMode.Millimeters), ToPixelsY(Sy2, ScaleMode.Millimeters))
+                                EDrawObjGraphic.DrawLine(pPenObj, CSng(ToPixelsX(Bx2, ScaleMode.Millimeters)), CSng(ToPixelsY(By2, ScaleMode.Millimeters)), CSng(ToPixelsX(Sx2, ScaleMode.Millimeters)), CSng(ToPixelsY(Sy2, ScaleMode.Millimeters)))
                             End If
                         End If
                     End If
                 End If
             Next i
         Else
-            EDrawObjGraphic.DrawEllipse(pPenObj, ToPixelsX(Scx - Iangle, ScaleMode.Millimeters), ToPixelsY(Scy - Iangle, ScaleMode.Millimeters), ToPixelsX(Iangle * 2, ScaleMode.Millimeters), ToPixelsY(Iangle * 2, ScaleMode.Millimeters))
+            EDrawObjGraphic.DrawEllipse(pPenObj, CSng(ToPixelsX(Scx - Iangle, ScaleMode.Millimeters)), CSng(ToPixelsY(Scy - Iangle, ScaleMode.Millimeters)), CSng(ToPixelsX(Iangle * 2, ScaleMode.Millimeters)), CSng(ToPixelsY(Iangle * 2, ScaleMode.Millimeters)))
         End If
 L0:
         pPenObj.Dispose()
@@ -708,7 +709,7 @@ L0:
 		End If
 
 
-        EDrawObjGraphic.DrawLine(pPenObj, ToPixelsX(sx, ScaleMode.Millimeters), ToPixelsY(sy, ScaleMode.Millimeters), ToPixelsX(X, ScaleMode.Millimeters), ToPixelsY(Y, ScaleMode.Millimeters))
+        EDrawObjGraphic.DrawLine(pPenObj, CSng(ToPixelsX(sx, ScaleMode.Millimeters)), CSng(ToPixelsY(sy, ScaleMode.Millimeters)), CSng(ToPixelsX(X, ScaleMode.Millimeters)), CSng(ToPixelsY(Y, ScaleMode.Millimeters)))
 
 L0:
         pPenObj.Dispose()
@@ -758,7 +759,7 @@ L0:
         BEndx = CSng(SplinePoint(X0).X1 / SRitu + Shoseix)
         BendY = CSng(DrawScaleHeight - (SplinePoint(X0).Y1 / SRitu + Shoseiy))
 
-        EDrawObjGraphic.DrawLine(pPenObj, ToPixelsX(BstartX, ScaleMode.Millimeters), ToPixelsY(BStartY, ScaleMode.Millimeters), ToPixelsX(BEndx, ScaleMode.Millimeters), ToPixelsY(BendY, ScaleMode.Millimeters))
+        EDrawObjGraphic.DrawLine(pPenObj, CSng(ToPixelsX(BstartX, ScaleMode.Millimeters)), CSng(ToPixelsY(BStartY, ScaleMode.Millimeters)), CSng(ToPixelsX(BEndx, ScaleMode.Millimeters)), CSng(ToPixelsY(BendY, ScaleMode.Millimeters)))
 
         If iFitFlag = 0 Then
             For i = 0 To Point - 1
@@ -767,7 +768,7 @@ L0:
                 BStartY = BendY
                 BEndx = CSng(SplinePoint(i).X1 / SRitu + Shoseix)
                 BendY = CSng(DrawScaleHeight - (SplinePoint(i).Y1 / SRitu + Shoseiy))
-                EDrawObjGraphic.DrawLine(pPenObj, ToPixelsX(BstartX, ScaleMode.Millimeters), ToPixelsY(BStartY, ScaleMode.Millimeters), ToPixelsX(BEndx, ScaleMode.Millimeters), ToPixelsY(BendY, ScaleMode.Millimeters))
+                EDrawObjGraphic.DrawLine(pPenObj, CSng(ToPixelsX(BstartX, ScaleMode.Millimeters)), CSng(ToPixelsY(BStartY, ScaleMode.Millimeters)), CSng(ToPixelsX(BEndx, ScaleMode.Millimeters)), CSng(ToPixelsY(BendY, ScaleMode.Millimeters)))
             Next
 
         Else
@@ -887,12 +888,12 @@ L0:
                 BStartY = BendY
                 BEndx = ETmpX / SRitu + Shoseix
                 BendY = CSng(DrawScaleHeight - (ETmpY / SRitu + Shoseiy))
-                EDrawObjGraphic.DrawLine(pPenObj, ToPixelsX(BstartX, ScaleMode.Millimeters), ToPixelsY(BStartY, ScaleMode.Millimeters), ToPixelsX(BEndx, ScaleMode.Millimeters), ToPixelsY(BendY, ScaleMode.Millimeters))
+                EDrawObjGraphic.DrawLine(pPenObj, CSng(ToPixelsX(BstartX, ScaleMode.Millimeters)), CSng(ToPixelsY(BStartY, ScaleMode.Millimeters)), CSng(ToPixelsX(BEndx, ScaleMode.Millimeters)), CSng(ToPixelsY(BendY, ScaleMode.Millimeters)))
 
                 iStart = CSng(iStart + 1 * SRitu)
             Loop
 
-            EDrawObjGraphic.DrawLine(pPenObj, ToPixelsX(BEndx, ScaleMode.Millimeters), ToPixelsY(BendY, ScaleMode.Millimeters), ToPixelsX(CSng(SplinePoint(Point).X1 / SRitu + Shoseix), ScaleMode.Millimeters), ToPixelsY(CSng(DrawScaleHeight - (SplinePoint(Point).Y1 / SRitu + Shoseiy)), ScaleMode.Millimeters))
+            EDrawObjGraphic.DrawLine(pPenObj, CSng(ToPixelsX(BEndx, ScaleMode.Millimeters)), CSng(ToPixelsY(BendY, ScaleMode.Millimeters)), CSng(ToPixelsX(CSng(SplinePoint(Point).X1 / SRitu + Shoseix), ScaleMode.Millimeters)), CSng(ToPixelsY(CSng(DrawScaleHeight - (SplinePoint(Point).Y1 / SRitu + Shoseiy)), ScaleMode.Millimeters)))
 
             pPenObj.Dispose()
         End If

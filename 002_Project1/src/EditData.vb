@@ -1095,7 +1095,7 @@ ErrorLine:
         Dim myPen As New Pen(ColorTranslator.FromOle(QBColor(3))) ' drawing Pen Object
 
         myPen.DashStyle = Drawing2D.DashStyle.Dash
-        EDrawObjGraphic.DrawRectangle(myPen, VB6.ToPixelsX(dx, VB6.ScaleMode.Millimeters), VB6.ToPixelsY(dy, VB6.ScaleMode.Millimeters), VB6.ToPixelsX(dx2, VB6.ScaleMode.Millimeters), VB6.ToPixelsY(dy2, VB6.ScaleMode.Millimeters))
+        EDrawObjGraphic.DrawRectangle(myPen, CSng(VB6.ToPixelsX(dx, VB6.ScaleMode.Millimeters)), CSng(VB6.ToPixelsY(dy, VB6.ScaleMode.Millimeters)), CSng(VB6.ToPixelsX(dx2, VB6.ScaleMode.Millimeters)), CSng(VB6.ToPixelsY(dy2, VB6.ScaleMode.Millimeters)))
 
         myPen.Dispose()
     End Sub

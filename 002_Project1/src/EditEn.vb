@@ -149,8 +149,8 @@ Friend Class EditEn
 	
 	Private Sub Edit_Exe(ByRef X As Single, ByRef Y As Single)
 		
-		Dim P As Nint
-		Dim P2 As Nint
+		Dim P As IntPtr
+		Dim P2 As IntPtr
 		Dim i As Short
 		Dim ii As Short
 		Dim j As Short

@@ -150,8 +150,8 @@ Friend Class EditKaiten
 	
 	Private Sub Edit_Exe(ByRef X As Single, ByRef Y As Single, ByRef Shift As Short)
 		
-		Dim P As Nint
-		Dim P2 As Nint
+		Dim P As IntPtr
+		Dim P2 As IntPtr
 		Dim i As Short
 		Dim ii As Short
 		Dim j As Short

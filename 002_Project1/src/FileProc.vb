@@ -665,8 +665,8 @@ Module FileProc
         SaveLoad.Refresh()
         MainDialogBoxBadge = True
 
-        NowTime = Timer
-        While (Timer - NowTime <= 1)
+        NowTime = DateAndTime.Timer
+        While (DateAndTime.Timer - NowTime <= 1)
         End While
 
         Call MSaveInit()
@@ -1957,8 +1957,8 @@ ErrorHandler:
         SaveLoad.Refresh()
         MainDialogBoxBadge = True
 
-        NowTime = Timer
-        While (Timer - NowTime <= 1)
+        NowTime = DateAndTime.Timer
+        While (DateAndTime.Timer - NowTime <= 1)
         End While
 
         Call MDT2SaveInit()

@@ -400,6 +400,8 @@ Friend Class Form1
         Call Draw_m.DeleteObject(RetCode)
         tmp = Draw_m.SetTextAlign(Me.Handle.ToInt32, &H18)
 
+        Etmemory(eizumenid).Som = GlobalLock(GlobalAlloc(&H40, lmemoryspace))
+        First_M_set(Etmemory(eizumenid).Som, lmemoryspace)
         Call InitCondMCB()
 
         'ユーザー定義幅と高さの読込

@@ -1,4 +1,5 @@
 Imports System.Runtime.InteropServices
+Imports System.Runtime.CompilerServices
 
 Public Module IntPtrExtensions
 
@@ -13,7 +14,7 @@ Public Module IntPtrExtensions
         End Select
     End Function
 
-    Public Function Increment(pointer As IntPtr, value As IntPtr) As IntPtr
+    <Extension()> Public Function Increment(pointer As IntPtr, value As IntPtr) As IntPtr
         Select Case IntPtr.Size
             Case Marshal.SizeOf(GetType(Integer))
                 ' Integer and Long arithmetic is overflow-checked, so a sum past the process word
@@ -24,12 +25,12 @@ Public Module IntPtrExtensions
         End Select
     End Function
 
-    Public Function Increment(pointer As IntPtr, value As Integer) As IntPtr
+    <Extension()> Public Function Increment(pointer As IntPtr, value As Integer) As IntPtr
         ' A negative value moves the handle back.
         Return Increment(pointer, New IntPtr(value))
     End Function
 
-    Public Function Decrement(pointer As IntPtr, value As IntPtr) As IntPtr
+    <Extension()> Public Function Decrement(pointer As IntPtr, value As IntPtr) As IntPtr
         Select Case IntPtr.Size
             Case Marshal.SizeOf(GetType(Integer))
                 Return New IntPtr(pointer.ToInt32 - value.ToInt32)
@@ -38,11 +39,11 @@ Public Module IntPtrExtensions
         End Select
     End Function
 
-    Public Function Decrement(pointer As IntPtr, value As Integer) As IntPtr
+    <Extension()> Public Function Decrement(pointer As IntPtr, value As Integer) As IntPtr
         Return Decrement(pointer, New IntPtr(value))
     End Function
 
-    Public Function CompareTo(left As IntPtr, right As IntPtr) As Integer
+    <Extension()> Public Function CompareTo(left As IntPtr, right As IntPtr) As Integer
         ' Comparison is signed: in a 32-bit process a handle at or above &H80000000 sorts below
         ' zero.
         If left.ToInt64 > right.ToInt64 Then
@@ -54,7 +55,7 @@ Public Module IntPtrExtensions
         End If
     End Function
 
-    Public Function CompareTo(left As IntPtr, right As Integer) As Integer
+    <Extension()> Public Function CompareTo(left As IntPtr, right As Integer) As Integer
         Return CompareTo(left, New IntPtr(right))
     End Function
 

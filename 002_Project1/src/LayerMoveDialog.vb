@@ -54,7 +54,7 @@ Public Class LayerMoveDialog
 
 
         ' The undo point must come before the move so that UndoOnly(2) below can restore it.
-        CheckSelectlayer = UndoSet(2)
+        UndoSet(2)
 
         ' The combo index matches the table index because the list was filled in table order.
         SetLayer = layerTableData(Eizumenid)(ComboBox_LayerName.SelectedIndex).layerID
@@ -79,7 +79,7 @@ ErrorHandle:
             MsgBox(My.Resources.str1333)
         End If
 
-        CheckSelectlayer = UndoOnly(2)
+        UndoOnly(2)
 
 
         Call Me.Close()

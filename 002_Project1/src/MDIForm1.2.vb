@@ -18,7 +18,7 @@ Partial Class MDIForm1
     Public WithEvents edit_menu As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents toolStripStatusLabel2 As System.Windows.Forms.ToolStripStatusLabel
 
-    Public Sub groupDel_edit_menu_Click(eventSender As Object, eventArgs As EventArgs)
+    Public Sub groupDel_edit_menu_Click(eventSender As Object, eventArgs As EventArgs) Handles groupDel_edit_menu.Click
         Dim i_result As Short
         Dim bMsg As String
 
@@ -51,7 +51,7 @@ Partial Class MDIForm1
         End If
     End Sub
 
-    Public Sub hairetu_copy_edit_menu_Click(eventSender As Object, eventArgs As EventArgs)
+    Public Sub hairetu_copy_edit_menu_Click(eventSender As Object, eventArgs As EventArgs) Handles hairetu_copy_edit_menu.Click
 
         If checkLinkCopyAllGroup() Then
             MsgBox(My.Resources.str1339, MsgBoxStyle.Exclamation)
@@ -91,7 +91,7 @@ Partial Class MDIForm1
         Call GlobalIni()
     End Sub
 
-    Public Sub komment_edit_menu_Click(eventSender As Object, eventArgs As EventArgs)
+    Public Sub komment_edit_menu_Click(eventSender As Object, eventArgs As EventArgs) Handles komment_edit_menu.Click
 
         If Eizumenid = 0 Then Exit Sub
 
@@ -104,7 +104,7 @@ Partial Class MDIForm1
 
     End Sub
 
-    Public Sub left_move_view_menu_Click(eventSender As Object, eventArgs As EventArgs)
+    Public Sub left_move_view_menu_Click(eventSender As Object, eventArgs As EventArgs) Handles left_move_view_menu.Click
 
         If Eizumenid = 0 Then Exit Sub
         Move_RL(1)
@@ -158,7 +158,7 @@ Partial Class MDIForm1
 
     End Sub
 
-    Private Sub MDIForm1_Activated(eventSender As Object, eventArgs As EventArgs)
+    Private Sub MDIForm1_Activated(eventSender As Object, eventArgs As EventArgs) Handles Me.Shown
         On Error Resume Next
         Dim Temp0 As Short
         Dim Temp_Value As Boolean
@@ -200,6 +200,19 @@ Partial Class MDIForm1
         ' Plotter initialisation runs only once. If it fails, the main window closes instead of
         ' running without a plotter.
         If PlotInitIn = False Then
+            EsMyDocFolder = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & MYSETTING_FOLDER_NAME
+            My.Computer.FileSystem.CreateDirectory(EsMyDocFolder)
+            InitializeINIFileData()
+            InitializeCFGFileData()
+            INIFileRead()
+            ' On the first start the machine is chosen in Setup (InitOperation opens it).
+            If Not INIReadFirst Then
+                CFGFileRead(INIFileData.Plotter.UsePlotter)
+                MakeMachineDBFile()
+            End If
+            UndoBuf.Adress = GlobalLock(GlobalAlloc(&H40, lmemoryspace))
+            RedoBuf.Adress = GlobalLock(GlobalAlloc(&H40, lmemoryspace))
+            TempBoad.Som = GlobalLock(GlobalAlloc(&H40, lmemoryspace))
             PlotInitIn = InitOperation()
             DBaccess_config_menu.Enabled = EfAccessDB
             If PlotInitIn = False Then
@@ -257,7 +270,7 @@ Partial Class MDIForm1
 
     End Function
 
-    Private Sub MDIForm1_FormClosed(eventSender As Object, eventArgs As FormClosedEventArgs)
+    Private Sub MDIForm1_FormClosed(eventSender As Object, eventArgs As FormClosedEventArgs) Handles Me.FormClosed
 
         ' Each global block is unlocked before it is freed.
         Call GlobalUnlock(RedoBuf.Adress)
@@ -278,7 +291,7 @@ Partial Class MDIForm1
 
     End Sub
 
-    Public Sub move_edit_menu_Click(eventSender As Object, eventArgs As EventArgs)
+    Public Sub move_edit_menu_Click(eventSender As Object, eventArgs As EventArgs) Handles move_edit_menu.Click
 
         Dim Messe As String = ""
 
@@ -501,7 +514,7 @@ Partial Class MDIForm1
         SelectGosa = 2 * SsRitu
     End Sub
 
-    Public Sub overwrite_file_menu_Click(eventSender As Object, eventArgs As EventArgs)
+    Public Sub overwrite_file_menu_Click(eventSender As Object, eventArgs As EventArgs) Handles overwrite_file_menu.Click
 
         If CheckBaseDatabaseOpen() = True Then
             Exit Sub
@@ -511,7 +524,7 @@ Partial Class MDIForm1
         Call MDT2SaveMain(True)
     End Sub
 
-    Public Sub past_edit_menu_Click(eventSender As Object, eventArgs As EventArgs)
+    Public Sub past_edit_menu_Click(eventSender As Object, eventArgs As EventArgs) Handles past_edit_menu.Click
 
         If edit_menu.Enabled = False Then Exit Sub
         ' Running the edit menu handler refreshes past_edit_menu.Enabled before it is checked.
@@ -525,7 +538,7 @@ Partial Class MDIForm1
         End If
     End Sub
 
-    Public Sub point_move_view_menu_Click(eventSender As Object, eventArgs As EventArgs)
+    Public Sub point_move_view_menu_Click(eventSender As Object, eventArgs As EventArgs) Handles point_move_view_menu.Click
         Dim Messe_Flag As Short
         Dim Messe_Mode As String = ""
 
@@ -554,7 +567,7 @@ Partial Class MDIForm1
 
     End Sub
 
-    Public Sub print_file_menu_Click(eventSender As Object, eventArgs As EventArgs)
+    Public Sub print_file_menu_Click(eventSender As Object, eventArgs As EventArgs) Handles print_file_menu.Click
         If CheckBaseDatabaseOpen() = True Then
             Exit Sub
         End If
@@ -570,7 +583,7 @@ Partial Class MDIForm1
 
     End Sub
 
-    Public Sub quit_file_menu_Click(eventSender As Object, eventArgs As EventArgs)
+    Public Sub quit_file_menu_Click(eventSender As Object, eventArgs As EventArgs) Handles quit_file_menu.Click
         If CheckBaseDatabaseOpen() = True Then
             Exit Sub
         End If
@@ -581,7 +594,7 @@ Partial Class MDIForm1
 
     End Sub
 
-    Public Sub read_file_menu_Click(eventSender As Object, eventArgs As EventArgs)
+    Public Sub read_file_menu_Click(eventSender As Object, eventArgs As EventArgs) Handles read_file_menu.Click
 
         If CheckBaseDatabaseOpen() = True Then
             Exit Sub
@@ -604,6 +617,7 @@ Partial Class MDIForm1
 
         Call NewEdit()
 
+        HPGLJIKKOU = False
         fview.ShowDialog()
         fview.Dispose()
 

@@ -8,12 +8,13 @@ Partial Friend Class MDIForm1
 	''' Loads an HPGL file into the current drawing. Any run-time error jumps to hndError and the
 	''' handler returns without a message.
 	''' </summary>
-	Sub read_hpgl_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Sub read_hpgl_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles read_hpgl_menu.Click
 		
 		On Error GoTo hndError
 		
 		NewEdit
 		
+		HPGLJIKKOU = True
 		fhview.ShowDialog
 		fhview.Dispose()
 		
@@ -66,7 +67,7 @@ Partial Friend Class MDIForm1
 hndError:
 	End Sub
 	
-	Sub read_mimakifile_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Sub read_mimakifile_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles read_mimakifile_menu.Click
 		
 		If CheckBaseDatabaseOpen Then Exit Sub
 		
@@ -81,7 +82,7 @@ hndError:
 		
 	End Sub
 	
-	Sub readplas_mimakifile_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Sub readplas_mimakifile_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles readplas_mimakifile_menu.Click
 		
 		If CheckBaseDatabaseOpen Then Exit Sub
 		
@@ -101,7 +102,7 @@ hndError:
 		
 	End Sub
 	
-	Sub redo_edit_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Sub redo_edit_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles redo_edit_menu.Click
 		
 		If CheckBaseDatabaseOpen Then Exit Sub
 		If edit_menu.Enabled = False Then Exit Sub
@@ -114,12 +115,12 @@ hndError:
 		
 		' Redo runs only when no edit mode is active.
 		If EDrawObj.H_flag = 0 Then
-			Redo(Redoflag)
+			M_main.Redo(Redoflag)
 		End If
 		
 	End Sub
 	
-	Sub redraw_view_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Sub redraw_view_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles redraw_view_menu.Click
 		
 		Dataread2.Mread2(Eizumenid, SsRitu)
 		If jele3(Eizumenid).Grid_ONOFF Then
@@ -127,13 +128,13 @@ hndError:
 		End If
 	End Sub
 	
-	Sub right_move_view_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Sub right_move_view_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles right_move_view_menu.Click
 		' Eizumenid 0 means no drawing is open.
 		If Eizumenid = 0 Then Exit Sub
 		Move_RL(-1)
 	End Sub
 	
-	Sub rotate_move_edit_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Sub rotate_move_edit_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles rotate_move_edit_menu.Click
 		Dim strModemsg_ As String = ""
 		
 		If MemoryDataEdit.checkLinkCopyGroup Then
@@ -156,7 +157,7 @@ hndError:
 		
 	End Sub
 	
-	Sub mirror_edit_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Sub mirror_edit_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mirror_edit_menu.Click
 		Dim i_ As Short
 		
 		If MemoryDataEdit.checkLinkCopyGroup Then
@@ -195,7 +196,7 @@ hndError:
 		ShokikaFlag = False
 	End Sub
 	
-	Sub selectall_edit_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Sub selectall_edit_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles selectall_edit_menu.Click
 		
 		If EDrawObj.H_flag = 0 Then
 			
@@ -207,7 +208,7 @@ hndError:
 		
 	End Sub
 	
-	Sub setprinter_file_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Sub setprinter_file_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles setprinter_file_menu.Click
 		
 		If CheckBaseDatabaseOpen Then Exit Sub
 		
@@ -438,7 +439,7 @@ hndError:
 		
 	End Sub
 	
-	Sub undo_edit_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Sub undo_edit_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles undo_edit_menu.Click
 		
 		If CheckBaseDatabaseOpen Then Exit Sub
 		If edit_menu.Enabled = False Then Exit Sub
@@ -447,11 +448,11 @@ hndError:
 		
 		If undo_edit_menu.Enabled = False Then Exit Sub
 		If EDrawObj.H_flag = 0 Then
-			Undo(Undoflag)
+			M_main.Undo(Undoflag)
 		End If
 	End Sub
 	
-	Sub up_move_view_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Sub up_move_view_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles up_move_view_menu.Click
 		If Eizumenid = 0 Then Exit Sub
 		Move_UD(1)
 	End Sub

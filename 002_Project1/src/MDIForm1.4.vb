@@ -3,8 +3,6 @@ Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Partial Friend Class MDIForm1
     Inherits System.Windows.Forms.Form
-    Private Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr
-    Private Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As IntPtr, ByVal lpWindowName As String) As IntPtr
     Public WithEvents wincopy_edit_menu As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents Toolbar1 As System.Windows.Forms.ToolStrip
     Public WithEvents ToggleSet As System.Windows.Forms.ToolStripButton
@@ -50,7 +48,7 @@ Partial Friend Class MDIForm1
             wark_view_menu.Enabled = True
         End If
     End Sub
-    Public Sub toggle_setting_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) 'add 2011/01/05
+    Public Sub toggle_setting_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles toggle_setting_menu.Click 'add 2011/01/05
         If CheckBaseDatabaseOpen() = True Then Exit Sub 'add 2004/07/21
 
         ' Turning the setting on uses the plotter's reported feed and scan sizes. This requires
@@ -95,7 +93,7 @@ Partial Friend Class MDIForm1
             toggle_setting_menu.Text = My.Resources.str0714
         End If
     End Sub
-    Public Sub wincopy_edit_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub wincopy_edit_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles wincopy_edit_menu.Click
         If Me.edit_menu.Enabled = False Then Exit Sub
         If CheckEdit() = False Then
             Exit Sub
@@ -111,7 +109,7 @@ Partial Friend Class MDIForm1
         Exit Sub
 
     End Sub
-    Public Sub writenew_file_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub writenew_file_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles writenew_file_menu.Click
         If CheckBaseDatabaseOpen() = True Then Exit Sub 'add 2004/07/21
 
         Call NewEdit()   '新規ファイル作成処理 '=== 20090312 ===
@@ -121,7 +119,7 @@ Partial Friend Class MDIForm1
         Exit Sub
 
     End Sub
-    Public Sub zoomdown_view_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub zoomdown_view_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles zoomdown_view_menu.Click
         Call ViewMenuSet()
         ' tempMouseIcon must already hold a cursor here. The old one is disposed before being
         ' replaced so its handle is freed.
@@ -134,7 +132,7 @@ Partial Friend Class MDIForm1
         EDrawObj.H_flag = 9
         Exit Sub
     End Sub
-    Public Sub zoomup_view_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub zoomup_view_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles zoomup_view_menu.Click
         Call ViewMenuSet()
         tempMouseIcon.Dispose()
         tempMouseIcon = New System.Windows.Forms.Cursor(My.Resources.Z_plus.Handle)
@@ -169,7 +167,7 @@ Partial Friend Class MDIForm1
         End If
     End Sub
 
-    Private Sub ContextMenuStrip1_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub ContextMenuStrip1_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip1.Opening
 
         If Me.edit_menu.DropDownItems.Count = 0 And Me.ContextMenuStrip1.Items.Count = 0 Then Exit Sub
 
@@ -184,7 +182,7 @@ Partial Friend Class MDIForm1
         e.Cancel = False
         EDrawObj.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
-    Private Sub ContextMenuStrip1_Closed(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripDropDownClosedEventArgs)
+    Private Sub ContextMenuStrip1_Closed(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripDropDownClosedEventArgs) Handles ContextMenuStrip1.Closed
 
         Dim n As Integer
         ' Same move in reverse: items return to edit_menu one at a time from index 0 until the
@@ -207,7 +205,7 @@ Partial Friend Class MDIForm1
             MessageBox.Show(My.Resources.str0823, My.Resources.str0802, MessageBoxButtons.OK)
         End If
     End Sub
-    Private Sub LayerMove_edit_menu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub LayerMove_edit_menu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LayerMove_edit_menu.Click
         ' Upper bound 0 on both arrays means nothing is selected, since element 0 is kept empty.
         If UBound(SeekCatchdata) = 0 And UBound(SeekCatchGroup) = 0 Then
             Exit Sub
@@ -223,7 +221,7 @@ Partial Friend Class MDIForm1
         End If
     End Sub
 
-    Private Sub LayerGroup_edit_menu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub LayerGroup_edit_menu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LayerGroup_edit_menu.Click
         Dim i As Short
         Dim num As Short
 
@@ -371,7 +369,7 @@ Partial Friend Class MDIForm1
     ''' Doubled-line search and delete. Late binding through Object relies on Option Strict Off; the
     ''' called members are resolved at run time.
     ''' </summary>
-    Private Sub DoubleLine_edit_menu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DoubleLine_edit_menu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DoubleLine_edit_menu.Click
         Dim ret As Boolean = False    ' 関数戻り値
         Dim dataEdit As Object = New EditData
         Dim Previous_dr As DialogResult   ' ダイアログの戻り値

@@ -96,7 +96,7 @@ Partial Friend Class MDIForm1
     ''' This overload exists so that IntPtr.Zero can be passed as the class name, which makes the
     ''' search match any window class and compare only the title.
     ''' </summary>
-    Private Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As IntPtr, ByVal lpWindowName As String) As IntPtr
+    Private Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As IntPtr, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpWindowName As String) As IntPtr
     Private Declare Function SetFocusA Lib "user32" Alias "SetFocusA" (ByVal hwnd As IntPtr) As IntPtr
     ''' <summary>
     ''' A return value greater than 32 means success. Values of 32 or less are error codes, so test

@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 Imports Microsoft.VisualBasic.Compatibility
 Partial Module M_main
-    Public Const lmemoryspace As Integer = &H1000000 '16MB
 
 #Region "DB バックアップ"
     Public Sub DBbackupExe(ByVal autoSave As Boolean)

@@ -463,7 +463,6 @@ err_all:
     
     
     
-    Public Const HKEY_CLASSES_ROOT As Int32 = &H80000000
     
     ''' <summary>
     ''' Starts an empty table over the block at Adress. The start pointers are at Adress, Bom is

@@ -13,7 +13,7 @@ Partial Public Class MakeCondition
 		End If
 		Dim ovFlg As Boolean
 		' A stored value outside 0.1 to the thickness is replaced by 0.1 as the restore text.
-		If Not checkParam(Val(defText), defMax, defMin, ovFlg) Then
+		If Not CondSet.checkParam(Val(defText), defMax, defMin, ovFlg) Then
 			defText = workMax
 		End If
 
@@ -40,7 +40,7 @@ Partial Public Class MakeCondition
 		CurPosStr = tmp.ToString
 		MakeCond1timeZpos_Text.Text = CurPosStr
 
-		If Not checkParam(Val(CurPosStr), defMax, defMin, ovFlg) Then
+		If Not CondSet.checkParam(Val(CurPosStr), defMax, defMin, ovFlg) Then
 			If ovFlg Then
 				MakeCond1timeZpos_Text.Text = defMax
 			Else

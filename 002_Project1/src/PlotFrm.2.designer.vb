@@ -62,6 +62,17 @@ Partial Class PlotFrm
 		Me.Option6 = New Microsoft.VisualBasic.Compatibility.VB6.RadioButtonArray(Me.components)
 		Me.Option7 = New Microsoft.VisualBasic.Compatibility.VB6.RadioButtonArray(Me.components)
 		Me.Option8 = New Microsoft.VisualBasic.Compatibility.VB6.RadioButtonArray(Me.components)
+		Me.Shape1 = New Project1.RectangleShapeArray(Me.components)
+		Me.Shape2 = New Project1.RectangleShapeArray(Me.components)
+		Me.Shape3 = New Project1.RectangleShapeArray(Me.components)
+		Me.Shape4 = New Project1.RectangleShapeArray(Me.components)
+		Me.Shape5 = New Project1.RectangleShapeArray(Me.components)
+		'Shape1-5: one swatch per tool column (0 to 7), shown by makeToolList
+		For Each swatchRow As Project1.RectangleShapeArray In New Project1.RectangleShapeArray() {Me.Shape1, Me.Shape2, Me.Shape3, Me.Shape4, Me.Shape5}
+			For i As Short = 0 To 7
+				swatchRow.SetIndex(New Microsoft.VisualBasic.PowerPacks.RectangleShape() With {.Visible = False}, i)
+			Next
+		Next
 		Me.EndHeadLocate_Frame = New System.Windows.Forms.GroupBox()
 		Me.EndHeadLocateOffset_Frame = New System.Windows.Forms.GroupBox()
 		Me.EndHeadLocateOffsetY_Text = New System.Windows.Forms.TextBox()

@@ -586,7 +586,7 @@ PlotCtrl_Error:
         ErHighDrawLength = 0
         ErLowDrawLength = 0
 
-        ReadPlotterConfig = True
+        ReadPlotterConfig = Not INIReadFirst
 
     End Function
 #End Region

@@ -47,10 +47,6 @@ Partial Module PlotModule
     Const getStatusDebug As Boolean = False
     '-----
 
-    Public Structure STR_CUTCONDITION_DetealSettingActive
-        'Unitから切削した時に、１自動座標　２固定座標　３位置指定ダイアログの内容から　を取得する
-        Dim JKanaruGetRule As Short
-    End Structure
     Public DetealSettingActive As STR_CUTCONDITION_DetealSettingActive
     Public fOldDontRewrite As Boolean
 
@@ -61,23 +57,6 @@ Partial Module PlotModule
     '----------------------------------------------------------
     '切削条件入力（切削条件入力） 1997/4/28
     '----------------------------------------------------------
-    Public Structure CUTCONDITION_grdJoken
-        Dim CONDNO As String '条件番号
-        Dim UNIT As String '刃物単位
-        Dim TOOLNO As String '工具№
-        Dim CUTTERNO As String '刃物取付№
-        Dim CUTPRESS As String '加工圧
-        Dim CUTDOWN As String '加工時の下圧
-        Dim CUTSPEED As String '加工速度
-        Dim CUTCOUNT As String '回数 2017.02.15
-
-        'ここは、ユーザーパラメータ
-        Dim CUTDIR As String '切削方向
-        Dim RPM As String '回転数（RPM)
-        Dim ZSPEED As String 'Ｚ軸移動速度
-        Dim VUNCUT As String ' 押さえスピード　'2015.02.10
-        Dim VOFFSET As String ' 押さえオフセット'2015.02.10
-    End Structure
 
     Public DefaultCondition(MaxCondParam) As CUTCONDITION_grdJoken
     '現在の切削条件設定を読み込む用
@@ -101,52 +80,6 @@ Partial Module PlotModule
 
 #Region " 構造体定義 "
 
-    ''' <summary>
-    ''' Field order and sizes follow the Win32 DCB passed by reference to Get/SetCommState, so the
-    ''' fields must not be reordered or resized. Flags holds the DCB bit fields packed into one
-    ''' Integer.
-    ''' </summary>
-    Public Structure DCB
-        Dim DCBlength As Integer        ' sizeof(DCB)
-        Dim BaudRate As Integer         ' current baud rate
-        Dim Flags As Integer            ' a set of bit flags
-        Dim wReserved As Short          ' not currently used
-        Dim XonLim As Short             ' transmit XON threshold
-        Dim XoffLim As Short            ' transmit XOFF threshold
-        Dim ByteSize As Byte            ' number of bits/byte, 4-8
-        Dim Parity As Byte              ' 0-4=none,odd,even,mark,space
-        Dim StopBits As Byte            ' 0,1,2 = 1, 1.5, 2
-        Dim XonChar As Byte             ' Tx and Rx Xon character  
-        Dim XoffChar As Byte            ' Tx and Rx Xoff character
-        Dim ErrorChar As Byte           ' error replacement character
-        Dim EofChar As Byte             ' end of input character
-        Dim EvtChar As Byte             ' recieved event character
-        Dim wReserved1 As Short         ' reserved; do not use; set to zero 
-    End Structure
-
-    ''' <summary>
-    ''' Field order follows the Win32 COMMTIMEOUTS passed to SetCommTimeouts. All values are in
-    ''' milliseconds.
-    ''' </summary>
-    Public Structure COMMTIMEOUTS
-        Dim ReadIntervalTimeout As Integer          ' maximum time between read chars.
-        Dim ReadTotalTimeoutMultiplier As Integer   ' multiplier of characters.
-        Dim ReadTotalTimeoutConstant As Integer     ' constant in milliseconds.
-        Dim WriteTotalTimeoutMultiplier As Integer  ' multiplier of characters.
-        Dim WriteTotalTimeoutConstant As Integer    ' constant in milliseconds.
-    End Structure
-
-    ''' <summary>
-    ''' Field order follows the Win32 OVERLAPPED layout that ReadFile and WriteFile receive by
-    ''' reference.
-    ''' </summary>
-    Public Structure OVERLAPPED
-        Dim Internal As Integer
-        Dim InternalHigh As Integer
-        Dim Offset As Integer
-        Dim OffsetHigh As Integer
-        Dim hEvent As Integer
-    End Structure
 
 #End Region
 

@@ -262,9 +262,9 @@ ErrorHandler:
         ' --- 真円の場合（情報は円の中心座標と直径 ）
         If jele3(Eizumenid).WK_Flag = 1 Then
             ' --- 真円を描画 ---
-            EDrawObjGraphic.DrawEllipse(New Pen(ColorTranslator.FromOle(MKIDz)), VB6.ToPixelsX(W_HL, VB6.ScaleMode.Millimeters), _
-                                        VB6.ToPixelsY(W_VR - EM_HL, VB6.ScaleMode.Millimeters), VB6.ToPixelsX(EM_HL, VB6.ScaleMode.Millimeters), _
-                                        VB6.ToPixelsY(EM_HL, VB6.ScaleMode.Millimeters))
+            EDrawObjGraphic.DrawEllipse(New Pen(ColorTranslator.FromOle(MKIDz)), CSng(VB6.ToPixelsX(W_HL, VB6.ScaleMode.Millimeters)), _
+                                        CSng(VB6.ToPixelsY(W_VR - EM_HL, VB6.ScaleMode.Millimeters)), CSng(VB6.ToPixelsX(EM_HL, VB6.ScaleMode.Millimeters)), _
+                                        CSng(VB6.ToPixelsY(EM_HL, VB6.ScaleMode.Millimeters)))
         Else
             ' --- 矩形の場合（同じく対角点 ）
             ' == 図面ウィンドウサイズ ==
@@ -323,7 +323,7 @@ ErrorHandler:
                 End If
             End If
             ' --- 長方形を描画 ---
-            EDrawObjGraphic.DrawRectangle(New Pen(ColorTranslator.FromOle(QBColor(3))), VB6.ToPixelsX(MXY, VB6.ScaleMode.Millimeters), VB6.ToPixelsY(MXW, VB6.ScaleMode.Millimeters), VB6.ToPixelsX(MXX, VB6.ScaleMode.Millimeters), VB6.ToPixelsY(MXH, VB6.ScaleMode.Millimeters))
+            EDrawObjGraphic.DrawRectangle(New Pen(ColorTranslator.FromOle(QBColor(3))), CSng(VB6.ToPixelsX(MXY, VB6.ScaleMode.Millimeters)), CSng(VB6.ToPixelsY(MXW, VB6.ScaleMode.Millimeters)), CSng(VB6.ToPixelsX(MXX, VB6.ScaleMode.Millimeters)), CSng(VB6.ToPixelsY(MXH, VB6.ScaleMode.Millimeters)))
 
         End If
 

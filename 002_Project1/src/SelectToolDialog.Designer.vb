@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Class SelectToolDialog
+Partial Class SelectToolDialog
 	Inherits System.Windows.Forms.Form
 #Region "Windows フォーム デザイナーで生成されたコード "
 	<System.Diagnostics.DebuggerNonUserCode()> Public Sub New()

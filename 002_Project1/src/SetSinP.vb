@@ -322,7 +322,7 @@ Friend Class SetSinP
         nY3dgtcenter = (Databuff1.Y1 + Databuff1.Y2) / 2
         ViewX = ToPixelsX(nx3dgtcenter / M_main.SsRitu + M_main.jele3(debug_m.Eizumenid).Kitenx - 1, ScaleMode.Millimeters)
         ViewY = EDrawObj.ClientRectangle.Height - ToPixelsY((nY3dgtcenter / M_main.SsRitu + M_main.jele3(debug_m.Eizumenid).Kiteny + 1), ScaleMode.Millimeters)
-        EDrawObjGraphic.DrawEllipse(New System.Drawing.Pen(System.Drawing.ColorTranslator.FromOle(Col)), ViewX, ViewY, ToPixelsX(2, ScaleMode.Millimeters), ToPixelsX(2, ScaleMode.Millimeters))
+        EDrawObjGraphic.DrawEllipse(New System.Drawing.Pen(System.Drawing.ColorTranslator.FromOle(Col)), ViewX, ViewY, CSng(ToPixelsX(2, ScaleMode.Millimeters)), CSng(ToPixelsX(2, ScaleMode.Millimeters)))
 
     End Sub
 

@@ -2,64 +2,22 @@ Imports VB = Microsoft.VisualBasic
 
 Module debug_m
     ''' <summary>
-    ''' DataElement passed ByRef is marshaled as a copy, because its ByValArray field makes it
-    ''' non-blittable. The copy goes out before the call and comes back after it.
-    ''' </summary>
-    Public Declare Function FirstSetMimData Lib "fileio.dll" (ByRef lpctrdata As Memorytable, ByRef lpData As DataElement) As Boolean
-
-    Public Declare Function SetMimData Lib "fileio.dll" (ByRef lpctrdata As Memorytable, ByRef lpData As DataElement) As Boolean
-
-    Public Declare Function GetMimData Lib "fileio.dll" (ByVal lpSrc As IntPtr, ByRef lpDest As DataElement) As Boolean
-
-    Public Declare Function SortData Lib "fileio.dll" (ByRef lpctrdata As Memorytable, ByVal lpNextAddress As IntPtr, ByVal uiCount As Integer) As Boolean
-
-    Public Declare Function InOutData Lib "fileio.dll" (ByRef lpctrdata As Memorytable, ByVal lpData As IntPtr, ByVal lpGroupdata As IntPtr, ByVal uiCount As Integer, ByVal uiCount2 As Integer) As Boolean
-
-    ''' <summary>
-    ''' The counts here are Short, which allows at most 32767 per call, while InOutData takes
-    ''' Integer counts.
-    ''' </summary>
-    Public Declare Function DeleteData Lib "fileio.dll" (ByRef lpctrdata As Memorytable, ByVal lpMimdata As IntPtr, ByVal lpGroupdata As IntPtr, ByVal uicount1 As Short, ByVal uiCount2 As Short) As Boolean
-
-    Public Declare Function CopyData Lib "fileio.dll" (ByRef lpctrdata As Memorytable, ByVal lpGroupdata As IntPtr, ByVal uiCount2 As Short, ByVal Dx As Single, ByVal Dy As Single) As Boolean
-
-    Public Declare Function CalcRotate Lib "fileio.dll" (ByRef lpctrdata As Memorytable, ByVal lpMimdata As IntPtr, ByVal lpGroupdata As IntPtr, ByVal uicount1 As Short, ByVal uiCount2 As Short, ByVal ox As Single, ByVal oy As Single, ByVal Rad As Double) As Boolean
-
-    Public Declare Function Garbage Lib "fileio.dll" (ByRef lpctrdata As Memorytable, ByVal p1 As IntPtr) As Boolean
-
-    Public Declare Function UnGroup Lib "fileio.dll" (ByRef lpctrdata As Memorytable, ByVal p1 As IntPtr) As Boolean
-
-    Public Declare Function GroupSort Lib "fileio.dll" (ByVal lpData As IntPtr, ByVal lpMim As IntPtr) As Boolean
-
-    Public Declare Function OrderInit Lib "fileio.dll" (ByRef lpctrdata As Memorytable) As Boolean
-
-    Public Declare Function InsertElement Lib "fileio.dll" (ByRef lpctrdata As Memorytable, ByVal lpPrev As IntPtr, ByRef lpData As DataElement) As Boolean
-
-    ''' <summary>
-    ''' The native side receives a marshaled copy of the starting element. Its LpBefore and Lpafter
-    ''' still hold addresses in native memory.
-    ''' </summary>
-    Public Declare Function GetElementBound Lib "fileio.dll" (ByRef lpBounds As FloatRect, ByRef lpStart As DataElement, ByVal uiCount As Short) As Boolean
-
-    Public Declare Function StatusTxtFileOutput Lib "fileio.dll" (ByRef strPortName As String, ByRef strFilePath As String) As Long
-
-    ''' <summary>
     ''' StringBuilder arguments are output buffers filled by the native routine, so their Capacity
     ''' must be large enough before the call.
     ''' </summary>
     Public Declare Function GetLANPortName Lib "LANFunction" (ByVal index As Short, ByVal inf As System.Text.StringBuilder) As Boolean
-    Public Declare Function LANPortOpen Lib "LANFunction" (ByRef inf As String, ByVal portNumber As Short) As Integer
+    Public Declare Function LANPortOpen Lib "LANFunction" (ByVal inf As String, ByVal portNumber As Short) As Integer
     Public Declare Function LANPortClose Lib "LANFunction" () As Integer
     Public Declare Function LANReadBuff Lib "LANFunction" (ByVal inf As System.Text.StringBuilder, ByVal index As Integer) As Integer
     Public Declare Function LANReadBuffClear Lib "LANFunction" () As Integer
-    Public Declare Function LANPortWrite Lib "LANFunction" (ByVal index As Integer, ByRef inf As String) As Boolean
+    Public Declare Function LANPortWrite Lib "LANFunction" (ByVal index As Integer, ByVal inf As String) As Boolean
     Public Declare Function LANPortOpenForStatus Lib "LANFunction" (ByRef inf As String) As Integer
     Public Declare Function LANPortCloseForStatus Lib "LANFunction" () As Integer
 
     Public Declare Function GetUSBPortName Lib "USBFunction" (ByVal index As Short, ByVal DeviceName As System.Text.StringBuilder, ByVal GuidName As System.Text.StringBuilder, ByRef openErr As Integer) As Boolean
-    Public Declare Function USBPortOpen Lib "USBFunction" (ByRef portName As String) As Integer
+    Public Declare Function USBPortOpen Lib "USBFunction" (ByVal portName As String) As Integer
     Public Declare Function USBPortClose Lib "USBFunction" () As Integer
-    Public Declare Function USBPortWrite Lib "USBFunction" (ByVal index As Integer, ByRef inf As String) As Boolean
+    Public Declare Function USBPortWrite Lib "USBFunction" (ByVal index As Integer, ByVal inf As String) As Boolean
 
     Public Declare Function GlobalUnlock Lib "kernel32" (ByVal hMem As System.IntPtr) As Integer
 

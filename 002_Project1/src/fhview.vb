@@ -185,6 +185,7 @@ new_file1_select:
         TextCount = Textcountbuff
         DxfB = Nothing
         GC.Collect()
+        ReadErrFlag = (New HPGLBase).hpglread(Text1.Text)
         CurViewFlag = True
         DoEventsFlag = False
         If ReadErrFlag = True Then
@@ -295,6 +296,7 @@ EddRead2:
         TextCount = Textcountbuff
         DxfB = Nothing
         GC.Collect()
+        Call (New HPGLBase).hpglread(Text1.Text)
         If iReadcount = 0 Then
             Exit Sub
         End If

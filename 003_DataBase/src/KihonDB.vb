@@ -172,7 +172,6 @@ Friend Class KihonDB
         System.Windows.Forms.Application.DoEvents()
 
         Me.Close()
-        System.Windows.Forms.Application.DoEvents()
 
 
     End Sub
@@ -182,7 +181,7 @@ Friend Class KihonDB
 
         ' The new-row line and unchanged rows are not checked, so moving through untouched rows
         ' never raises a message.
-        If e.RowIndex = senderGrid.NewRowIndex OrElse Not senderGrid.IsCurrentRowDirty Then
+        If e.RowIndex = senderGrid.NewRowIndex OrElse Not (senderGrid.IsCurrentRowDirty OrElse sender Is grdEdited) Then
             Return
         End If
 
@@ -210,7 +209,7 @@ Friend Class KihonDB
     Private Sub grdMyPEN_RowValidating(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles grdMyPEN.RowValidating
         Dim senderGrid = DirectCast(sender, DataGridView)
 
-        If e.RowIndex = senderGrid.NewRowIndex OrElse Not senderGrid.IsCurrentRowDirty Then
+        If e.RowIndex = senderGrid.NewRowIndex OrElse Not (senderGrid.IsCurrentRowDirty OrElse sender Is grdEdited) Then
             Return
         End If
 
@@ -234,6 +233,42 @@ Friend Class KihonDB
         Dim senderGrid = DirectCast(sender, DataGridView)
 
         senderGrid.Rows(e.RowIndex).ErrorText = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Mono's DataGridView raises neither RowValidating nor RowValidated and keeps
+    ''' IsCurrentRowDirty False. There the row the user edited is checked once the current cell
+    ''' has left it, and a row that fails gets the current cell back. Mono also moves the current
+    ''' cell on to the new-row line once a cell of the new row is committed; it is put back there.
+    ''' </summary>
+    Dim iEditedRow As Integer = -1
+    Dim grdEdited As DataGridView
+    Private Sub grd_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles grdMyPEN.CellEndEdit, grdCutConditionName.CellEndEdit
+        If Type.GetType("Mono.Runtime") Is Nothing Then Exit Sub
+        Dim senderGrid = DirectCast(sender, DataGridView)
+        If e.RowIndex <> senderGrid.NewRowIndex Then
+            grdEdited = senderGrid
+            iEditedRow = e.RowIndex
+        Else
+            BeginInvoke(New MethodInvoker(Sub()
+                                              senderGrid.CurrentCell = senderGrid(e.ColumnIndex, e.RowIndex)
+                                              grdEdited = senderGrid
+                                              iEditedRow = e.RowIndex
+                                          End Sub))
+        End If
+    End Sub
+
+    Private Sub grd_CurrentCellChanged(ByVal sender As Object, ByVal e As EventArgs) Handles grdMyPEN.CurrentCellChanged, grdCutConditionName.CurrentCellChanged
+        Dim senderGrid = DirectCast(sender, DataGridView)
+        If sender IsNot grdEdited OrElse senderGrid.CurrentCell Is Nothing OrElse senderGrid.CurrentCell.RowIndex = iEditedRow Then Exit Sub
+        Dim args As New DataGridViewCellCancelEventArgs(senderGrid.CurrentCell.ColumnIndex, iEditedRow)
+        If sender Is grdMyPEN Then grdMyPEN_RowValidating(sender, args) Else grdCutConditionName_RowValidating(sender, args)
+        If args.Cancel Then
+            BeginInvoke(New MethodInvoker(Sub() senderGrid.CurrentCell = senderGrid(args.ColumnIndex, args.RowIndex)))
+        Else
+            grdEdited = Nothing
+            senderGrid.Rows(args.RowIndex).ErrorText = Nothing
+        End If
     End Sub
 
     ''' <summary>

@@ -88,7 +88,7 @@ Public Class MigTool_frm
         Dim kk As Integer
 
         ''***** 移行元のファイルが無い時は終了する
-        If VB.Dir("C:\CAMLINK2\MigrationTool" + "\MGTool.CFG", FileAttribute.Directory) = "" Then
+        If VB.Dir(SubRoutine.InstallFolder + "\MigrationTool" + "\MGTool.CFG", FileAttribute.Directory) = "" Then
             MessageBox.Show(My.Resources.str0200, kk.ToString, MessageBoxButtons.OK)
             System.Windows.Forms.Application.Exit()
         Else
@@ -162,7 +162,7 @@ Public Class MigTool_frm
         Dim MyString As String
         Dim MyCfgPath As String
 
-        MyCfgPath = "C:\CAMLINK2\" + MACHINE_CFG_FOLDER_NAME
+        MyCfgPath = SubRoutine.InstallFolder + "\" + MACHINE_CFG_FOLDER_NAME
         ''***** MachinecfgFileフォルダ移動
         If VB.Right(MyCfgPath, 1) = "\" Then
             MyCfgPath = VB.Left(MyCfgPath, Len(MyCfgPath) - 1)
@@ -386,7 +386,7 @@ Public Class MigTool_frm
         Dim NewPenName As String    ''新しいペン名
         Dim DupPenName As String    ''重複した場合用のペン名
 
-        OldFilePath = "C:\CAMLINK2\DataBase\MyPens.csv"
+        OldFilePath = SubRoutine.InstallFolder + "\DataBase\MyPens.csv"
         MigFilePath = FilePath
 
         '移行先のMyPens.csvが存在しない場合、初期ファイルから複写
@@ -609,7 +609,7 @@ Public Class MigTool_frm
         Dim Line_Mig As String
         Dim Dir As String
 
-        OldFilePath = "C:\CAMLINK2\DataBase\Conditions.csv"
+        OldFilePath = SubRoutine.InstallFolder + "\DataBase\Conditions.csv"
         MigFilePath = FilePath
 
         '移行先のConditions.csvが存在しない場合、初期ファイルから複写
@@ -818,7 +818,7 @@ Public Class MigTool_frm
         Dim Line_Val As String
         Dim Line_Mig As String
 
-        OldFilePath = "C:\CAMLINK2\DataBase\OutputConditionNameData.csv"
+        OldFilePath = SubRoutine.InstallFolder + "\DataBase\OutputConditionNameData.csv"
         MigFilePath = FilePath
 
         '移行先のOutputConditionName.csvが存在しない場合、初期ファイルから複写
@@ -1017,7 +1017,7 @@ Public Class MigTool_frm
         Dim Line_Mig As String
         Dim Dir As String
 
-        OldFilePath = "C:\CAMLINK2\DataBase\MyCondSet.csv"
+        OldFilePath = SubRoutine.InstallFolder + "\DataBase\MyCondSet.csv"
         MigFilePath = FilePath
 
         '移行先のMyCondSet.csvが存在しない場合、初期ファイルから複写
@@ -1072,7 +1072,6 @@ Public Class MigTool_frm
                 NewLine = NewLine & "," & S_Temp(31, i)       ''New @@@PH3 ver4.00
                 NewLine = NewLine & "," & S_Temp(32, i)       ''New @@@PH3 ver4.00
                 NewLine = NewLine & "," & "0"       ''New                    '@@@PH3 ver4.00
-                NewLine = NewLine & "," & "0"       ''New                    '@@@PH3 ver5.05
                 NewLine = NewLine & "," & "0"       ''New                    '@@@PH3 ver5.05
                 NewLine = NewLine & "," & "0"       ''New                    '@@@PH3 ver5.05
                 NewLine = NewLine & "," & "0"       ''New                    '@@@PH3 ver5.05
@@ -1168,7 +1167,6 @@ Public Class MigTool_frm
                 NewLine = NewLine & "," & S_Temp(31, i)       ''New @@@PH3 ver4.00
                 NewLine = NewLine & "," & S_Temp(32, i)       ''New @@@PH3 ver4.00
                 NewLine = NewLine & "," & "0"       ''New                    '@@@PH3 ver4.00
-                NewLine = NewLine & "," & "0"       ''New                    '@@@PH3 ver5.05
                 NewLine = NewLine & "," & "0"       ''New                    '@@@PH3 ver5.05
                 NewLine = NewLine & "," & "0"       ''New                    '@@@PH3 ver5.05
                 NewLine = NewLine & "," & "0"       ''New                    '@@@PH3 ver5.05

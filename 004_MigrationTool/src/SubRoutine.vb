@@ -23,6 +23,11 @@ Module SubRoutine
     Public StartFlag As Boolean
 	Public AplName As String
     Public CFGFileData As StrCfgFileData
+    ''' <summary>
+    ''' The install folder, without a closing "\": C:\CAMLINK2 unless the environment variable
+    ''' MIGTOOL_INSTALL_DIR names another folder.
+    ''' </summary>
+    Public InstallFolder As String = If(Environment.GetEnvironmentVariable("MIGTOOL_INSTALL_DIR"), "C:\CAMLINK2")
 
     ''' <summary>
     ''' One field per column of the new pen title, in the same order. Each holds a mapping string,
@@ -381,9 +386,9 @@ Module SubRoutine
     ''' must therefore run first, or those fields stay Nothing or 0.
     ''' </summary>
     Public Sub CFGFileRead()
-        ' Only this fixed path is read. If the file is absent, every read fails and all defaults
-        ' stay in place.
-        Dim FilePath As String = "C:\CAMLINK2\MigrationTool\MGTool.CFG"
+        ' Only this path in the install folder is read. If the file is absent, every read fails and
+        ' all defaults stay in place.
+        Dim FilePath As String = InstallFolder + "\MigrationTool\MGTool.CFG"
         Dim GetStr As String = ""
 
         If INICFGReadWrapper(FilePath, "System", "Version", GetStr) Then

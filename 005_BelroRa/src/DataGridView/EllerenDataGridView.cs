@@ -146,6 +146,8 @@ namespace BelroRa.DataGridView
         {
             System.Windows.Forms.DataGridViewLinkColumn linkColumn =
                         new System.Windows.Forms.DataGridViewLinkColumn();
+            // 列をグリッドに加えてから設定する(MonoのTextの設定はグリッドの無い列では例外になる)
+            this.Columns.Add(linkColumn);
             linkColumn.HeaderText = HeaderTitle;
             linkColumn.Name = "Link1";
             linkColumn.Text = linkword;
@@ -153,9 +155,6 @@ namespace BelroRa.DataGridView
             linkColumn.UseColumnTextForLinkValue = true;
             linkColumn.LinkBehavior = LinkBehavior.HoverUnderline;
             linkColumn.TrackVisitedState = true;
-
-            
-            this.Columns.Add(linkColumn);
 
         }
         #endregion カラム生成
@@ -218,7 +217,7 @@ namespace BelroRa.DataGridView
             
 
             //データ入力
-            for (int i = colLess, j = 0; i <= size ;i++,j++)
+            for (int i = 1, j = 0; j < size ;i++,j++)
             {
                 this.Rows[index].Cells[i].Value = rowValue[j];
             }

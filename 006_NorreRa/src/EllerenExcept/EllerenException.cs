@@ -15,6 +15,12 @@ namespace NorreRa.EllerenExcept
         public static int OUT_MODE_WARNDIALG = 2;
         public static int OUT_MODE_ERRDIALG = 3;
 
+        /// <summary>ログレベルID</summary>
+        public static class NTLOG_ID
+        {
+            public const int METHOD_START = 1;
+        }
+
         /* インスタンス変数 */
         private string i_message;
         private string i_MethodName;

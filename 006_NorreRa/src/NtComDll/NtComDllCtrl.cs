@@ -7,6 +7,9 @@ namespace NorreRa.NtComDll
     /// DLLメソッドインターフェース
     /// </summary>
     public class NtComDllCtrl{
+        /// <summary>ログレベル(デバッグ・中位)</summary>
+        public const int NT_COM_LOG_DEBUG_MIDDLE = 2;
+
         /********************************************************/
         /*　C/C++関数をC#で宣言　　　　　　　　　               */
         /********************************************************/

@@ -1,0 +1,212 @@
+Imports Project1
+
+''' <summary>
+''' The drawing memory (fileio functions and MemoryDataEdit) on a 16 MiB block from the kernel32
+''' stand-in, filled the way a reader fills it: elements through MemoryMove.ak, then SortData.
+''' </summary>
+Public Class MemoryTests
+    Implements IDisposable
+
+    Public Sub New()
+        ReDim debug_m.Etmemory(0)
+        ReDim M_main.jele3(0)
+        debug_m.Eizumenid = 0
+        M_main.First_M_set(debug_m.GlobalAlloc(&H40, &H1000000), &H1000000)
+        debug_m.Etmemory(0).SamePointWidth = 0.01
+        M_main.jele3(0).First_Read = False
+        DXF_m.iReadcount = 0
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        debug_m.GlobalFree(debug_m.Etmemory(0).Som)
+    End Sub
+
+    Private Sub Square(x As Single, y As Single, s As Single, Optional grp As Short = 0, Optional layer As Short = 0)
+        For Each p In {({x, y, x + s, y}), ({x + s, y, x + s, y + s}), ({x + s, y + s, x, y + s}), ({x, y + s, x, y})}
+            Put(1, p(0), p(1), p(2), p(3), grp, layer)
+        Next
+    End Sub
+
+    Private Sub Put(t As Short, x1 As Single, y1 As Single, x2 As Single, y2 As Single, grp As Short, layer As Short, Optional ang As Single = 0)
+        Dim e As debug_m.DataElement
+        e.Initialize()
+        e.uiType = t : e.X1 = x1 : e.Y1 = y1 : e.X2 = x2 : e.Y2 = y2 : e.angle = ang
+        e.uiGroupID = grp : e.uiLayerID = layer
+        DXF_m.Databuff1 = e
+        DXF_m.Mmove.ak()
+    End Sub
+
+    ''' <summary>Builds: group 0 = square (4 lines, layer 0) + circle (layer 1); group 1 = big square around a small one.</summary>
+    Private Sub SmallDrawing()
+        Square(0, 0, 10)
+        Put(3, 50, 50, 0, 0, 0, 1, 5)
+        Square(100, 0, 40, 1, 0)
+        Square(110, 10, 10, 1, 0)
+        Assert.True(debug_m.SortData(debug_m.Etmemory(0), debug_m.Etmemory(0).Sof, DXF_m.iReadcount))
+    End Sub
+
+    Private Function Groups() As List(Of debug_m.M_GroupData)
+        Return debug_m.AllGroups(debug_m.Etmemory(0)).Select(Function(p) debug_m.RdGrp(p)).ToList()
+    End Function
+
+    <Fact>
+    Public Sub SortData_MakesContoursGroupsAndLayers()
+        SmallDrawing()
+        Dim t = debug_m.Etmemory(0)
+        Assert.Equal(13, DXF_m.iReadcount)
+        Assert.Equal(1S, t.Gid)
+        Assert.Equal(4, t.cID)
+        Dim g = Groups()
+        Assert.Equal({0S, 1S}, g.Select(Function(x) x.uiGroupID).ToArray())
+        Dim g0 = debug_m.GroupMims(g(0)).Select(Function(p) debug_m.RdMim(p)).ToList()
+        Assert.Equal({4S, 1S}, g0.Select(Function(m) m.uiCount).ToArray())
+        Assert.Equal(10.0F, g0(0).Bounds.Top)
+        Assert.Equal(45.0F, g0(1).Bounds.rectLeft)
+        Assert.Equal(80.0F, g(1).Bounds.Top - g(1).Bounds.Bottom + g(1).Bounds.rectRight - g(1).Bounds.rectLeft)
+        Assert.Equal(3, debug_m.RdLay(debug_m.FindLayer(t, 0)).dataCount)
+        Assert.Equal(1, debug_m.RdLay(debug_m.FindLayer(t, 1)).dataCount)
+        ' InOutData marks the inner square of group 1 (bit 0) and not the outer one.
+        Dim arr = debug_m.GlobalAlloc(&H40, IntPtr.Size)
+        Runtime.InteropServices.Marshal.WriteIntPtr(arr, debug_m.AllGroups(t)(1))
+        debug_m.InOutData(debug_m.Etmemory(0), IntPtr.Zero, arr, 0, 1)
+        Dim flags = debug_m.GroupMims(Groups()(1)).Select(Function(p) debug_m.RdEle(debug_m.RdMim(p).Lpstart).Uiflag And 1).ToArray()
+        Assert.Equal({0S, 1S}, flags)
+        debug_m.GlobalFree(arr)
+    End Sub
+
+    <Fact>
+    Public Sub Garbage_KeepsEveryLiveRecordAndLink()
+        SmallDrawing()
+        Dim circle = debug_m.GroupMims(Groups()(0))(1)
+        MemoryDataEdit.DeleteMimData(circle, 0)
+        Dim fresh = debug_m.GlobalAlloc(&H40, &H1000000)
+        Dim old = debug_m.Etmemory(0).Som
+        Assert.True(debug_m.Garbage(debug_m.Etmemory(0), fresh))
+        debug_m.GlobalFree(old)
+        Dim t = debug_m.Etmemory(0)
+        Assert.Equal(fresh, t.Som)
+        Assert.Equal(3, t.cID)
+        Dim inBlock As Func(Of IntPtr, Boolean) = Function(p As IntPtr) p.ToInt64 >= fresh.ToInt64 AndAlso p.ToInt64 < t.Noa.ToInt64
+        Dim count = 0
+        For Each g In Groups()
+            Dim prev = IntPtr.Zero
+            For Each mp In debug_m.GroupMims(g)
+                Dim m = debug_m.RdMim(mp)
+                Assert.True(inBlock(mp))
+                Assert.Equal(prev, m.LpBefore)
+                Assert.Equal(4, debug_m.MimElements(m).Where(inBlock).Count())
+                prev = mp
+                count += 1
+            Next
+        Next
+        Assert.Equal(3, count)
+        ' One element chain from Sof to Boe through all 12 live elements; layer 1 is empty now.
+        Dim n = 0, e = t.Sof
+        Do While e <> IntPtr.Zero
+            n += 1
+            e = debug_m.RdEle(e).Lpafter
+        Loop
+        Assert.Equal(12, n)
+        Assert.Equal(3, debug_m.RdLay(debug_m.FindLayer(t, 0)).dataCount)
+        Assert.Equal(0, debug_m.RdLay(debug_m.FindLayer(t, 1)).dataCount)
+    End Sub
+
+    <Fact>
+    Public Sub CalcRotate_TurnsGroupsAboutThePivot()
+        SmallDrawing()
+        Dim arr = debug_m.GlobalAlloc(&H40, IntPtr.Size)
+        Runtime.InteropServices.Marshal.WriteIntPtr(arr, debug_m.AllGroups(debug_m.Etmemory(0))(1))
+        Assert.True(debug_m.CalcRotate(debug_m.Etmemory(0), IntPtr.Zero, arr, 0, 1, 100, 0, Math.PI / 2))
+        debug_m.GlobalFree(arr)
+        Dim g1 = Groups()(1)
+        Dim first = debug_m.RdEle(debug_m.RdMim(g1.Lpstart).Lpstart)
+        Assert.Equal(100.0F, first.X2, 3)
+        Assert.Equal(40.0F, first.Y2, 3)
+        Assert.Equal(60.0F, g1.Bounds.rectLeft, 3)
+        Assert.Equal(40.0F, g1.Bounds.Top, 3)
+    End Sub
+
+    <Fact>
+    Public Sub InsertElement_LinksAfterPrev()
+        SmallDrawing()
+        Dim sq = debug_m.RdMim(debug_m.Etmemory(0).Soc)
+        Dim prev = sq.Lpstart
+        Dim nextOld = debug_m.RdEle(prev).Lpafter
+        Dim e As debug_m.DataElement
+        e.Initialize()
+        e.uiType = 1 : e.X1 = 5 : e.X2 = 10
+        Dim boe = debug_m.Etmemory(0).Boe
+        Assert.True(debug_m.InsertElement(debug_m.Etmemory(0), prev, e))
+        Dim added = debug_m.RdEle(prev).Lpafter
+        Assert.Equal(nextOld, debug_m.RdEle(added).Lpafter)
+        Assert.Equal(prev, debug_m.RdEle(added).LpBefore)
+        Assert.Equal(added, debug_m.RdEle(nextOld).LpBefore)
+        Assert.Equal(boe, debug_m.Etmemory(0).Boe)
+    End Sub
+
+    <Fact>
+    Public Sub CapacityChecks_ReportVolumeAndCount()
+        SmallDrawing()
+        Dim vol As Boolean, over As Boolean
+        Dim free = CInt(debug_m.Etmemory(0).Bom.ToInt64 - debug_m.Etmemory(0).Noa.ToInt64)
+        Assert.True(MemoryDataEdit.CheckDataMemorySizeOver(free, vol, over))
+        Assert.False(over)
+        Assert.True(MemoryDataEdit.CheckDataMemorySizeOver(free + 1, vol, over))
+        Assert.True(over)
+        Assert.False(vol)
+        Assert.True(MemoryDataEdit.CheckDataMemorySizeOver(&H1000001, vol, over))
+        Assert.True(vol)
+        Assert.True(MemoryDataEdit.CheckGroupCountOver(29999, vol, over))
+        Assert.False(over)
+        Assert.True(MemoryDataEdit.CheckGroupCountOver(30000, vol, over))
+        Assert.True(over)
+    End Sub
+
+    <Fact>
+    Public Sub StatusTxtFileOutput_WritesTheRecordOrReturnsErrorCodes()
+        Dim path = IO.Path.GetTempFileName()
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 11110)
+        listener.Start()
+        Dim server = Threading.Tasks.Task.Run(Sub()
+                                                  Using c = listener.AcceptTcpClient()
+                                                      Dim rec(987) As Byte
+                                                      rec(60) = 7
+                                                      c.GetStream().Write(rec, 0, rec.Length)
+                                                  End Using
+                                              End Sub)
+        Assert.Equal(0L, debug_m.StatusTxtFileOutput("127.0.0.1", path))
+        server.Wait()
+        listener.Stop()
+        Assert.Equal(7, IO.File.ReadAllBytes(path)(60))
+        Assert.Equal(CLng(debug_m.ErrorCode.kStatusPortOpenErr), debug_m.StatusTxtFileOutput("127.0.0.1", path))
+        IO.File.Delete(path)
+    End Sub
+
+    <Fact>
+    Public Sub Moves_GroupLinkCopyAndDelete()
+        SmallDrawing()
+        ' Group the loose square into a new group 2, as Ch_Group does.
+        Dim gp As IntPtr, g As debug_m.M_GroupData
+        g.Initialize()
+        Assert.True(MemoryDataEdit.SetNewGroupData(2, gp, g))
+        Dim sq = debug_m.GroupMims(Groups()(0))(0)
+        Assert.True(MemoryDataEdit.moveMimDataToGroup(sq, 2))
+        MemoryDataEdit.reSetGroupBoundingBox(gp)
+        Assert.Equal(1S, Groups()(0).uiCount)
+        Assert.Equal(2S, debug_m.RdEle(debug_m.RdMim(sq).Lpstart).uiGroupID)
+        ' A link copy shares the contours and is moved through its offset only.
+        Dim cp As IntPtr
+        Assert.True(MemoryDataEdit.GroupPtrLinkCopy(gp, 20, 0, cp))
+        Assert.True(MemoryDataEdit.moveGroupPos(cp, 0, 5))
+        Dim c = debug_m.RdGrp(cp)
+        Assert.Equal(debug_m.RdGrp(gp).Lpstart, c.Lpstart)
+        Assert.Equal(3S, c.uiGroupID)
+        Assert.Equal(30.0F, c.Bounds.rectRight)
+        Assert.Equal(15.0F, c.Bounds.Top)
+        Assert.Equal(1S, debug_m.RdGrp(gp).LinkCopyCount)
+        ' Deleting the copy leaves the source's contours on their layer.
+        Assert.True(MemoryDataEdit.DeleteGroupData(cp, 0))
+        Assert.Equal(0S, debug_m.RdGrp(gp).LinkCopyCount)
+        Assert.Equal(3, debug_m.RdLay(debug_m.FindLayer(debug_m.Etmemory(0), 0)).dataCount)
+    End Sub
+End Class
