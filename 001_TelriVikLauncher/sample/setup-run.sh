@@ -7,6 +7,8 @@
 #   Rip, Rip/Bin      the RIP-side child stand-ins, and Camlink2.exe (002_Project1's build output) when it is built
 #   ntweb             NTWEBCLIENT_DIR of the native NtWebClientCom stand-in: the licence stores of an installed,
 #                     never activated machine (Prn, Cut, EllerenEnv with blank values); the log goes to Client/Log
+#   unitMDC           a process of that name stands for the running device manager that -m:rl7exe waits for:
+#                     start "<run>/unitMDC 120 &" first (it only sleeps)
 # Build outputs are taken from the default dotnet build folders; LAUNCHER_BIN, CHILD_BIN, CAMLINK2_BIN override them.
 set -euo pipefail
 here=$(cd "$(dirname "$0")" && pwd); root=$(cd "$here/../.." && pwd)
@@ -25,6 +27,7 @@ for n in AppWebcLicense AppWebcProgram AppWebcProfile AppWebcNotify ZenravikWebI
 for n in RIP mpm3 ProfileManager; do cp "$children/$n.exe" "$run/Rip/Bin/"; done
 cp "$children/RIP.exe" "$children/ProfileManager.exe" "$run/Rip/Bin/AppProfileManager/"
 cp "$children/SimplePop.exe" "$run/Rip/"
+cp /bin/sleep "$run/unitMDC"
 if [ -f "$camlink/Camlink2.exe" ]; then cp -r "$camlink"/. "$run/Rip/"; fi
 mkdir -p "$run/ntweb/licence"
 printf '\n%.0s' 1 2 3 4 5 6 7 8 > "$run/ntweb/licence/Prn.dat"

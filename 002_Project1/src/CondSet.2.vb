@@ -153,6 +153,7 @@ ErrorHandler:
         Dim CellValueString2 As String
 
         DispProcess = True
+        tempString = My.Application.Info.DirectoryPath & "\" & MACHINE_CFG_FOLDER_NAME
 
         'ComboBoxの表示設定
         ZAICombo.SelectedIndex = -1

@@ -904,7 +904,9 @@ ErrLabel:
         '0と20表記にするため
         If Not scrollingH Then
             If HScroll1.Value <> 10 Then
-                HScroll1.Value = 10
+                ' Deferred: Mono raises ValueChanged inside its own value update, which a snap made
+                ' here would undo without end.
+                If IsHandleCreated Then BeginInvoke(New MethodInvoker(Sub() HScroll1.Value = 10))
             End If
         End If
     End Sub
@@ -914,7 +916,9 @@ ErrLabel:
         '0と20表記にするため
         If Not scrollingV Then
             If VScroll1.Value <> 10 Then
-                VScroll1.Value = 10
+                ' Deferred: Mono raises ValueChanged inside its own value update, which a snap made
+                ' here would undo without end.
+                If IsHandleCreated Then BeginInvoke(New MethodInvoker(Sub() VScroll1.Value = 10))
             End If
         End If
     End Sub

@@ -200,6 +200,8 @@ Partial Class MDIForm1
         ' Plotter initialisation runs only once. If it fails, the main window closes instead of
         ' running without a plotter.
         If PlotInitIn = False Then
+            ' Slot 0 of the drawing tables is the work slot (drag preview, reading); drawings start at 1.
+            ReDim UNewfig(0) : ReDim jele3(0) : ReDim Etmemory(0)
             EsMyDocFolder = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & MYSETTING_FOLDER_NAME
             My.Computer.FileSystem.CreateDirectory(EsMyDocFolder)
             InitializeINIFileData()

@@ -579,7 +579,7 @@ Open_Error:
                              hTemplateFile)
 
         ' An invalid handle is turned into IntPtr.Zero, so callers test only against Zero.
-        If ComOpen.Equals(INVALID_HANDLE_VALUE) Then
+        If ComOpen.ToInt64.Equals(INVALID_HANDLE_VALUE) Then
             ComOpen = System.IntPtr.Zero
         End If
 

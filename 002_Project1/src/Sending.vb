@@ -40,4 +40,24 @@ Friend Class Sending
 
         End If
 	End Sub
+
+	''' <summary>
+	''' Runs the output once the dialog is up: drawings with layers go out layer by layer with each
+	''' layer's condition, others through OutPlot. A finished plotter send then offers the retry
+	''' dialog for the same path. The dialog closes afterwards.
+	''' </summary>
+	Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
+		Dim root As Short
+		Dim done As Boolean
+
+		Timer1.Enabled = False
+		If LayerDataEdit.CheckLayerDataExists(Eizumenid) = LayerDataEdit.LAYER_EXIST Then root = 1
+		If root = 0 Then
+			done = OutPlot()
+		Else
+			done = OutPlotByLayer()
+		End If
+		If done And EobjSetProp.SendProcess = "PlotOut" And Not EfPlotCancel Then ReTry(root)
+		If Not Me.IsDisposed Then Me.Close()
+	End Sub
 End Class

@@ -204,8 +204,9 @@ namespace Microsoft.VisualBasic.Compatibility.VB6
     }
 
     /// <summary>
-    /// Drop-down list of the drives. Where the file system has a single root ("/") that root is
-    /// the only entry. Setting Drive to any path selects the drive holding it.
+    /// Drop-down list of the drives, starting on the current directory's drive. Where the file system
+    /// has a single root ("/") that root is the only entry. Setting Drive to any path selects the
+    /// drive holding it.
     /// </summary>
     public class DriveListBox : ComboBox
     {
@@ -217,15 +218,12 @@ namespace Microsoft.VisualBasic.Compatibility.VB6
             else
                 foreach (string d in Environment.GetLogicalDrives())
                     Items.Add(d.TrimEnd('\\').ToLowerInvariant());
+            SelectedIndex = Items.IndexOf(RootOf(Directory.GetCurrentDirectory()));
         }
 
         public string Drive
         {
-            get
-            {
-                if (SelectedIndex >= 0) return Items[SelectedIndex].ToString();
-                return Items.Count > 0 ? RootOf(Directory.GetCurrentDirectory()) : "";
-            }
+            get { return SelectedIndex >= 0 ? Items[SelectedIndex].ToString() : ""; }
             set
             {
                 string root = RootOf(value);

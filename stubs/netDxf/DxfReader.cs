@@ -547,6 +547,7 @@ namespace netDxf
             for (int k = start; k < end; k++)
                 if (pairs[k].Code == 3) value.Append(Str(k));
             value.Append(StrOf(start, end, 1, ""));
+            // The direction vector (11/21/31) wins over the rotation angle (50, degrees).
             double rotation;
             if (Has(start, end, 11))
             {
@@ -555,7 +556,7 @@ namespace netDxf
             }
             else
             {
-                rotation = Degrees(Num(start, end, 50, 0));
+                rotation = Num(start, end, 50, 0);
             }
             int attach = (int)Num(start, end, 71, 1);
             return new MText
