@@ -25,9 +25,9 @@ Module Edit_m
     ''' Selection lists are 1-based and index 0 is unused. SeekCount and SeekCountGroup hold the
     ''' number of entries in use.
     ''' </summary>
-    Public SeekCatchdata() As IntPtr                            '選択要素アドレス
+    Public SeekCatchdata(0) As IntPtr                            '選択要素アドレス
     Public SeekCount As Integer
-    Public SeekCatchGroup() As IntPtr                           '選択グループアドレス
+    Public SeekCatchGroup(0) As IntPtr                           '選択グループアドレス
     Public SeekCountGroup As Integer
     Public SetPointerData() As IntPtr
     Public SetPointerCount As Integer

@@ -186,7 +186,7 @@ Partial Module M_main
     Public PathCountOver As Boolean '開放パスカウントが最大値を超えたエラー 1998/03/23
     Public OldDxfReadCancel As Boolean 'サスペンスでの再読込を中断する場合、データを全てキャンセルする
     Public SpDraw As Boolean '特殊描画処理かどうか
-    Public MyResourceMan As System.Resources.ResourceManager
+    Public MyResourceMan As System.Resources.ResourceManager = My.Resources.ResourceManager
     Public MyResourceCulture As System.Globalization.CultureInfo
     ''' <summary>
     ''' The declared bound 7 gives eight elements, indices 0 to 7.

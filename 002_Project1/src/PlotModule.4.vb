@@ -10,6 +10,8 @@ Partial Module PlotModule
             Err.Clear()
             Setup.ShowDialog()
             Setup.Dispose()
+            ' The first-start Setup has been shown; later drawings do not open it again.
+            INIReadFirst = False
             If Err.Number = 1 Then
                 Err.Clear()
                 Exit Function

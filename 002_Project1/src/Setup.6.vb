@@ -105,14 +105,10 @@ Partial Friend Class Setup
         If UsePlotter_Combo.SelectedIndex = -1 Then Exit Sub
         If UsePlotter_Combo.Text = SetPlotterName Then Exit Sub
         SetPlotterName = UsePlotter_Combo.Text
-        Try 'DBG
         CFGFileRead(GetUsePlotterName())
         SetINIReadCFGData(INIFileData, CFGFileData)
         setUIToCFGFileData()
         setUIParamINIFileData()
-        Catch ex As Exception 'DBG
-        Console.WriteLine(ex.ToString()) 'DBG
-        End Try 'DBG
     End Sub
 
     Private Sub PortType_Combo_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles PortType_Combo.SelectedIndexChanged

@@ -1080,7 +1080,6 @@ Public Class MigTool_frm
                 NewLine = NewLine & "," & "0"       ''New                    '@@@PH3 ver5.05
                 NewLine = NewLine & "," & "0"       ''New                    '@@@PH3 ver5.05
                 NewLine = NewLine & "," & "0"       ''New                    '@@@PH3 ver5.05
-                NewLine = NewLine & "," & "0"       ''New
                 NewLine = NewLine & "," & S_Temp(33, i)       ''New @@@PH3 ver5.20
                 NewLine = NewLine & "," & S_Temp(34, i)       ''New @@@PH3 ver5.20
                 NewLine = NewLine & "," & "0"       ''New                    '@@@PH3 ver5.20

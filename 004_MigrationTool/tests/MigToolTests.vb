@@ -49,7 +49,7 @@ Public Class MigToolTests
         form.Dispose()
         File.Delete(pens)
         If File.Exists(keptPens) Then File.Move(keptPens, pens)
-        REM keep
+        If Directory.Exists(Path.Combine(settings, series)) Then Directory.Delete(Path.Combine(settings, series), True)
         Directory.Delete(tmp, True)
         If madeSettings Then Directory.Delete(settings)
     End Sub
@@ -93,14 +93,12 @@ Public Class MigToolTests
     <Fact>
     Public Sub CondSetRowsHaveTheFieldsOfTheNewTitle()
         Migrate()
+        Assert.Equal({56, 56, 56}, Lines("MyCondSet.csv").Select(Function(l) l.Split(","c).Length))
         Migrate()
         Dim rows = Lines("MyCondSet.csv").Select(Function(l) l.Split(","c)).ToArray()
         Dim title = rows(0)
-        Assert.Equal(56, title.Length)
-        For Each row In rows.Skip(1)
-            Assert.Equal(title.Length, row.Length)
-        Next
         Dim last = rows(4)
+        Assert.Equal(56, last.Length)
         Assert.Equal("4", last(0))
         ' SITAFLAG takes old column 15, Unit2DEG1 old column 28 (subDEG1), the circle cut fields old columns 34 and 35.
         Assert.Equal({"215", "228", "234", "235"}, {last(Array.IndexOf(title, "SITAFLAG")), last(Array.IndexOf(title, "Unit2DEG1")), last(Array.IndexOf(title, "CircleCutCountDiameter")), last(Array.IndexOf(title, "CircleCutCountPlusCutTimes"))})
