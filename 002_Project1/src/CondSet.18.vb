@@ -27,7 +27,8 @@ Partial Friend Class CondSet
 
         ' Only edits typed into the cell are handled here. Combo columns are skipped below because
         ' their SelectedIndexChanged handlers store their values.
-        If datagridview_.IsCurrentCellDirty Then
+        ' Mono never sets IsCurrentCellDirty, so an edit whose text differs from the cell counts too.
+        If datagridview_.IsCurrentCellDirty OrElse (datagridview_.IsCurrentCellInEditMode AndAlso CStr(e.FormattedValue) <> CStr(datagridview_.CurrentCell.Value)) Then
 
             Dim sRow As Short = datagridview_.CurrentCell.OwningRow.Index
             Dim sColumn As Short = datagridview_.CurrentCell.OwningColumn.Index
@@ -91,6 +92,8 @@ Partial Friend Class CondSet
             ' By now the check has written the clamped value into the cell. Cancelling the edit
             ' drops the raw typed text so that value is what remains.
             datagridview_.CancelEdit()
+            ' Mono writes the typed value back after this event unless it is cancelled.
+            If CStr(datagridview_.CurrentCell.Value) <> CStr(e.FormattedValue) Then e.Cancel = True
 
             If Not bCheck Then
                 Exit Sub

@@ -614,7 +614,9 @@ Partial Class CondSet
 		Me.grdCutConditionName.Name = "grdCutConditionName"
 		Me.grdCutConditionName.ReadOnly = True
 		Me.grdCutConditionName.RowTemplate.Height = 21
-		Me.grdCutConditionName.Size = New System.Drawing.Size(40, 17)
+		' The hidden data grids are 60 high: Mono's DataGridView throws when CurrentCell moves below
+		' row 0 of a grid too low to show one row, and the code walks them through CurrentCell.
+		Me.grdCutConditionName.Size = New System.Drawing.Size(40, 60)
 		Me.grdCutConditionName.TabIndex = 94
 		Me.grdCutConditionName.Visible = False
 		'
@@ -720,7 +722,7 @@ Partial Class CondSet
 		Me.grdZAI.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.grdZAI_MATID_Column, Me.grdZAI_MATNAME_Column})
 		Me.grdZAI.Location = New System.Drawing.Point(581, 524)
 		Me.grdZAI.Name = "grdZAI"
-		Me.grdZAI.Size = New System.Drawing.Size(49, 17)
+		Me.grdZAI.Size = New System.Drawing.Size(49, 60)
 		Me.grdZAI.TabIndex = 12
 		Me.grdZAI.Visible = False
 		'
@@ -817,7 +819,7 @@ Partial Class CondSet
 		Me.grdATU.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.grdATU_THICKNESSID_Column, Me.grdATU_THICKNESS_Column})
 		Me.grdATU.Location = New System.Drawing.Point(541, 524)
 		Me.grdATU.Name = "grdATU"
-		Me.grdATU.Size = New System.Drawing.Size(41, 17)
+		Me.grdATU.Size = New System.Drawing.Size(41, 60)
 		Me.grdATU.TabIndex = 11
 		Me.grdATU.Visible = False
 		'
@@ -850,7 +852,7 @@ Partial Class CondSet
 		Me.grdPEN.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.grdPEN_PENNO_Column, Me.grdPEN_PENNAME_Column, Me.grdPEN_PENTYPE_Column, Me.grdPEN_OFFSET_Column, Me.grdPEN_WIDTH_Column, Me.grdPEN_HEIGHT_Column, Me.grdPEN_DIAMETER_Column, Me.grdPEN_VCUTMINLENGTH_Column})
 		Me.grdPEN.Location = New System.Drawing.Point(493, 524)
 		Me.grdPEN.Name = "grdPEN"
-		Me.grdPEN.Size = New System.Drawing.Size(41, 17)
+		Me.grdPEN.Size = New System.Drawing.Size(41, 60)
 		Me.grdPEN.TabIndex = 10
 		Me.grdPEN.Visible = False
 		'
@@ -900,7 +902,7 @@ Partial Class CondSet
 		Me.grdJoken.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.grdJoken_CONDNO_Column, Me.grdJoken_UNIT_Column, Me.grdJoken_TOOLNO_Column, Me.grdJoken_CUTTERNO_Column, Me.grdJoken_CUTPRESS_Column, Me.grdJoken_CUTDOWN_Column, Me.grdJoken_CUTSPEED_Column, Me.grdJoken_CUTCOUNT_Column, Me.grdJoken_CUTDIR_Column, Me.grdJoken_RPM_Column, Me.grdJoken_ZSPEED_Column, Me.grdJoken_VUNCUT_Column, Me.grdJoken_VOFFSET_Column})
 		Me.grdJoken.Location = New System.Drawing.Point(645, 524)
 		Me.grdJoken.Name = "grdJoken"
-		Me.grdJoken.Size = New System.Drawing.Size(41, 17)
+		Me.grdJoken.Size = New System.Drawing.Size(41, 60)
 		Me.grdJoken.TabIndex = 8
 		Me.grdJoken.Visible = False
 		'
@@ -975,7 +977,7 @@ Partial Class CondSet
 		Me.grdCondSet.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.grdCondSet_CONDNO_Column, Me.grdCondSet_mWorkTHICKNESS_Column, Me.grdCondSet_CircleOverCut_Column, Me.grdCondSet_SITAFLAG_Column, Me.grdCondSet_STARTPRESS_Column, Me.grdCondSet_MinDiameter_Column, Me.grdCondSet_MINMUMR_Column, Me.grdCondSet_MINARC_Column, Me.grdCondSet_MINUnit_Column, Me.grdCondSet_MINTOOL_Column, Me.grdCondSet_MINRCUTTERID_Column, Me.grdCondSet_MINPRESS_Column, Me.grdCondSet_MINRZPOS_Column, Me.grdCondSet_MINRSPEED_Column, Me.grdCondSet_MINRZSPEED_Column, Me.grdCondSet_DEGSet_Column, Me.grdCondSet_Unit1DEG1_Column, Me.grdCondSet_Unit1DEG2_Column, Me.grdCondSet_Unit1DEG3_Column, Me.grdCondSet_Unit1DEG4_Column, Me.grdCondSet_Unit1DEG5_Column, Me.grdCondSet_Unit1DEG6_Column, Me.grdCondSet_Unit1DEG7_Column, Me.grdCondSet_Unit2DEG1_Column, Me.grdCondSet_Unit2DEG2_Column, Me.grdCondSet_Unit2DEG3_Column, Me.grdCondSet_Unit2DEG4_Column, Me.grdCondSet_Unit2DEG5_Column, Me.grdCondSet_Unit2DEG6_Column, Me.grdCondSet_Unit2DEG7_Column, Me.grdCondSet_Unit3DEG1_Column, Me.grdCondSet_Unit3DEG2_Column, Me.grdCondSet_Unit3DEG3_Column, Me.grdCondSet_Unit3DEG4_Column, Me.grdCondSet_Unit3DEG5_Column, Me.grdCondSet_Unit3DEG6_Column, Me.grdCondSet_Unit3DEG7_Column, Me.grdCondSet_CircleCutCount_Column, Me.grdCondSet_CircleCutCountDiameter_Column, Me.grdCondSet_CircleCutCountPlusCutTimes_Column, Me.grdCondSet_mUseOut_Column, Me.grdCondSet_mAdStEnd_Column, Me.grdCondSet_mJointSet_Column, Me.grdCondSet_mJointNum_Column, Me.grdCondSet_mJointL_Column, Me.grdCondSet_mJointH_Column, Me.grdCondSet_mJointPause_Column, Me.grdCondSet_mFinishCut_Column, Me.grdCondSet_mFinishOffset_Column, Me.grdCondSet_vPos_Column, Me.grdCondSet_vFoldW_Column, Me.grdCondSet_vDir_Column, Me.grdCondSet_vZUncutSingle_Column, Me.grdCondSet_vZUncutDouble_Column, Me.grdCondSet_vFoldWSingle_Column, Me.grdCondSet_vTheta_Column, Me.grdCondSet_vCutFoldSingleWay_Column, Me.grdCondSet_vCutFoldDoubleWay_Column, Me.grdCondSet_ArcCutSpeedFlag_Column, Me.grdCondSet_ArcCutSpeed_Column, Me.grdCondSet_FluteFlag_Column, Me.grdCondSet_FlutePressure_Column, Me.grdCondSet_FluteZpos_Column, Me.grdCondSet_FluteDeg_Column, Me.grdCondSet_mDrill_Column, Me.grdCondSet_mHatching_Column, Me.grdCondSet_mHatchSpace_Column, Me.grdCondSet_mHatchType_Column, Me.grdCondSet_mHatchRemain_Column, Me.grdCondSet_FluteSpeed_Column})
 		Me.grdCondSet.Location = New System.Drawing.Point(701, 524)
 		Me.grdCondSet.Name = "grdCondSet"
-		Me.grdCondSet.Size = New System.Drawing.Size(49, 17)
+		Me.grdCondSet.Size = New System.Drawing.Size(49, 60)
 		Me.grdCondSet.TabIndex = 9
 		Me.grdCondSet.Visible = False
 		'

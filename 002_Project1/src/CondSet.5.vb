@@ -344,7 +344,6 @@ Partial Friend Class CondSet
         ' Looked up after the removal and the insert. Doing it earlier would leave an index those
         ' changes could shift.
         sourceLine = PlotModule.FindCondSetID(sourceID)
-        Console.WriteLine("DBG src=" & sourceID & " copy=" & copyID & " rows=" & grdCondSet.Rows.Count) : For dbgI As Integer = 0 To grdCondSet.Rows.Count - 1 : Console.WriteLine("DBG row " & dbgI & "=" & grdCondSet(grdCondSet_CONDNO_Column.Index, dbgI).Value) : Next 'DBG
         For position = 0 To grdCondSet.Columns.Count - 1
             grdCondSet.Item(position, targetLine).Value = grdCondSet.Item(position, sourceLine).Value
         Next position

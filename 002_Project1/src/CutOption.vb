@@ -336,9 +336,10 @@ Friend Class CutOption
         EobjSetProp.MinimumDiameter = CSng(Val(MinDiameter.Text) * 10 / 10)    'R1の時の直径
         Etmemory(Eizumenid).MinimumDiameter = EobjSetProp.MinimumDiameter
         On Error GoTo 0
-        ' The form is hidden, not closed, so the same instance is reused. Load runs only on the
-        ' first show, so the controls are filled from EobjSetProp only then.
-        Me.Hide()
+        ' Closing a modal dialog only hides it, so the same instance is reused. Load runs only on
+        ' the first show, so the controls are filled from EobjSetProp only then. (Under Mono a
+        ' modal dialog ended by Hide leaves the main window disabled.)
+        Me.Close()
         Exit Sub
 CutOptionCommand2Error:
         If Err.Number = 13 Then
@@ -357,7 +358,7 @@ CutOptionCommand2Error:
     Private Sub Command4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Click
         ' Cancel writes nothing, but values written by an earlier OK press that stopped at a later
         ' check are kept.
-        Me.Hide()
+        Me.Close()
     End Sub
 
     '---------------------------------------------------------------------------

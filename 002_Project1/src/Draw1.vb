@@ -163,7 +163,7 @@ Friend Class Draw1
         Dim Kaiten As Short = CShort(Iangle * 10)
 
         LogFontSet(H, W, FontKaiten, Kaiten)
-        pTextFont = Font.FromLogFont(lpLogFont)
+        pTextFont = LogFontToFont(lpLogFont)
 
         ' Translate, then rotate, then scale. The stretch therefore acts along the text's own
         ' axis, and the string is drawn at the new origin.

@@ -109,12 +109,14 @@ Friend Class EditData
         SelectObject(EDrawObj.Handle.ToInt32, KomentFont)
         EDrawObj.CurrentX = OldX
         EDrawObj.CurrentY = OldY
-        Font1 = Font.FromLogFont(lpLogFont)
+        Font1 = LogFontToFont(lpLogFont)
         ' The baseline is raised by lfHeight / 3.937 millimetres. The rotation uses lfEscapement
         ' in tenths of a degree, with the sign flipped.
         EDrawObjGraphic.TranslateTransform(VB6.ToPixelsX(EDrawObj.CurrentX, VB6.ScaleMode.Millimeters), VB6.ToPixelsY(EDrawObj.CurrentY - (lpLogFont.lfHeight / 3.937), VB6.ScaleMode.Millimeters))
         EDrawObjGraphic.RotateTransform((-lpLogFont.lfEscapement) / 10)
-        EDrawObjGraphic.ScaleTransform(CType((lpLogFont.lfWidth * 2 / lpLogFont.lfHeight), Single), 1)
+        ' Before the first comment no font is set (height 0) and there is no preview to erase; a
+        ' NaN scale would be refused by libgdiplus.
+        If lpLogFont.lfHeight <> 0 Then EDrawObjGraphic.ScaleTransform(CType((lpLogFont.lfWidth * 2 / lpLogFont.lfHeight), Single), 1)
 
         ' TextCurX/Y hold the caret in drawing units: relative to the origin, Y flipped, times
         ' SsRitu.
@@ -769,7 +771,7 @@ ErrorLine:
             ' TextData(Gyoukount) (see below), so this test holds right after an Enter. Enterdata
             ' is True only when the previous key was also an Enter. A single Enter only ends the
             ' current line.
-            If TextData(EDrawObj.Gyoukount) & vbCrLf = EDrawObj.Text1.Text Then
+            If TextData(EDrawObj.Gyoukount) & Environment.NewLine = EDrawObj.Text1.Text Then
                 If Enterdata Then
                     UndoSet(2)
                     '文字新規取り込み
@@ -932,8 +934,8 @@ ErrorLine:
                     ' Grows TextData one slot past the new line count, so TextData(Gyoukount)
                     ' exists for the preview loops, which run to Gyoukount inclusive.
                     ReDim Preserve TextData(EDrawObj.Gyoukount + 1)
-                    ' Drops the trailing two-character CrLf that the Enter key left in Text1.
-                    TextData(EDrawObj.Gyoukount) = Left(EDrawObj.Text1.Text, Len(EDrawObj.Text1.Text) - 2)
+                    ' Drops the line break (CrLf on Windows) that the Enter key left in Text1.
+                    TextData(EDrawObj.Gyoukount) = Left(EDrawObj.Text1.Text, Len(EDrawObj.Text1.Text) - Len(Environment.NewLine))
                     EDrawObj.Gyoukount = EDrawObj.Gyoukount + 1
                     EDrawObj.Text1.Text = ""
                     Enterdata = True
@@ -950,7 +952,7 @@ ErrorLine:
         Enterdata = False
 
         ' フォントハンドルの作成
-        Dim Font1 As Font = System.Drawing.Font.FromLogFont(lpLogFont)
+        Dim Font1 As Font = LogFontToFont(lpLogFont)
 
         ' Live preview. It places the origin at the caret, rotates by the text angle and stretches
         ' X by lfWidth * 2 / lfHeight. Example: width 5 and height 10 give a factor of 1.

@@ -203,7 +203,21 @@ Partial Module debug_m
         Return True
     End Function
 
+    ''' <summary>
+    ''' First_M_set starts a block afresh without clearing Sol and Bol, so a layer list that does not
+    ''' lie in the used part of this block is left over from an earlier block and is dropped.
+    ''' </summary>
+    Private Sub DropStaleLayers(ByRef tbl As Memorytable)
+        Dim lo As Long = tbl.Som.ToInt64, hi As Long = tbl.Noa.ToInt64
+        If (tbl.Sol <> IntPtr.Zero AndAlso (tbl.Sol.ToInt64 < lo OrElse tbl.Sol.ToInt64 >= hi)) OrElse
+           (tbl.Bol <> IntPtr.Zero AndAlso (tbl.Bol.ToInt64 < lo OrElse tbl.Bol.ToInt64 >= hi)) Then
+            tbl.Sol = IntPtr.Zero
+            tbl.Bol = IntPtr.Zero
+            tbl.LayerCnt = 0
+        End If
+    End Sub
     Friend Function FindLayer(ByRef tbl As Memorytable, ByVal layerId As Short) As IntPtr
+        DropStaleLayers(tbl)
         Dim p As IntPtr = tbl.Sol
         Dim seen As New HashSet(Of Long)
         Do While p <> IntPtr.Zero AndAlso seen.Add(p.ToInt64)
@@ -451,6 +465,12 @@ Partial Module debug_m
     '------------------------------------------------------------------ the fileio functions
     ''' <summary>Starts the element chain with *lpData.</summary>
     Public Function FirstSetMimData(ByRef lpctrdata As Memorytable, ByRef lpData As DataElement) As Boolean
+        If lpctrdata.Noa = lpctrdata.Som Then
+            ' Nothing is in the block yet, so no layer node of it can exist.
+            lpctrdata.Sol = IntPtr.Zero
+            lpctrdata.Bol = IntPtr.Zero
+            lpctrdata.LayerCnt = 0
+        End If
         Dim p As IntPtr = MemTake(lpctrdata, SzEle)
         If p = IntPtr.Zero Then Return False
         Dim e As DataElement = lpData

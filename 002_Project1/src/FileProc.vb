@@ -644,7 +644,7 @@ Module FileProc
                 GoTo ErrorHandler
             End If
 
-            INIFileData.Other.MDTPath = Left(MDIForm1.ComD1Save.FileName, InStrRev(MDIForm1.ComD1Save.FileName, "\") - 1)
+            INIFileData.Other.MDTPath = Left(MDIForm1.ComD1Save.FileName, InStrRev(MDIForm1.ComD1Save.FileName, IO.Path.DirectorySeparatorChar) - 1)
             UNewfig(Eizumenid).EsMfilename = MDIForm1.ComD1Save.FileName
             EDrawObj.Text = UNewfig(Eizumenid).EsMfilename
         End If
@@ -1060,7 +1060,7 @@ ErrorHandler:
                 GoTo ErrorHandler
             End If
 
-            INIFileData.Other.MDTPath = Left(MDIForm1.ComD1Open.FileName, InStrRev(MDIForm1.ComD1Open.FileName, "\") - 1)
+            INIFileData.Other.MDTPath = Left(MDIForm1.ComD1Open.FileName, InStrRev(MDIForm1.ComD1Open.FileName, IO.Path.DirectorySeparatorChar) - 1)
             sLoadFilename = MDIForm1.ComD1Open.FileName
         Else
             sLoadFilename = File
@@ -1936,7 +1936,7 @@ ErrorHandler:
                 GoTo ErrorHandler
             End If
 
-            INIFileData.Other.MDTPath = Left(MDIForm1.ComD1Save.FileName, InStrRev(MDIForm1.ComD1Save.FileName, "\") - 1)
+            INIFileData.Other.MDTPath = Left(MDIForm1.ComD1Save.FileName, InStrRev(MDIForm1.ComD1Save.FileName, IO.Path.DirectorySeparatorChar) - 1)
             UNewfig(Eizumenid).EsMDT2FilePath = MDIForm1.ComD1Save.FileName
             EDrawObj.Text = UNewfig(Eizumenid).EsMDT2FilePath
         End If
@@ -2448,7 +2448,7 @@ ErrorHandler:
                 GoTo ErrorHandler
             End If
 
-            INIFileData.Other.MDTPath = Left(MDIForm1.ComD1Open.FileName, InStrRev(MDIForm1.ComD1Open.FileName, "\") - 1)
+            INIFileData.Other.MDTPath = Left(MDIForm1.ComD1Open.FileName, InStrRev(MDIForm1.ComD1Open.FileName, IO.Path.DirectorySeparatorChar) - 1)
             sLoadFilename = MDIForm1.ComD1Open.FileName
         Else
             sLoadFilename = File

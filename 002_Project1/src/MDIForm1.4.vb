@@ -124,7 +124,7 @@ Partial Friend Class MDIForm1
         ' tempMouseIcon must already hold a cursor here. The old one is disposed before being
         ' replaced so its handle is freed.
         tempMouseIcon.Dispose()
-        tempMouseIcon = New System.Windows.Forms.Cursor(My.Resources.Z_minus.Handle)
+        tempMouseIcon = IconCursor(My.Resources.Z_minus)
         EDrawObj.Cursor = tempMouseIcon
         ' 1.5 shrinks the view and 0.5 enlarges it. H_flag 9 puts the drawing into zoom mode,
         ' which waits for a click.
@@ -135,7 +135,7 @@ Partial Friend Class MDIForm1
     Public Sub zoomup_view_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles zoomup_view_menu.Click
         Call ViewMenuSet()
         tempMouseIcon.Dispose()
-        tempMouseIcon = New System.Windows.Forms.Cursor(My.Resources.Z_plus.Handle)
+        tempMouseIcon = IconCursor(My.Resources.Z_plus)
         EDrawObj.Cursor = tempMouseIcon
         E_DataEdit.Zoomparam = 0.5
         EDrawObj.H_flag = 9
@@ -357,7 +357,7 @@ Partial Friend Class MDIForm1
         hw_dialog = FindWindow(hw_parent, My.Resources.str0700)
         If hw_dialog.Equals(IntPtr.Zero) = False Then
             MsgBox(My.Resources.str1354)
-            AppActivate(My.Resources.str0700)
+            SetFocusA(hw_dialog)
             CheckBaseDatabaseOpen = True
             Exit Function ' データベースが立ち上がっていれば終了 
         Else

@@ -224,8 +224,9 @@ Partial Friend Class MDIForm1
     ''' series; when its window is already open, it is brought forward instead.
     ''' </summary>
     Private Sub DBaccess_config_menu_Click(eventSender As Object, eventArgs As EventArgs) Handles DBaccess_config_menu.Click
-        If Not FindWindow(IntPtr.Zero, My.Resources.str0700).Equals(IntPtr.Zero) Then
-            AppActivate(My.Resources.str0700)
+        Dim hw As IntPtr = FindWindow(IntPtr.Zero, My.Resources.str0700)
+        If Not hw.Equals(IntPtr.Zero) Then
+            SetFocusA(hw)
             Exit Sub
         End If
         Process.Start(IO.Path.Combine(My.Application.Info.DirectoryPath, DataBaseExeName & ".exe"), CFGFileData.Config.SeriesName)

@@ -116,7 +116,7 @@ Partial Friend Class MDIForm1
     Private Ccommand As String
     Private Time As Boolean
 
-    Public tempMouseIcon As Cursor
+    Public tempMouseIcon As Cursor = IconCursor(My.Resources.SCREEN)
     Private tempCursor As Cursor
 
     Private Startup_Failure As Boolean

@@ -27,7 +27,7 @@ Partial Module M_main
                 ChDir(My.Application.Info.DirectoryPath)
                 AP = MDIForm1.ComD1Save.FileName
 
-                tmplen = InStrRev(AP, "\")
+                tmplen = InStrRev(AP, IO.Path.DirectorySeparatorChar)
                 AP = Left(AP, tmplen)
             Else
                 GoTo ErrorHandler

@@ -919,7 +919,7 @@ Partial Module M_main
         ' before the new one is built from the SCREEN resource.
         If TypeOf (E_DataEdit) Is ViewWin Then
             MDIForm1.tempMouseIcon.Dispose()
-            MDIForm1.tempMouseIcon = New Windows.Forms.Cursor(My.Resources.SCREEN.Handle)
+            MDIForm1.tempMouseIcon = IconCursor(My.Resources.SCREEN)
         End If
         ' E_DataEdit is cleared in every case.
         E_DataEdit = Nothing

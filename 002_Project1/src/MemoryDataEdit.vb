@@ -221,8 +221,12 @@ Module MemoryDataEdit
         If from = target Then Return True
         If from <> IntPtr.Zero Then UnlinkMimFromGroup(from, mimPtr)
         SetMimGroupId(mimPtr, groupId)
+        Dim wasEmpty As Boolean = RdGrp(target).uiCount <= 0
         LinkMimToGroup(target, mimPtr)
-        If from <> IntPtr.Zero AndAlso RdGrp(from).uiCount > 0 Then ResetGroupBounds(from, False)
+        Dim g As M_GroupData = RdGrp(target)
+        g.Bounds = If(wasEmpty, RdMim(mimPtr).Bounds, UnionRect(g.Bounds, RdMim(mimPtr).Bounds))
+        WrGrp(target, g)
+        If from <> IntPtr.Zero AndAlso RdGrp(from).uiCount = 0 Then ResetGroupBounds(from, False)
         Return True
     End Function
 

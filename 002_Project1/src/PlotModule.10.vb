@@ -805,6 +805,7 @@ Partial Module PlotModule
     Public Sub JokenSort()
 
         'ソート
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then CondSet.grdCondSet.Sort(New CondSet.CondSetDescendingComparer) : Exit Sub
         CondSet.grdCondSet.Sort(CondSet.grdCondSet.Columns(CondSet.grdCondSet_CONDNO_Column.Index), System.ComponentModel.ListSortDirection.Descending)
     End Sub
 

@@ -233,7 +233,7 @@ Friend Class ViewWin
 		
 		' The old cursor is disposed before replacement to release its handle.
 		MDIForm1.tempMouseIcon.Dispose()
-		MDIForm1.tempMouseIcon = New Cursor(My.Resources.SCREEN.Handle)
+		MDIForm1.tempMouseIcon = IconCursor(My.Resources.SCREEN)
 		
 		E_DataEdit = Draw_m.EDrawObj.ECurrentOBJ
 		Draw_m.EDrawObj.ECurrentOBJ = Nothing

@@ -1,15 +1,20 @@
 Imports Project1
 
 ''' <summary>
-''' Plotter output to file (OutPlot with the HPGL machine's [Command] templates) on a small
+''' Plotter output (OutPlot through the serial stand-in, whose port is a file, with the HPGL machine's [Command] templates) on a small
 ''' drawing, and the cut preview passes read back from that file through MgDataAccess.
 ''' </summary>
 Public Class PlotOutputTests
     Implements IDisposable
 
-    Private ReadOnly pltPath As String = Path.GetTempFileName()
+    Private ReadOnly portDir As String = Path.Combine(Path.GetTempPath(), "p1plot" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly pltPath As String = Path.Combine(portDir, "COM1")
 
     Public Sub New()
+        ' The serial stand-in: port COM1 is the file COM1 in CAMLINK_PORT_DIR.
+        Directory.CreateDirectory(portDir)
+        File.WriteAllText(pltPath, "")
+        Environment.SetEnvironmentVariable("CAMLINK_PORT_DIR", portDir)
         ReDim debug_m.Etmemory(0)
         ReDim M_main.jele3(0)
         M_main.jele3(0).Initialize()
@@ -22,6 +27,10 @@ Public Class PlotOutputTests
         M_main.InitializeCFGFileData()
         M_main.CFGFileRead("HPGL")
         M_main.INIFileData.Plotter.UsePlotter = "HPGL"
+        M_main.INIFileData.Communication.PortType = "Serial"
+        M_main.INIFileData.Communication.PortName = "COM1"
+        M_main.INIFileData.Communication.Baudrate = 9600
+        M_main.INIFileData.Communication.DataBit = 8
         Dim layer As debug_m.LayerTable
         layer.Initialize()
         debug_m.layerTableData.Clear()
@@ -39,29 +48,33 @@ Public Class PlotOutputTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         debug_m.GlobalFree(debug_m.Etmemory(0).Som)
-        File.Delete(pltPath)
+        Directory.Delete(portDir, True)
     End Sub
 
     Private Function PlotToFile() As String()
         PlotModule.NowCondition(0) = New PlotModule.CUTCONDITION_grdJoken With {.Press = 10, .Number = 1, .PenNo = 1, .Speed = 10}
         PlotModule.NowCondition(1) = New PlotModule.CUTCONDITION_grdJoken
         PlotModule.InitPlot()
-        PlotModule.EfFile = True
+        PlotModule.EfFile = False
         PlotModule.EfPlotterInitComp = False
-        PlotModule.ElPltFile = FreeFile()
-        FileOpen(PlotModule.ElPltFile, pltPath, OpenMode.Output)
         Assert.True(PlotModule.OutPlot())
-        FileClose(PlotModule.ElPltFile)
-        Return File.ReadAllLines(pltPath)
+        PlotModule.PlotAfter()
+        Return File.ReadAllText(pltPath).Split({";"c}, StringSplitOptions.RemoveEmptyEntries)
     End Function
 
     <Fact>
-    Public Sub OutPlot_ToFile_SendsTheTemplatesWithTheDrawingsCoordinates()
+    Public Sub OutPlot_ToSerialPort_SendsTheTemplatesWithTheDrawingsCoordinates()
         Dim lines = PlotToFile()
-        Assert.Equal("IN;", lines.First())
+        Assert.Equal("IN", lines.First())
         ' 0.025 mm pitch: 10 mm is 400 plotter units.
-        Assert.Contains("PA 400, 400, 1200, 400;", lines)
-        Assert.Equal("PU;SP0;", lines.Last())
+        Dim i = Array.IndexOf(lines, "PU 400, 400")
+        Assert.Equal({"PD 1200, 400", "PD 1200, 1200", "PD 400, 1200", "PD 400, 400"}, lines.Skip(i + 1).Take(4))
+        Assert.Equal({"PU", "SP0"}, lines.Skip(lines.Length - 2))
+    End Sub
+
+    <Fact>
+    Public Sub ComOpen_MissingPort_GivesNoHandle()
+        Assert.Equal(IntPtr.Zero, PlotModule.ComOpen("COM7"))
     End Sub
 
     <Fact>

@@ -22,6 +22,7 @@ Public Class StartupSettingsTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Environment.CurrentDirectory = oldDir
+        M_main.INIReadFirst = False
         Directory.Delete(docFolder, True)
     End Sub
 
@@ -60,7 +61,7 @@ Public Class StartupSettingsTests
         Assert.True(M_main.CFGFileData.Config.EthernetCommunication)
         Assert.Equal(319S, M_main.CFGFileData.Tool.ToolData(0).Name)
         Assert.Equal(1S, M_main.CFGFileData.Tool.MaxToolNo)
-        Assert.Equal("PA%X01,%Y01,%X02,%Y02;", M_main.CFGFileData.Command.LINE)
+        Assert.Equal("IN;", M_main.CFGFileData.Command.START)
         Assert.Equal("PU;SP0;", M_main.CFGFileData.Command.ENDCommand)
     End Sub
 

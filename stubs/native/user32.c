@@ -2,7 +2,9 @@
  * FindWindowA looks through the top-level windows of the X display (DISPLAY) for one whose title
  * (_NET_WM_NAME or WM_NAME) is the one asked for, and returns its X window id, else 0 (also when
  * there is no display). libX11 is loaded at run time, so no X headers are needed to build.
- * SendMessageA keeps the WM_SETFONT / WM_GETFONT font of each window; other messages return 0. */
+ * SendMessageA keeps the WM_SETFONT / WM_GETFONT font of each window; other messages return 0.
+ * SetFocusA raises the given X window and gives it the input focus (bringing another program's
+ * window forward); it returns the window, or 0 without a display. */
 #include <dlfcn.h>
 #include <stdint.h>
 #include <string.h>
@@ -20,6 +22,8 @@ static struct {
     XID (*InternAtom)(void *, const char *, int);
     int (*GetWindowProperty)(void *, XID, XID, long, long, int, XID, XID *, int *, unsigned long *, unsigned long *, unsigned char **);
     int (*GetClassHint)(void *, XID, XClassHint *);
+    int (*RaiseWindow)(void *, XID);
+    int (*SetInputFocus)(void *, XID, int, unsigned long);
 } X;
 
 static int x_load(void)
@@ -28,7 +32,7 @@ static int x_load(void)
     if (!lib && !(lib = dlopen("libX11.so.6", RTLD_NOW))) return 0;
 #define L(f) if (!(*(void **)&X.f = dlsym(lib, "X" #f))) return 0
     L(OpenDisplay); L(CloseDisplay); L(DefaultRootWindow); L(QueryTree); L(FetchName); L(Free);
-    L(InternAtom); L(GetWindowProperty); L(GetClassHint);
+    L(InternAtom); L(GetWindowProperty); L(GetClassHint); L(RaiseWindow); L(SetInputFocus);
 #undef L
     return 1;
 }
@@ -83,6 +87,16 @@ intptr_t FindWindowA(const char *cls, const char *title)
     w = search(d, X.DefaultRootWindow(d), cls, title, 0);
     X.CloseDisplay(d);
     return (intptr_t)w;
+}
+
+intptr_t SetFocusA(intptr_t hwnd)
+{
+    void *d;
+    if (!hwnd || !x_load() || !(d = X.OpenDisplay(NULL))) return 0;
+    X.RaiseWindow(d, (XID)hwnd);
+    X.SetInputFocus(d, (XID)hwnd, 1 /* RevertToPointerRoot */, 0 /* CurrentTime */);
+    X.CloseDisplay(d);
+    return hwnd;
 }
 
 #define WM_SETFONT 0x30

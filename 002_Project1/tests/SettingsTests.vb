@@ -1,0 +1,212 @@
+Imports System.Windows.Forms
+Imports Project1
+
+''' <summary>
+''' The cut-condition and environment dialogs, driven as a user would: their modal dialogs are
+''' answered by steps run from a timer while ShowDialog waits. The machine is the shipped HPGL.cfg,
+''' with its tool chosen by name and a work thickness (as a pen plotter's CFG gives them).
+''' Needs a display (xvfb-run) and MONO_IOMAP=all.
+''' </summary>
+Public Class SettingsTests
+    Implements IDisposable
+
+    Private ReadOnly docFolder As String = Path.Combine(Path.GetTempPath(), "p1set" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly oldDir As String = Environment.CurrentDirectory
+
+    Public Sub New()
+        Directory.CreateDirectory(docFolder)
+        PlotModule.EsMyDocFolder = docFolder
+        M_main.InitializeINIFileData()
+        M_main.InitializeCFGFileData()
+        M_main.CFGFileRead("HPGL")
+        M_main.CFGFileData.Tool.ToolNameSelect = True
+        M_main.CFGFileData.Config.WorkThicknessSet = True
+        M_main.CFGFileData.Config.WorkThicknessParam = New M_main.StrToolParam With {.MaxParam = 10, .MinParam = 0.1, .DefaultParam = 3, .DecimalPoint = 10}
+        M_main.INIFileData.Plotter.UsePlotter = "HPGL"
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.CurrentDirectory = oldDir
+        Directory.Delete(docFolder, True)
+    End Sub
+
+    ''' <summary>
+    ''' Shows dialog modally; each step runs (from the message loop) once its form is the topmost
+    ''' visible one and its condition holds. After 30 s every open dialog is closed so the test fails
+    ''' instead of hanging.
+    ''' </summary>
+    Private Shared stepError As Exception
+
+    Private Shared Sub RunDialog(ByVal dialog As Form, ByVal ParamArray steps() As Func(Of Form, Boolean))
+        Dim queue As New Queue(Of Func(Of Form, Boolean))(steps)
+        stepError = Nothing
+        Dim started = DateTime.Now
+        Using tm As New Timer With {.Interval = 150}
+            AddHandler tm.Tick,
+                Sub()
+                    Dim top As Form = Nothing
+                    For Each f As Form In Application.OpenForms
+                        If f.Visible Then top = f
+                    Next
+                    If (DateTime.Now - started).TotalSeconds > 30 Then
+                        tm.Stop()
+                        For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
+                            If f.Modal Then f.Close()
+                        Next
+                    ElseIf top IsNot Nothing AndAlso queue.Count > 0 AndAlso queue.Peek()(top) Then
+                        queue.Dequeue()
+                    End If
+                End Sub
+            tm.Start()
+            dialog.ShowDialog()
+        End Using
+        Assert.Null(stepError)
+        Assert.Empty(queue)
+    End Sub
+
+    ''' <summary>A step for a form of type T: when it is on top and ready, act runs there once.</summary>
+    Private Shared Function OnTop(Of T As Form)(ByVal act As Action(Of T), Optional ByVal ready As Func(Of T, Boolean) = Nothing) As Func(Of Form, Boolean)
+        Return Function(top As Form)
+                   If Not TypeOf top Is T Then Return False
+                   Dim f = DirectCast(top, T)
+                   If ready IsNot Nothing AndAlso Not ready(f) Then Return False
+                   top.BeginInvoke(Sub()
+                                       Try
+                                           act(f)
+                                       Catch ex As Exception
+                                           stepError = If(stepError, ex)
+                                       End Try
+                                   End Sub)
+                   Return True
+               End Function
+    End Function
+
+    <Fact>
+    Public Sub MakeConditionHoldsEntriesToTheToolsRange()
+        Using f As New MakeCondition
+            f.Show()
+            Dim leave = Sub(box As TextBox, handler As String)
+                            GetType(MakeCondition).GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {box, EventArgs.Empty})
+                        End Sub
+            Assert.Equal("Pen", f.MakeCondTool_ComboBox.Text)
+            f.MakeCondPress_Text.Text = "500"
+            leave(f.MakeCondPress_Text, "MakeCondPress_Text_Leave")
+            Assert.Equal("100", f.MakeCondPress_Text.Text)      ' HPGL pen: pressure 10 .. 100
+            Assert.Equal(100.0F, f.MakeCondPressParam)
+            f.MakeCondPress_Text.Text = "abc"
+            leave(f.MakeCondPress_Text, "MakeCondPress_Text_Leave")
+            Assert.Equal("100", f.MakeCondPress_Text.Text)
+            f.MakeCondSpeed_Text.Text = "3"
+            leave(f.MakeCondSpeed_Text, "MakeCondSpeed_Text_Leave")
+            Assert.Equal(5.0F, f.MakeCondSpeedParam)            ' speed 5 .. 100
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ConditionAddedEditedAndCopiedIsSavedByDbSaveAndReadBack()
+        M_main.MakeMachineDBFile()
+        Dim cs = Project1.My.MyProject.Forms.CondSet
+        Dim editedPress As Object = Nothing
+        RunDialog(cs,
+            OnTop(Of CondSet)(Sub(f) f.AddCutCondition_Button.PerformClick()),
+            OnTop(Of AddCutConditionDialog)(Sub(d)
+                                                d.AddCutConditionName_TextBox.Text = "Felt"
+                                                d.MakeCond_Button.PerformClick()
+                                            End Sub),
+            OnTop(Of MakeCondition)(Sub(d) d.OK_Button.PerformClick()),
+            OnTop(Of CondSet)(Sub(f)
+                                  ' An out-of-range pressure typed into the grid is held to the tool's maximum.
+                                  Dim g = f.Conditions_DataGrid
+                                  g.CurrentCell = g(f.Press_Column.Index, 0)
+                                  g.BeginEdit(True)
+                                  g.EditingControl.Text = "999"
+                                  g.CurrentCell = g(f.Speed_Column.Index, 0)
+                                  editedPress = g(f.Press_Column.Index, 0).Value
+                              End Sub, Function(f) f.CutConditionComboBox.Text = "Felt"),
+            OnTop(Of CondSet)(Sub(f) f.CopyCutCondition_Button.PerformClick()),
+            OnTop(Of CopyCutConditionDialog)(Sub(d)
+                                                 d.AddCutConditionName_TextBox.Text = "FeltCopy"
+                                                 d.OK_Button.PerformClick()
+                                             End Sub),
+            OnTop(Of CondSet)(Sub(f) f.OK_Button.PerformClick(), Function(f) f.CutConditionComboBox.Text = "FeltCopy"))
+        cs.Dispose()
+
+        Assert.Equal("100", CStr(editedPress))
+        Dim series = Path.Combine(docFolder, "HPGL")
+        Assert.Equal({"1,Felt,", "2,FeltCopy,"}, File.ReadAllLines(Path.Combine(series, "OutputConditionNameData.csv")).Skip(1))
+        Dim rows = File.ReadAllLines(Path.Combine(series, "Conditions.csv")).Skip(1).Select(Function(l) l.Split(","c)).ToList()
+        Assert.Equal({"1", "2"}, rows.Select(Function(r) r(0)))
+        Assert.All(rows, Sub(r) Assert.Equal("100", r(4)))     ' CUTPRESS
+
+        ' Read back as the next start does: both conditions are found.
+        PlotModule.dbOpen()
+        Assert.NotEqual(-1, PlotModule.FindCondSetID(1))
+        Assert.NotEqual(-1, PlotModule.FindCondSetID(2))
+        Project1.My.MyProject.Forms.CondSet.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub SetupOkKeepsTheSettingsAndCancelLeavesThem()
+        Dim ini = Path.Combine(docFolder, "CAMLINK.INI")
+        M_main.INIReadFirst = True
+        RunDialog(Project1.My.MyProject.Forms.Setup,
+            OnTop(Of Setup)(Sub(f)
+                                f.UsePlotter_Combo.SelectedIndex = f.UsePlotter_Combo.Items.IndexOf("HPGL")
+                                f.Baudrate19200_Option.Checked = True
+                                f.OK_Button.PerformClick()
+                            End Sub))
+        Project1.My.MyProject.Forms.Setup.Dispose()
+        Assert.Equal("HPGL", M_main.INIFileData.Plotter.UsePlotter)
+        Assert.Equal(19200, CInt(M_main.INIFileData.Communication.Baudrate))
+        Assert.Contains("Baudrate=19200", File.ReadAllLines(ini))
+        Assert.True(File.Exists(Path.Combine(docFolder, "HPGL", "Conditions.csv")))
+
+        RunDialog(Project1.My.MyProject.Forms.Setup,
+            OnTop(Of Setup)(Sub(f)
+                                f.Baudrate2400_Option.Checked = True
+                                f.ZPosSetMediaTop0_RadioButton.Checked = True
+                                f.Cancel_Button.PerformClick()
+                            End Sub))
+        Project1.My.MyProject.Forms.Setup.Dispose()
+        Assert.Equal(19200, CInt(M_main.INIFileData.Communication.Baudrate))
+        Assert.Equal(0, CInt(M_main.INIFileData.Plotter.ZPosSetMethod))
+        Assert.Contains("Baudrate=19200", File.ReadAllLines(ini))
+    End Sub
+
+    <Fact>
+    Public Sub TestCutAsksForTheOffsetAndSendsTheShapeToTheSerialPort()
+        Dim portDir = Path.Combine(docFolder, "ports")
+        Directory.CreateDirectory(portDir)
+        File.WriteAllText(Path.Combine(portDir, "COM1"), "")
+        Environment.SetEnvironmentVariable("CAMLINK_PORT_DIR", portDir)
+        M_main.CFGFileRead("HPGL")
+        ReDim M_main.jele3(0)                   ' an open drawing (no work area of its own)
+        ReDim debug_m.Etmemory(0)
+        M_main.jele3(0).Initialize()
+        debug_m.Eizumenid = 0
+        With M_main.INIFileData
+            .Plotter.UserWidth = 1000 : .Plotter.UserHeight = 2000 : .Plotter.Origin = 0
+            .Communication.PortType = "Serial" : .Communication.PortName = "COM1"
+            .Communication.Baudrate = 9600 : .Communication.DataBit = 8
+        End With
+        PlotModule.TempCondition(0) = New PlotModule.CUTCONDITION_grdJoken With {.Press = 10, .Number = 1, .PenNo = 1, .Speed = 10}
+        PlotModule.TempCondition(1) = New PlotModule.CUTCONDITION_grdJoken
+        debug_m.EobjSetProp.TestZukei = 2 : debug_m.EobjSetProp.TestHaba = 20 : debug_m.EobjSetProp.TestTakasa = 10
+        RunDialog(Project1.My.MyProject.Forms.CutCheck,
+            OnTop(Of CutCheck)(Sub(f) f.Command1.PerformClick()),
+            OnTop(Of CutCheckOffset)(Sub(d)
+                                         d.OffsetX_Text.Text = "5"
+                                         d.OffsetY_Text.Text = "7"
+                                         d.OK_Button.PerformClick()
+                                     End Sub),
+            OnTop(Of CutCheck)(Sub(f) f.Command2.PerformClick()))
+        Project1.My.MyProject.Forms.CutCheck.Dispose()
+
+        Assert.Equal(5.0F, debug_m.EobjSetProp.CheckOffsetX)
+        Dim sent = File.ReadAllText(Path.Combine(portDir, "COM1"))
+        ' Tool, pressure and speed of the condition, then the 20 x 10 mm rectangle from the offset
+        ' (5, 7) mm, in 0.025 mm units.
+        Assert.Equal("SP1;FS 10, 1;VS10;1000,280,1000,680,200,680,200,280;", sent)
+    End Sub
+
+End Class
