@@ -123,7 +123,10 @@ Partial Module debug_m
     Friend Function GroupOfMim(ByRef tbl As Memorytable, ByVal mimPtr As IntPtr) As IntPtr
         Dim m As M_MinData = RdMim(mimPtr)
         Dim first As IntPtr = FindGroup(tbl, m.uiGroupID)
-        If first <> IntPtr.Zero AndAlso GroupMims(RdGrp(first)).Contains(mimPtr) Then Return first
+        If first <> IntPtr.Zero Then
+            If RdGrp(first).Lpstart = mimPtr OrElse (m.LpBefore <> IntPtr.Zero AndAlso RdMim(m.LpBefore).Lpafter = mimPtr AndAlso RdMim(m.LpBefore).uiGroupID = m.uiGroupID) Then Return first
+            If GroupMims(RdGrp(first)).Contains(mimPtr) Then Return first
+        End If
         For Each p As IntPtr In AllGroups(tbl)
             Dim g As M_GroupData = RdGrp(p)
             If g.LinkCopySourceGroupID = 0 AndAlso GroupMims(g).Contains(mimPtr) Then Return p
@@ -178,25 +181,38 @@ Partial Module debug_m
     ''' <summary>Takes a contour out of a group's chain. Returns False when it is not there.</summary>
     Friend Function UnlinkMimFromGroup(ByVal groupPtr As IntPtr, ByVal mimPtr As IntPtr) As Boolean
         Dim g As M_GroupData = RdGrp(groupPtr)
-        Dim members As List(Of IntPtr) = GroupMims(g)
-        Dim k As Integer = members.IndexOf(mimPtr)
-        If k < 0 Then Return False
-        Dim nextPtr As IntPtr = If(k + 1 < members.Count, members(k + 1), IntPtr.Zero)
-        If k = 0 Then
+        Dim m As M_MinData = RdMim(mimPtr)
+        Dim prevPtr As IntPtr = IntPtr.Zero
+        Dim nextPtr As IntPtr = m.Lpafter
+        Dim count As Integer = g.uiCount
+        If g.Lpstart <> mimPtr Then
+            ' The links are followed when they agree; otherwise the chain is walked.
+            prevPtr = m.LpBefore
+            If prevPtr = IntPtr.Zero OrElse RdMim(prevPtr).Lpafter <> mimPtr Then
+                Dim members As List(Of IntPtr) = GroupMims(g)
+                Dim k As Integer = members.IndexOf(mimPtr)
+                If k < 0 Then Return False
+                prevPtr = If(k > 0, members(k - 1), IntPtr.Zero)
+                nextPtr = If(k + 1 < members.Count, members(k + 1), IntPtr.Zero)
+                count = members.Count
+            End If
+        End If
+        If count <= 1 Then nextPtr = IntPtr.Zero
+        If prevPtr = IntPtr.Zero Then
             g.Lpstart = nextPtr
         Else
-            Dim prev As M_MinData = RdMim(members(k - 1))
+            Dim prev As M_MinData = RdMim(prevPtr)
             prev.Lpafter = nextPtr
-            WrMim(members(k - 1), prev)
+            WrMim(prevPtr, prev)
         End If
         If nextPtr <> IntPtr.Zero Then
             Dim nx As M_MinData = RdMim(nextPtr)
-            nx.LpBefore = If(k = 0, IntPtr.Zero, members(k - 1))
+            nx.LpBefore = prevPtr
             WrMim(nextPtr, nx)
         End If
-        g.uiCount = CShort(members.Count - 1)
+        g.uiCount = CShort(Math.Max(0, count - 1))
         WrGrp(groupPtr, g)
-        Dim m As M_MinData = RdMim(mimPtr)
+        m = RdMim(mimPtr)
         m.LpBefore = IntPtr.Zero
         m.Lpafter = IntPtr.Zero
         WrMim(mimPtr, m)
@@ -293,11 +309,18 @@ Partial Module debug_m
         Dim lp As IntPtr = FindLayer(tbl, m.uiLayerID)
         If lp = IntPtr.Zero Then Return
         Dim l As M_Layer = RdLay(lp)
-        Dim members As List(Of IntPtr) = LayerMims(l)
-        Dim k As Integer = members.IndexOf(mimPtr)
-        If k < 0 Then Return
-        Dim nextPtr As IntPtr = If(k + 1 < members.Count, members(k + 1), IntPtr.Zero)
-        Dim prevPtr As IntPtr = If(k > 0, members(k - 1), IntPtr.Zero)
+        Dim prevPtr As IntPtr = m.lpLayerPrev
+        Dim nextPtr As IntPtr = m.lpLayerNext
+        Dim count As Integer = l.dataCount
+        ' The links are followed when they agree; otherwise the list is walked.
+        If Not ((prevPtr = IntPtr.Zero AndAlso l.lpStart = mimPtr) OrElse (prevPtr <> IntPtr.Zero AndAlso RdMim(prevPtr).lpLayerNext = mimPtr)) Then
+            Dim members As List(Of IntPtr) = LayerMims(l)
+            Dim k As Integer = members.IndexOf(mimPtr)
+            If k < 0 Then Return
+            prevPtr = If(k > 0, members(k - 1), IntPtr.Zero)
+            nextPtr = If(k + 1 < members.Count, members(k + 1), IntPtr.Zero)
+            count = members.Count
+        End If
         If prevPtr = IntPtr.Zero Then
             l.lpStart = nextPtr
         Else
@@ -310,7 +333,7 @@ Partial Module debug_m
             nx.lpLayerPrev = prevPtr
             WrMim(nextPtr, nx)
         End If
-        l.dataCount = members.Count - 1
+        l.dataCount = Math.Max(0, count - 1)
         SetLayerWrapper(lp, l)
         m = RdMim(mimPtr)
         m.lpLayerNext = IntPtr.Zero

@@ -214,7 +214,7 @@ Partial Class MDIForm1
             End If
             UndoBuf.Adress = GlobalLock(GlobalAlloc(&H40, lmemoryspace))
             RedoBuf.Adress = GlobalLock(GlobalAlloc(&H40, lmemoryspace))
-            TempBoad.Som = GlobalLock(GlobalAlloc(&H40, lmemoryspace))
+            TempBoad.Som = GlobalLock(GlobalAlloc(&H40, lmemoryspace)) : TempBoad.Noa = TempBoad.Som
             PlotInitIn = InitOperation()
             DBaccess_config_menu.Enabled = EfAccessDB
             If PlotInitIn = False Then

@@ -36,6 +36,8 @@ Partial Friend Class MDIForm1
 		Call ReleaseEditData()
 		E_DataEdit = New EditData
 		EDrawObj.H_flag = 1
+		' The read data gets its layer (DXFreadL from hpglread) in the drawing's layer table, as a DXF read does.
+		Call ReadLayerDataSet()
 		' A scale is worked out only for a drawing with no Sog handle, no grid, and a scale still
 		' at 1. WK_Box(True) and WK_Box(False) surround RituSettei.
 		If Etmemory(Eizumenid).Sog.Equals(IntPtr.Zero) Then

@@ -174,10 +174,12 @@ Partial Friend Class MDIForm1
         Call edit_menu_Click(Me.edit_menu, New System.EventArgs())
 
         Dim n As Integer
-        ' n stays 0. A ToolStripItem has only one owner, so adding it to the context menu removes
-        ' it from edit_menu, and the loop ends when edit_menu is empty.
+        ' n stays 0. Each item is taken out of edit_menu before it is added to the context menu
+        ' (Mono's Add does not take it from its old owner), and the loop ends when edit_menu is empty.
         Do Until n >= Me.edit_menu.DropDownItems.Count
-            Me.ContextMenuStrip1.Items.Add(Me.edit_menu.DropDownItems.Item(n))
+            Dim item As ToolStripItem = Me.edit_menu.DropDownItems.Item(n)
+            Me.edit_menu.DropDownItems.Remove(item)
+            Me.ContextMenuStrip1.Items.Add(item)
         Loop
         e.Cancel = False
         EDrawObj.Cursor = System.Windows.Forms.Cursors.Default
@@ -188,7 +190,9 @@ Partial Friend Class MDIForm1
         ' Same move in reverse: items return to edit_menu one at a time from index 0 until the
         ' context menu is empty.
         Do Until n >= Me.ContextMenuStrip1.Items.Count
-            Me.edit_menu.DropDownItems.Add(Me.ContextMenuStrip1.Items.Item(n))
+            Dim item As ToolStripItem = Me.ContextMenuStrip1.Items.Item(n)
+            Me.ContextMenuStrip1.Items.Remove(item)
+            Me.edit_menu.DropDownItems.Add(item)
         Loop
         EDrawObj.Cursor = tempMouseIcon
     End Sub

@@ -51,6 +51,7 @@ Friend Class Sending
 		Dim done As Boolean
 
 		Timer1.Enabled = False
+		fKeepWindow = True
 		If LayerDataEdit.CheckLayerDataExists(Eizumenid) = LayerDataEdit.LAYER_EXIST Then root = 1
 		If root = 0 Then
 			done = OutPlot()
@@ -58,6 +59,17 @@ Friend Class Sending
 			done = OutPlotByLayer()
 		End If
 		If done And EobjSetProp.SendProcess = "PlotOut" And Not EfPlotCancel Then ReTry(root)
+		fKeepWindow = False
 		If Not Me.IsDisposed Then Me.Close()
+	End Sub
+
+	Private fKeepWindow As Boolean
+
+	''' <summary>
+	''' The output disposes this form (Sending = Nothing) before Timer1_Tick returns. Mono ends the
+	''' modal loop only while the form still has its window, so the window is kept until then.
+	''' </summary>
+	Protected Overrides Sub DestroyHandle()
+		If Not fKeepWindow Then MyBase.DestroyHandle()
 	End Sub
 End Class

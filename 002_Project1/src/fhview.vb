@@ -205,6 +205,8 @@ new_file1_select:
         GoTo EddRead2
 EddRead:
         DrawOBJ = True
+        ' The preview draws through the layer table of drawing 0, built from the read layer as in fview.
+        LayerDataEdit.ReadLayerDataSet()
 
         ' The array is 1-based, with index 0 unused. Elements are walked as a chain from Sof, each
         ' one giving the address of the next through Lpafter.
@@ -427,7 +429,7 @@ DriveErr:
         ' The bytes used (Noa - Som) are recorded before the block is freed. The pointers are then
         ' cleared so the block is not freed again.
         If Etmemory(0).Som <> Nothing Then
-            EDxfsize = Etmemory(0).Noa - Etmemory(0).Som
+            EDxfsize = Etmemory(0).Noa.Decrement(Etmemory(0).Som)
 
             GlobalUnlock(Etmemory(0).Som)
             GlobalFree(Etmemory(0).Som)
