@@ -16,8 +16,9 @@ Module CommentProccess
 
     ''' <summary>
     ''' Plots DxfText(textIndex) for the element in EtDrawDataElement, already moved to output
-    ''' coordinates: X1/Y1 the top-left of the line, X2 the character width, Y2 the height, angle the
-    ''' text angle in degrees. The width stretch is the screen's (Draw1: width * 2 / height).
+    ''' coordinates: X1/Y1 the insertion point, X2 the character width, Y2 the height, angle the
+    ''' text angle in degrees. As on the screen (Draw1), the line's top-left is Y2 above X1/Y1 along
+    ''' the text's upward axis, and the width stretch is width * 2 / height.
     ''' </summary>
     Public Sub PlotComment(ByVal textIndex As Short)
         Dim ele As DataElement = EtDrawDataElement
@@ -43,8 +44,8 @@ Module CommentProccess
             Dim i, first As Integer
             ' Glyph space has Y downward from the top-left; the plotter's Y grows upward.
             For i = 0 To pts.Length - 1
-                x(i) = ele.X1 + c * sx * pts(i).X + s * pts(i).Y
-                y(i) = ele.Y1 + s * sx * pts(i).X - c * pts(i).Y
+                x(i) = ele.X1 - s * ele.Y2 + c * sx * pts(i).X + s * pts(i).Y
+                y(i) = ele.Y1 + c * ele.Y2 + s * sx * pts(i).X - c * pts(i).Y
             Next
             For i = 0 To pts.Length - 1
                 If (types(i) And PathPointType.PathTypeMask) = PathPointType.Start Then

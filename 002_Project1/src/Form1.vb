@@ -747,12 +747,12 @@ ErrLabel:
         eizumenid = Me.Tag
         EDrawObj = Nothing
         EDrawObj = UNewfig(eizumenid)
-        Call SetObjectGraphics(EDrawObj)
 
         Me.Cursor = MDIForm1.tempMouseIcon
         SsRitu = jele3(eizumenid).NowRitu
         SelectGosa = 2 * SsRitu
         Call FormSetup()
+        Call SetObjectGraphics(EDrawObj)
 
         ' An inactive window is not drawn now. EDrawFlag False makes Activated do the full redraw
         ' when it is next activated.

@@ -140,6 +140,8 @@ EndRead:
         pcnt = 3
         text = Mid(inputstr, pcnt, nlen)
         apc = InStr(1, text, ",", CompareMethod.Text)
+        ' A command without coordinates ("PU;") leaves the pen where it is.
+        If apc = 0 Then Exit Sub
         Num1 = CSng(Val(Left(text, apc - 1)))
         Num2 = CSng(Val(Right(text, Len(text) - apc)))
         ' Example: 100 becomes 1.0 when High_GDP is 1, otherwise 2.5.

@@ -591,8 +591,9 @@ Partial Class MDIForm1
         End If
 
         Me.Close()
-        ' Lets pending window messages run so that the close completes before returning.
-        Application.DoEvents()
+        ' Lets pending window messages run so that the close completes before returning. (Under Mono
+        ' the close is complete already, and DoEvents would drop the quit message that ends the program.)
+        If Type.GetType("Mono.Runtime") Is Nothing Then Application.DoEvents()
 
     End Sub
 

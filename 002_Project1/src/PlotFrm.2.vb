@@ -198,11 +198,11 @@ Partial Friend Class PlotFrm
 		
 		CutArea.ShowDialog()
 		
-		' A False PlotFlag after the cut area dialog sets Err.Number to 2 and hides this form
+		' A False PlotFlag after the cut area dialog sets Err.Number to 2 and closes this form
 		' instead of leaving it open.
 		If EobjSetProp.PlotFlag = False Then
 			Err.Number = 2
-			Me.Hide()
+			Me.Close()
 		End If
 		
 	End Sub
@@ -329,8 +329,8 @@ Partial Friend Class PlotFrm
 	End Sub
 	
 	''' <summary>
-	''' The timer is disposed only when ToggleSetting is True. The form is hidden rather than
-	''' closed, so its fields stay alive for the next showing.
+	''' The timer is disposed only when ToggleSetting is True. Closing (not hiding) ends the
+	''' dialog, so the forms it disabled are enabled again.
 	''' </summary>
 	Private Sub Output_Button_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Output_Button.Click
 
@@ -343,7 +343,7 @@ Partial Friend Class PlotFrm
 
 		INISettingSave()
 
-        Me.Hide()
+        Me.Close()
 
 	End Sub
 	
@@ -362,7 +362,7 @@ Partial Friend Class PlotFrm
         End If
 
 
-		Me.Hide()
+		Me.Close()
 	End Sub
 	Private Sub PlotFrm_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
 		Dim tmpstr As String

@@ -26,6 +26,11 @@ Friend Class PrintFrm
 		' here and restored in FormClosed.
 		ObjectBuf = EDrawObj 'オブジェクトバッファに格納
 		PrinterNameLabel.Text = MDIForm1.ComD1Print.PrinterSettings.PrinterName 'プリンタ名を表示
+		' Mono never fills PrintableArea (it stays empty, so nothing of the drawing would print):
+		' there the whole page stands for it.
+		With MDIForm1.ComD1Print.PrinterSettings.DefaultPageSettings
+			If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso .PrintableArea.IsEmpty Then GetType(PageSettings).GetField("printableArea", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(MDIForm1.ComD1Print.PrinterSettings.DefaultPageSettings, CType(.Bounds, RectangleF))
+		End With
 
 		'標準用紙名を取得
 		PaperName = MDIForm1.ComD1Print.PrinterSettings.DefaultPageSettings.PaperSize.PaperName

@@ -73,6 +73,26 @@ Public Class PlotOutputTests
     End Sub
 
     <Fact>
+    Public Sub OutPlot_Comment_IsDrawnAboveItsInsertionPoint()
+        ' A comment element's X1/Y1 is its insertion point; the screen (Draw1) draws the line above it.
+        debug_m.GlobalFree(debug_m.Etmemory(0).Som)
+        M_main.First_M_set(debug_m.GlobalAlloc(&H40, &H1000000), &H1000000)
+        debug_m.Etmemory(0).SamePointWidth = 0.01
+        DXF_m.iReadcount = 0
+        M_main.DxfText = {New M_main.TextDataType With {.McamText = "A"}}
+        Dim e As debug_m.DataElement
+        e.Initialize()
+        e.uiType = 7 : e.X1 = 10 : e.Y1 = 10 : e.X2 = 2.5 : e.Y2 = 5 : e.TextIndex = 0
+        DXF_m.Databuff1 = e
+        DXF_m.Mmove.ak()
+        Assert.True(debug_m.SortData(debug_m.Etmemory(0), debug_m.Etmemory(0).Sof, DXF_m.iReadcount))
+        Dim ys = PlotToFile().Where(Function(c) c.StartsWith("PD ")).Select(Function(c) Val(c.Split(","c)(1))).ToList()
+        ' Between the insertion point (10 mm = 400 units) and the text height above it.
+        Assert.InRange(ys.Min(), 400, 600)
+        Assert.InRange(ys.Max(), 400, 600)
+    End Sub
+
+    <Fact>
     Public Sub ComOpen_MissingPort_GivesNoHandle()
         Assert.Equal(IntPtr.Zero, PlotModule.ComOpen("COM7"))
     End Sub

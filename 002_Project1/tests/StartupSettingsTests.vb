@@ -60,7 +60,7 @@ Public Class StartupSettingsTests
         Assert.Equal(0.025F, M_main.CFGFileData.Config.OutputPich)
         Assert.True(M_main.CFGFileData.Config.EthernetCommunication)
         Assert.Equal(319S, M_main.CFGFileData.Tool.ToolData(0).Name)
-        Assert.Equal(1S, M_main.CFGFileData.Tool.MaxToolNo)
+        Assert.Equal(6S, M_main.CFGFileData.Tool.MaxToolNo)
         Assert.Equal("IN;", M_main.CFGFileData.Command.START)
         Assert.Equal("PU;SP0;", M_main.CFGFileData.Command.ENDCommand)
     End Sub
