@@ -3,21 +3,12 @@ Imports System.Windows.Forms
 Imports Project1
 
 ''' <summary>
-''' A drawing window that is resized gets new bitmaps (FormSetup); drawing must then go onto the
-''' new background. Needs a display (xvfb-run); the program starts as in MenuEditTests.
+''' Runs in MenuEditTests (same start-up and drawing window). A drawing window that is resized gets
+''' new bitmaps (FormSetup); drawing must then go onto the new background.
 ''' </summary>
-Public Class DrawingWindowTests
+Partial Public Class MenuEditTests
     <Fact>
     Public Sub ResizedWindowDrawsOnItsNewBackground()
-        Dim main = Project1.My.MyProject.Forms.MDIForm1
-        If Not main.Visible Then
-            Dim dir = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "CAMLINK2")
-            Directory.CreateDirectory(dir)
-            File.WriteAllText(Path.Combine(dir, "CAMLINK.INI"), "[Plotter]" & vbLf & "UsePlotter=HPGL" & vbLf & "UserWidth=600" & vbLf & "UserHeight=400" & vbLf)
-            main.Show()
-            Application.DoEvents()
-        End If
-        Dim fig = M_main.UNewfig(debug_m.Eizumenid)
         fig.WindowState = FormWindowState.Normal
         Dim old = fig.BackgroundImage
 

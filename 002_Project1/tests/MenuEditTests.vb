@@ -18,7 +18,10 @@ Public Class MenuEditTests
             IO.File.WriteAllText(IO.Path.Combine(dir, "CAMLINK.INI"), "[Plotter]" & vbLf & "UsePlotter=HPGL" & vbLf & "UserWidth=600" & vbLf & "UserHeight=400" & vbLf)
             main = Project1.My.MyProject.Forms.MDIForm1
             main.Show()                 ' start-up opens "Drawing 1" (create_file_menu)
-            Application.DoEvents()
+            Dim waited = Stopwatch.StartNew()
+            Do
+                Application.DoEvents()
+            Loop While M_main.UNewfig(debug_m.Eizumenid) Is Nothing AndAlso waited.ElapsedMilliseconds < 20000
             fig = M_main.UNewfig(debug_m.Eizumenid)
             LayerDataEdit.addLayerTable(debug_m.Eizumenid)
             Dim l As debug_m.LayerTable
