@@ -9,7 +9,7 @@ runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tool
 passed=0; failed=0
 for dll in */tests/bin/Debug/net48/*.Tests.dll; do
   log=$(mktemp); home=$(mktemp -d)   # the programs keep their files in My Documents, which is $HOME under Mono
-  (cd "$(dirname "$dll")" && HOME=$home timeout 900 xvfb-run -a mono "$runner" "$(basename "$dll")" -noshadow -parallel none) 2>&1 | tee "$log"
+  (cd "$(dirname "$dll")" && HOME=$home LANG=C.UTF-8 timeout 900 xvfb-run -a mono "$runner" "$(basename "$dll")" -noshadow -parallel none) 2>&1 | tee "$log"
   line=$(grep -E "Total: [0-9]+" "$log" | tail -n 1)
   if [ -z "$line" ]; then failed=$((failed + 1)); echo "no result from $dll"; continue; fi
   t=$(sed -E 's/.*Total: ([0-9]+).*/\1/' <<< "$line"); f=$(sed -E 's/.*Failed: ([0-9]+).*/\1/' <<< "$line")

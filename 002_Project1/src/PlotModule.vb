@@ -89,7 +89,7 @@ Partial Module PlotModule
 
 
     Public Declare Function CreateFile Lib "kernel32" Alias "CreateFileA" _
-                                  (ByVal lpFileName As String, _
+                                  (<System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpFileName As String, _
                                    ByVal dwDesiredAccess As Integer, _
                                    ByVal dwShareMode As Integer, _
                                    ByVal lpSecurityAttributes As Integer, _
@@ -136,19 +136,19 @@ Partial Module PlotModule
     ''' </summary>
     Public Declare Function GetPrivateProfileString Lib "kernel32" _
                                   Alias "GetPrivateProfileStringA" _
-                                  (ByVal lpApplicationName As String, _
-                                   ByVal lpKeyName As String, _
-                                   ByVal lpDefault As String, _
+                                  (<System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpApplicationName As String, _
+                                   <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpKeyName As String, _
+                                   <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpDefault As String, _
                                    ByVal lpReturnedString As String, _
                                    ByVal nSize As Integer, _
-                                   ByVal lpFileName As String) As Integer
+                                   <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpFileName As String) As Integer
 
     Public Declare Function WritePrivateProfileString Lib "kernel32" _
                                   Alias "WritePrivateProfileStringA" _
-                                  (ByVal lpApplicationName As String, _
-                                   ByVal lpKeyName As String, _
-                                   ByVal lpString As String, _
-                                   ByVal lpFileName As String) As Integer
+                                  (<System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpApplicationName As String, _
+                                   <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpKeyName As String, _
+                                   <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpString As String, _
+                                   <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpFileName As String) As Integer
 
     Public Declare Sub Sleep Lib "kernel32" _
                                   (ByVal dwMilliseconds As Integer)
