@@ -3,37 +3,11 @@ Option Explicit On
 
 Imports Microsoft.VisualBasic.PowerPacks
 
-''' <summary>
-''' Control array of LineShape as the VB6 upgrade left them: the designer puts each shape in by its
-''' index with SetIndex, the code reads it back by index.
-''' </summary>
+''' <summary>Control array of LineShape (see ShapeArray).</summary>
 Friend Class LineShapeArray
-	Inherits System.ComponentModel.Component
-	Implements System.ComponentModel.ISupportInitialize
-
-	Private ReadOnly shapes As New SortedList(Of Short, LineShape)
+	Inherits ShapeArray(Of LineShape)
 
 	Public Sub New(ByVal Container As System.ComponentModel.IContainer)
-		Container.Add(Me)
-	End Sub
-
-	Public Sub SetIndex(ByVal o As LineShape, ByVal Index As Short)
-		shapes(Index) = o
-	End Sub
-
-	Default Public ReadOnly Property Item(ByVal Index As Short) As LineShape
-		Get
-			Return shapes(Index)
-		End Get
-	End Property
-
-	Public Function Count() As Short
-		Return CShort(shapes.Count)
-	End Function
-
-	Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
-	End Sub
-
-	Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+		MyBase.New(Container)
 	End Sub
 End Class
