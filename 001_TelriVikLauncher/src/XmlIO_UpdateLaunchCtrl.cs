@@ -161,21 +161,7 @@ namespace TelriVik.Launcher
                 }
 
                 XmlDocument doc = new XmlDocument();
-                if (System.IO.File.Exists(xmlpath))
-                {
-                    doc.Load(xmlpath);
-                }
-                if (doc.DocumentElement == null)
-                {
-                    doc.AppendChild(doc.CreateXmlDeclaration("1.0", "utf-8", null));
-                    doc.AppendChild(doc.CreateElement(XML_ROOTNAME));
-                }
-                XmlElement root = doc.DocumentElement;
-
-                foreach (XmlNode old in root.SelectNodes(XML_TAG_UPDATELAUNCHCTRL))
-                {
-                    root.RemoveChild(old);
-                }
+                XmlElement root = LoadRootForSave(doc, xmlpath, XML_TAG_UPDATELAUNCHCTRL);
 
                 foreach (UpdateLaunchCtrl ctrl in xml.UpdateLaunchCtrls)
                 {
