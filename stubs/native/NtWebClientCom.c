@@ -21,7 +21,7 @@
 #include <sys/stat.h>
 #include <unistd.h>
 
-typedef uint16_t wch;
+#include "wstr.h"
 #define NT_SUCCESS 1
 #define NT_FAILED 0
 #define VALUE_MAX 1023   /* callers pass StringBuilders of at least 256 chars; registry ones 1024 */
@@ -30,20 +30,6 @@ typedef uint16_t wch;
 static char g_root[1024];
 
 /* ---- UTF-16 <-> UTF-8 ---- */
-static void to_utf8(const wch *s, char *out, size_t cap)
-{
-    size_t o = 0;
-    if (!s) { out[0] = 0; return; }
-    for (; *s && o + 4 < cap; s++) {
-        uint32_t c = *s;
-        if (c >= 0xD800 && c < 0xDC00 && s[1] >= 0xDC00 && s[1] < 0xE000) { c = 0x10000 + ((c - 0xD800) << 10) + (s[1] - 0xDC00); s++; }
-        if (c < 0x80) out[o++] = (char)c;
-        else if (c < 0x800) { out[o++] = 0xC0 | (c >> 6); out[o++] = 0x80 | (c & 0x3F); }
-        else if (c < 0x10000) { out[o++] = 0xE0 | (c >> 12); out[o++] = 0x80 | ((c >> 6) & 0x3F); out[o++] = 0x80 | (c & 0x3F); }
-        else { out[o++] = 0xF0 | (c >> 18); out[o++] = 0x80 | ((c >> 12) & 0x3F); out[o++] = 0x80 | ((c >> 6) & 0x3F); out[o++] = 0x80 | (c & 0x3F); }
-    }
-    out[o] = 0;
-}
 
 static void from_utf8(const char *s, wch *out, size_t maxchars)
 {
@@ -70,15 +56,6 @@ static const char *base_dir(char *buf, size_t cap)
     if (d && *d) snprintf(buf, cap, "%s", d);
     else snprintf(buf, cap, "%s/.ntwebclient", getenv("HOME") ? getenv("HOME") : "/tmp");
     return buf;
-}
-
-static void mkdirs(const char *path)
-{
-    char tmp[2048];
-    snprintf(tmp, sizeof tmp, "%s", path);
-    for (char *p = tmp + 1; *p; p++)
-        if (*p == '/') { *p = 0; mkdir(tmp, 0755); *p = '/'; }
-    mkdir(tmp, 0755);
 }
 
 /* directory of a registry key: <base>/registry/<hive>/<subkey> */
