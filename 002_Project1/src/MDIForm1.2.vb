@@ -201,7 +201,7 @@ Partial Class MDIForm1
         ' running without a plotter.
         If PlotInitIn = False Then
             ' Slot 0 of the drawing tables is the work slot (drag preview, reading); drawings start at 1.
-            ReDim UNewfig(0) : ReDim jele3(0) : ReDim Etmemory(0) : ReDim SeekCatchdata(0) : ReDim SeekCatchGroup(0)
+            ReDim UNewfig(0) : ReDim jele3(0) : ReDim Etmemory(0)
             EsMyDocFolder = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & MYSETTING_FOLDER_NAME
             My.Computer.FileSystem.CreateDirectory(EsMyDocFolder)
             InitializeINIFileData()

@@ -19,8 +19,6 @@ Public Class SettingsTests
         M_main.InitializeINIFileData()
         M_main.InitializeCFGFileData()
         M_main.CFGFileRead("HPGL")
-        M_main.CFGFileData.Tool.ToolNameSelect = True
-        M_main.CFGFileData.Config.WorkThicknessSet = True
         M_main.CFGFileData.Config.WorkThicknessParam = New M_main.StrToolParam With {.MaxParam = 10, .MinParam = 0.1, .DefaultParam = 3, .DecimalPoint = 10}
         M_main.INIFileData.Plotter.UsePlotter = "HPGL"
     End Sub
