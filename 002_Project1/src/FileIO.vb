@@ -1069,39 +1069,19 @@ Partial Module debug_m
     Private Const StatusRecordSize As Integer = 988
 
     ''' <summary>
-    ''' Asks the plotter at strPortName (an address from the settings) for its status over LAN and
-    ''' writes the record it sends into strFilePath. Returns 0, kStatusPortOpenErr when no
-    ''' connection can be made, or kStatusGetErr when no full record arrives.
+    ''' Asks the LAN plotter strPortName for its status over its status link and writes the record
+    ''' it sends into strFilePath. Returns 0, kStatusPortOpenErr when the link does not open, or
+    ''' kStatusGetErr when no full record arrives. The callers close the link.
     ''' </summary>
     Public Function StatusTxtFileOutput(ByRef strPortName As String, ByRef strFilePath As String) As Long
-        Dim port As Integer = If(INIFileData.Plotter.UsePlotter = "cfxseries", 11113, 11110)
-        Dim client As New System.Net.Sockets.TcpClient()
+        If LANPortOpenForStatus(strPortName) <> 0 Then Return ErrorCode.kStatusPortOpenErr
+        Dim buf(StatusRecordSize - 1) As Byte
+        If LANReadBuffForStatus(buf, StatusRecordSize) < StatusRecordSize Then Return ErrorCode.kStatusGetErr
         Try
-            Try
-                Dim ar As IAsyncResult = client.BeginConnect(strPortName, port, Nothing, Nothing)
-                If Not ar.AsyncWaitHandle.WaitOne(3000) Then Return ErrorCode.kStatusPortOpenErr
-                client.EndConnect(ar)
-            Catch
-                Return ErrorCode.kStatusPortOpenErr
-            End Try
-            Try
-                Dim stream As System.Net.Sockets.NetworkStream = client.GetStream()
-                stream.ReadTimeout = 3000
-                Dim buf(StatusRecordSize - 1) As Byte
-                Dim got As Integer = 0
-                Do While got < StatusRecordSize
-                    Dim n As Integer = stream.Read(buf, got, StatusRecordSize - got)
-                    If n <= 0 Then Exit Do
-                    got += n
-                Loop
-                If got < StatusRecordSize Then Return ErrorCode.kStatusGetErr
-                System.IO.File.WriteAllBytes(strFilePath, buf)
-            Catch
-                Return ErrorCode.kStatusGetErr
-            End Try
-            Return 0
-        Finally
-            client.Close()
+            System.IO.File.WriteAllBytes(strFilePath, buf)
+        Catch
+            Return ErrorCode.kStatusGetErr
         End Try
+        Return 0
     End Function
 End Module

@@ -11,7 +11,8 @@ Module debug_m
     Public Declare Function LANReadBuff Lib "LANFunction" (ByVal inf As System.Text.StringBuilder, ByVal index As Integer) As Integer
     Public Declare Function LANReadBuffClear Lib "LANFunction" () As Integer
     Public Declare Function LANPortWrite Lib "LANFunction" (ByVal index As Integer, ByVal inf As String) As Boolean
-    Public Declare Function LANPortOpenForStatus Lib "LANFunction" (ByRef inf As String) As Integer
+    Public Declare Function LANPortOpenForStatus Lib "LANFunction" (ByVal inf As String) As Integer
+    Public Declare Function LANReadBuffForStatus Lib "LANFunction" (ByVal buff() As Byte, ByVal size As Integer) As Integer
     Public Declare Function LANPortCloseForStatus Lib "LANFunction" () As Integer
 
     Public Declare Function GetUSBPortName Lib "USBFunction" (ByVal index As Short, ByVal DeviceName As System.Text.StringBuilder, ByVal GuidName As System.Text.StringBuilder, ByRef openErr As Integer) As Boolean

@@ -2,7 +2,8 @@
  * the plain files in the folder $CAMLINK_PORT_DIR/<link> (LAN or USB), listed by name in sorted
  * order; bytes sent to a plotter are appended to its file, so a plot can be read back. A file
  * "<name>.in" beside it holds bytes the plotter sends back (read once, then emptied); such files
- * are not plotters. Without CAMLINK_PORT_DIR no plotter is reachable. */
+ * are not plotters, nor are "<name>.status" files (a LAN plotter's status record). Without
+ * CAMLINK_PORT_DIR no plotter is reachable. */
 #ifndef PORTDIR_H
 #define PORTDIR_H
 #include <dirent.h>
@@ -24,7 +25,7 @@ static __attribute__((unused)) int is_port_file(const char *dir, const char *nam
     char p[4096];
     struct stat st;
     size_t l = strlen(name);
-    if (name[0] == '.' || (l > 3 && !strcmp(name + l - 3, ".in"))) return 0;
+    if (name[0] == '.' || (l > 3 && !strcmp(name + l - 3, ".in")) || (l > 7 && !strcmp(name + l - 7, ".status"))) return 0;
     snprintf(p, sizeof p, "%s/%s", dir, name);
     return stat(p, &st) == 0 && !S_ISDIR(st.st_mode);
 }
