@@ -164,22 +164,22 @@ Public Class MemoryTests
 
     <Fact>
     Public Sub StatusTxtFileOutput_WritesTheRecordOrReturnsErrorCodes()
-        Dim path = IO.Path.GetTempFileName()
-        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 11110)
-        listener.Start()
-        Dim server = Threading.Tasks.Task.Run(Sub()
-                                                  Using c = listener.AcceptTcpClient()
-                                                      Dim rec(987) As Byte
-                                                      rec(60) = 7
-                                                      c.GetStream().Write(rec, 0, rec.Length)
-                                                  End Using
-                                              End Sub)
-        Assert.Equal(0L, debug_m.StatusTxtFileOutput("127.0.0.1", path))
-        server.Wait()
-        listener.Stop()
+        ' The LAN plotter stand-in answers from the record "<name>.status" beside the plotter's file.
+        Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "p1st" & Guid.NewGuid().ToString("N"))
+        Dim recPath = IO.Path.Combine(dir, "LAN", "plotter1.status"), path = IO.Path.Combine(dir, "LANstatus.txt")
+        IO.Directory.CreateDirectory(IO.Path.Combine(dir, "LAN"))
+        IO.File.WriteAllText(IO.Path.Combine(dir, "LAN", "plotter1"), "")
+        Environment.SetEnvironmentVariable("CAMLINK_PORT_DIR", dir)
+        Assert.Equal(CLng(debug_m.ErrorCode.kStatusPortOpenErr), debug_m.StatusTxtFileOutput("plotter1", path))
+        Dim rec(987) As Byte
+        rec(60) = 7
+        IO.File.WriteAllBytes(recPath, rec.Take(500).ToArray())
+        Assert.Equal(CLng(debug_m.ErrorCode.kStatusGetErr), debug_m.StatusTxtFileOutput("plotter1", path))
+        debug_m.LANPortCloseForStatus()
+        IO.File.WriteAllBytes(recPath, rec)
+        Assert.Equal(0L, debug_m.StatusTxtFileOutput("plotter1", path))
         Assert.Equal(7, IO.File.ReadAllBytes(path)(60))
-        Assert.Equal(CLng(debug_m.ErrorCode.kStatusPortOpenErr), debug_m.StatusTxtFileOutput("127.0.0.1", path))
-        IO.File.Delete(path)
+        IO.Directory.Delete(dir, True)
     End Sub
 
     <Fact>
