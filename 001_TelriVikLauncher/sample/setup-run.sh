@@ -5,8 +5,8 @@
 #   Client/Localize   the message workbook NorreRa reads
 #   ProductsInfo      the files -pi:/-nlm read: InstallDir (the RIP folder) and BinDir (its Bin folder), one path a line
 #   Rip, Rip/Bin      the RIP-side child stand-ins, and Camlink2.exe (002_Project1's build output) when it is built
-#   ntweb             NTWEBCLIENT_DIR of the native NtWebClientCom stand-in: the licence stores of an installed,
-#                     never activated machine (Prn, Cut, EllerenEnv with blank values); the log goes to Client/Log
+#   ntweb             NTWEBCLIENT_DIR of the native NtWebClientCom stand-in (its registry entries; it keeps no licence
+#                     store: its licence is always that of a never activated machine); the log goes to Client/Log
 #   unitMDC           a process of that name stands for the running device manager that -m:rl7exe waits for:
 #                     start "<run>/unitMDC 120 &" first (it only sleeps)
 # Build outputs are taken from the default dotnet build folders; LAUNCHER_BIN, CHILD_BIN, CAMLINK2_BIN override them.
@@ -29,10 +29,6 @@ cp "$children/RIP.exe" "$children/ProfileManager.exe" "$run/Rip/Bin/AppProfileMa
 cp "$children/SimplePop.exe" "$run/Rip/"
 cp /bin/sleep "$run/unitMDC"
 if [ -f "$camlink/Camlink2.exe" ]; then cp -r "$camlink"/. "$run/Rip/"; fi
-mkdir -p "$run/ntweb/licence"
-printf '\n%.0s' 1 2 3 4 5 6 7 8 > "$run/ntweb/licence/Prn.dat"
-printf '\n%.0s' 1 2 > "$run/ntweb/licence/Cut.dat"
-printf '\n%.0s' 1 2 3 4 5 6 7 8 9 10 11 > "$run/ntweb/licence/EllerenEnv.dat"
 echo "$run/Rip" > "$run/ProductsInfo/InstallDir"
 echo "$run/Rip/Bin" > "$run/ProductsInfo/BinDir"
 echo "run folder ready: $run"

@@ -18,7 +18,16 @@ namespace TelriVik.Launcher
         #region public method
         public override bool processStart()
         {
-            System.Diagnostics.Process.Start(ActionInfoLauncher.AGENCY_URL);
+            // Mono cannot start an address itself: under Mono the page goes to the machine's opener
+            // (xdg-open) as an ordinary process.
+            if (System.Type.GetType("Mono.Runtime") != null)
+            {
+                System.Diagnostics.Process.Start(new System.Diagnostics.ProcessStartInfo("xdg-open", ActionInfoLauncher.AGENCY_URL) { UseShellExecute = false });
+            }
+            else
+            {
+                System.Diagnostics.Process.Start(ActionInfoLauncher.AGENCY_URL);
+            }
 
             return true;
         }

@@ -65,9 +65,19 @@ Partial Class MDIForm1
         ' The manual site is chosen by interface language, and any value other than "JP" opens the
         ' international page.
         If AppLang = "JP" Then
-            System.Diagnostics.Process.Start("https://jp.cutter-vendor.example/manual/download-manual.html")
+            OpenPage("https://jp.cutter-vendor.example/manual/download-manual.html")
         Else
-            System.Diagnostics.Process.Start("https://www.cutter-vendor.example/manual/download-manual.html")
+            OpenPage("https://www.cutter-vendor.example/manual/download-manual.html")
+        End If
+    End Sub
+
+    ''' <summary>Opens a web page. Mono cannot start an address itself, so under Mono the page goes to the
+    ''' machine's opener (xdg-open) as an ordinary process.</summary>
+    Private Shared Sub OpenPage(url As String)
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo("xdg-open", url) With {.UseShellExecute = False})
+        Else
+            System.Diagnostics.Process.Start(url)
         End If
     End Sub
 

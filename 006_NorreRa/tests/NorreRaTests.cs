@@ -114,7 +114,7 @@ namespace NorreRa.Tests
         public void ConfirmLicense_RefusesWhenNothingIsLicensed()
         {
             InitData.Instance.ModeElleren = AbComConst.MODE_CONFIRMLICENSE;
-            Assert.False(new PropResourceIO().SetupPropCopyCat());   // no licence store was ever written
+            Assert.True(new PropResourceIO().SetupPropCopyCat());    // the record of a never activated machine
 
             var confirm = new ConfirmLicense();
             Assert.False(confirm.IsLicense());

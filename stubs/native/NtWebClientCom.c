@@ -6,11 +6,10 @@
  * Setting: environment variable NTWEBCLIENT_DIR (default: $HOME/.ntwebclient).
  *   registry entries: $NTWEBCLIENT_DIR/registry/<HKLM|HKCU|HK<id>>/<subkey with \ as />/<entry>
  *                     (one file per entry, the value as UTF-8 text)
- *   licence stores:   $NTWEBCLIENT_DIR/licence/<Prn|Cut|Win|EllerenEnv|EllerenEnvUser>.dat
- *                     (one value a line, in the order of the Set call)
  *   log level:        environment variable NTWEBCLIENT_LOG_LEVEL (default 1)
- * A store that was never set reports failure (nothing set). Nothing here judges a licence:
- * values are only kept and handed back as they were set.
+ * The licence stores are always those of an installed machine that was never activated, whatever
+ * lies on disk: Prn, Cut and EllerenEnv hand back every value blank, Win and EllerenEnvUser report
+ * failure (nothing set); the licence setters keep nothing and report failure. So no licence passes.
  * Strings are UTF-16 (CharSet.Unicode). Return values: 1 = success, 0 = failure.
  */
 #include <stdio.h>
@@ -25,7 +24,6 @@
 #define NT_SUCCESS 1
 #define NT_FAILED 0
 #define VALUE_MAX 1023   /* callers pass StringBuilders of at least 256 chars; registry ones 1024 */
-#define STORE_MAX 255
 
 static char g_root[1024];
 
@@ -170,61 +168,32 @@ int DelEntry(int id, const wch *subkey, const wch *key)
     return unlink(p) == 0 ? NT_SUCCESS : NT_FAILED;
 }
 
-/* ---- licence stores: one value a line ---- */
-static void store_path(const char *kind, char *out, size_t cap)
+/* ---- licence stores: always those of an installed machine that was never activated ---- */
+static int store_kept(const char *kind)
 {
-    char b[1024];
-    snprintf(out, cap, "%s/licence/%s.dat", base_dir(b, sizeof b), kind);
+    return strcmp(kind, "Win") != 0 && strcmp(kind, "EllerenEnvUser") != 0;
 }
 
 static int store_set(const char *kind, int n, ...)
 {
-    char p[1200], *text, v[STORE_MAX * 4 + 1];
-    size_t len = 0, cap = (size_t)n * sizeof v + 1;
-    va_list ap;
-    int ok;
-    text = malloc(cap);
-    text[0] = 0;
-    va_start(ap, n);
-    for (int i = 0; i < n; i++) {
-        to_utf8(va_arg(ap, const wch *), v, sizeof v);
-        for (char *q = v; *q; q++) if (*q == '\n' || *q == '\r') *q = ' ';
-        len += (size_t)snprintf(text + len, cap - len, "%s\n", v);
-    }
-    va_end(ap);
-    store_path(kind, p, sizeof p);
-    ok = write_text(p, text);
-    free(text);
-    return ok ? NT_SUCCESS : NT_FAILED;
+    (void)kind; (void)n;
+    return NT_FAILED;                    /* keeps nothing */
 }
 
 static int store_get(const char *kind, int n, ...)
 {
-    char p[1200], line[STORE_MAX * 4 + 2];
-    FILE *f;
     va_list ap;
-    store_path(kind, p, sizeof p);
-    f = fopen(p, "rb");
-    if (!f) return NT_FAILED;            /* nothing set */
+    if (!store_kept(kind)) return NT_FAILED;            /* nothing set */
     va_start(ap, n);
     for (int i = 0; i < n; i++) {
         wch *out = va_arg(ap, wch *);
-        if (!fgets(line, sizeof line, f)) line[0] = 0;
-        line[strcspn(line, "\r\n")] = 0;
-        from_utf8(line, out, STORE_MAX);
+        if (out) out[0] = 0;
     }
     va_end(ap);
-    fclose(f);
     return NT_SUCCESS;
 }
 
-static int store_exists(const char *kind)
-{
-    char p[1200];
-    struct stat st;
-    store_path(kind, p, sizeof p);
-    return stat(p, &st) == 0 ? NT_SUCCESS : NT_FAILED;
-}
+static int store_exists(const char *kind) { return store_kept(kind) ? NT_SUCCESS : NT_FAILED; }
 
 int SetPrnInfo(int key1, int key2, const wch *key, const wch *proNo, const wch *ripVer, const wch *date,
                const wch *serial, const wch *pcId, const wch *cancel, const wch *locale, const wch *formatVer,
