@@ -100,6 +100,35 @@ namespace TelriVik.Launcher.Tests
         }
 
         [Fact]
+        public void AgLicensePage_OpensTheAgencyPageInTheBrowser()
+        {
+            // the web-browser stand-in, reached as xdg-open on PATH; it records the address in BROWSER_LOG
+            string log = Path.Combine(Work, "browser.log");
+            string oldPath = Environment.GetEnvironmentVariable("PATH");
+            Environment.SetEnvironmentVariable("PATH", Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory,
+                "..", "..", "..", "..", "..", "stubs", "Browser")) + Path.PathSeparator + oldPath);
+            Environment.SetEnvironmentVariable("BROWSER_LOG", log);
+            try
+            {
+                InitData.Instance.ModeElleren = AbComConst.MODE_AGLICENSEPAGE;
+
+                Assert.True(new ActionLauncher().createAppliMode().processStart());
+
+                var waited = System.Diagnostics.Stopwatch.StartNew();
+                while (!(File.Exists(log) && File.ReadAllText(log).EndsWith("\n")) && waited.ElapsedMilliseconds < 10000)
+                {
+                    System.Threading.Thread.Sleep(50);
+                }
+                Assert.EndsWith("args=[" + ActionInfoLauncher.AGENCY_URL + "]", File.ReadAllText(log).TrimEnd());
+            }
+            finally
+            {
+                Environment.SetEnvironmentVariable("PATH", oldPath);
+                Environment.SetEnvironmentVariable("BROWSER_LOG", null);
+            }
+        }
+
+        [Fact]
         public void UpdateSetting_SavedThenLoaded_ComesBackInLaunchOrder()
         {
             var xml = new LauncherSettingXml();
