@@ -18,11 +18,11 @@ Friend Class DivideDialog
 
     Public Sub New()
         MyBase.New()
-        OptionMiddle = New System.Windows.Forms.RadioButton With {.Name = "OptionMiddle", .Text = "Midpoint", .Location = New Point(12, 12), .AutoSize = True}
-        OptionLength = New System.Windows.Forms.RadioButton With {.Name = "OptionLength", .Text = "From the end point", .Location = New Point(12, 40), .AutoSize = True}
+        OptionMiddle = New System.Windows.Forms.RadioButton With {.Name = "OptionMiddle", .Location = New Point(12, 12), .AutoSize = True}
+        OptionLength = New System.Windows.Forms.RadioButton With {.Name = "OptionLength", .Location = New Point(12, 40), .AutoSize = True}
         Text1 = New System.Windows.Forms.TextBox With {.Name = "Text1", .Location = New Point(160, 38), .Width = 70}
         Label1 = New System.Windows.Forms.Label With {.Text = "mm", .Location = New Point(235, 42), .AutoSize = True}
-        Command1 = New System.Windows.Forms.Button With {.Name = "Command1", .Text = "OK", .Location = New Point(12, 75), .Width = 80}
+        Command1 = New System.Windows.Forms.Button With {.Name = "Command1", .Location = New Point(12, 75), .Width = 80}
         Command2 = New System.Windows.Forms.Button With {.Name = "Command2", .Location = New Point(160, 75), .Width = 80}
         Controls.AddRange(New System.Windows.Forms.Control() {OptionMiddle, OptionLength, Text1, Label1, Command1, Command2})
         FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
@@ -37,6 +37,9 @@ Friend Class DivideDialog
 
     Private Sub DivideDialog_Load(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles MyBase.Load
         Text = MDIForm1.divideline_out_menu.Text.Replace("&", "")
+        OptionMiddle.Text = My.Resources.str0596
+        OptionLength.Text = My.Resources.str1474
+        Command1.Text = My.Resources.str0817
         Command2.Text = My.Resources.str0307
         OptionLength.Checked = INIFileData.Other.DivisionCutFlag
         OptionMiddle.Checked = Not INIFileData.Other.DivisionCutFlag

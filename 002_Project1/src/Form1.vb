@@ -344,6 +344,9 @@ Friend Class Form1
     Private Sub Form1_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
+        ' Under Mono the release of a menu shortcut (Ctrl+F) still comes here while fview has its
+        ' preview PictureBox in EDrawObj.
+        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso TypeOf EDrawObj Is PictureBox Then Exit Sub
         If EDrawObj.H_flag = 10 Then
             Call E_DataEdit.komentout(KeyCode)
         End If

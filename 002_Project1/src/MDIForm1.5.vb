@@ -208,13 +208,13 @@ Partial Friend Class MDIForm1
         Next
         Call SeekMinimam()
         Dim info As String = UNewfig(Eizumenid).Text & vbCrLf &
-            "File: " & UNewfig(Eizumenid).EsMDT2FilePath & vbCrLf &
-            "Size: " & Format(EsMaxx - EsMinix, "0.00") & " x " & Format(EsMaxy - EsMiniy, "0.00") & " mm" & vbCrLf &
-            "Scale: " & Format(SsRitu, "0.000") & vbCrLf &
-            "Groups: " & groups & vbCrLf &
-            "Shapes: " & shapes & vbCrLf &
-            "Elements: " & elements & vbCrLf &
-            "Layers: " & layerTableData(Eizumenid).Count
+            My.Resources.str1469 & " " & UNewfig(Eizumenid).EsMDT2FilePath & vbCrLf &
+            My.Resources.str0483 & ": " & Format(EsMaxx - EsMinix, "0.00") & " x " & Format(EsMaxy - EsMiniy, "0.00") & " mm" & vbCrLf &
+            My.Resources.str0425 & " " & Format(SsRitu, "0.000") & vbCrLf &
+            My.Resources.str1470 & " " & groups & vbCrLf &
+            My.Resources.str1471 & " " & shapes & vbCrLf &
+            My.Resources.str1472 & " " & elements & vbCrLf &
+            My.Resources.str1473 & " " & If(CheckLayerDataExists(Eizumenid) = NOLAYER_ZUMEN, 0, layerTableData(Eizumenid).Count)
         EsMinix = 0 : EsMaxx = 0
         MsgBox(info, MsgBoxStyle.Information, fig_config_menu.Text.Replace("&", ""))
     End Sub

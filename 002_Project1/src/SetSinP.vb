@@ -1050,10 +1050,10 @@ Friend Class SetSinP
             Dim iLayer As DataElement
             ipPnt = iFirstNOA
 
-            For iLayerID = 0 To InsCount
+            For iLayerID = 1 To InsCount
                 GetMim2(idata, ipPnt)
                 ipData = idata.Lpstart
-                For iEleIndex = 0 To idata.uiCount
+                For iEleIndex = 1 To idata.uiCount
                     GetEle2(iLayer, ipData)
                     iLayer.uiLayerID = idata.uiLayerID
                     SetElementWrapper(ipData, iLayer)

@@ -31,7 +31,7 @@ Friend Class TomboOption
 
         SquareOption.Text = My.Resources.str0363
         SquareOption.SetBounds(12, 10, 140, 22)
-        FreeOption.Text = "Free"
+        FreeOption.Text = My.Resources.str1475
         FreeOption.SetBounds(170, 10, 140, 22)
         Dim wLabel As New Label With {.Text = My.Resources.str0365, .AutoSize = True, .Location = New Point(12, 44)}
         Dim hLabel As New Label With {.Text = My.Resources.str0424, .AutoSize = True, .Location = New Point(170, 44)}

@@ -21,13 +21,13 @@ Friend Class textparam
 
     Public Sub New()
         MyBase.New()
-        Label1 = New System.Windows.Forms.Label With {.Text = "Height (mm)", .Location = New Point(12, 15), .AutoSize = True}
-        Label2 = New System.Windows.Forms.Label With {.Text = "Width (mm)", .Location = New Point(12, 45), .AutoSize = True}
-        Label3 = New System.Windows.Forms.Label With {.Text = "Angle (deg)", .Location = New Point(12, 75), .AutoSize = True}
+        Label1 = New System.Windows.Forms.Label With {.Location = New Point(12, 15), .AutoSize = True}
+        Label2 = New System.Windows.Forms.Label With {.Location = New Point(12, 45), .AutoSize = True}
+        Label3 = New System.Windows.Forms.Label With {.Location = New Point(12, 75), .AutoSize = True}
         TextHeight = New System.Windows.Forms.TextBox With {.Name = "TextHeight", .Location = New Point(110, 12), .Width = 80}
         TextWidth = New System.Windows.Forms.TextBox With {.Name = "TextWidth", .Location = New Point(110, 42), .Width = 80}
         TextAngle = New System.Windows.Forms.TextBox With {.Name = "TextAngle", .Location = New Point(110, 72), .Width = 80}
-        Command1 = New System.Windows.Forms.Button With {.Name = "Command1", .Text = "OK", .Location = New Point(12, 108), .Width = 80}
+        Command1 = New System.Windows.Forms.Button With {.Name = "Command1", .Location = New Point(12, 108), .Width = 80}
         Command2 = New System.Windows.Forms.Button With {.Name = "Command2", .Location = New Point(110, 108), .Width = 80}
         Controls.AddRange(New System.Windows.Forms.Control() {Label1, Label2, Label3, TextHeight, TextWidth, TextAngle, Command1, Command2})
         FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
@@ -42,6 +42,10 @@ Friend Class textparam
 
     Private Sub textparam_Load(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles MyBase.Load
         Text = MDIForm1.komment_edit_menu.Text.Replace("&", "")
+        Label1.Text = My.Resources.str0424 & " (mm)"
+        Label2.Text = My.Resources.str0423 & " (mm)"
+        Label3.Text = My.Resources.str1416 & " (°)"
+        Command1.Text = My.Resources.str0817
         Command2.Text = My.Resources.str0307
         ' The last settings are offered again; the first comment starts at 10 by 5 mm.
         If ETextHeight <= 0 Then ETextHeight = 10
@@ -57,7 +61,7 @@ Friend Class textparam
         h = CSng(TextHeight.Text)
         w = CSng(TextWidth.Text)
         a = CSng(TextAngle.Text)
-        If h <= 0 Or w <= 0 Then GoTo L0
+        If h <= 0 Or w <= 0 Then MsgBox(My.Resources.str1476) : Exit Sub
         ETextHeight = h
         ETextWidth = w
         Textbuff.angle = a
