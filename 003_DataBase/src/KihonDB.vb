@@ -158,6 +158,14 @@ Friend Class KihonDB
 
         End If
 
+        ' Under Mono the edited row is checked only once the current cell leaves it (see
+        ' grd_CellEndEdit), so Exit checks it first and stops when the check refuses it.
+        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso grdEdited IsNot Nothing Then
+            Dim args As New DataGridViewCellCancelEventArgs(0, iEditedRow)
+            If grdEdited Is grdMyPEN Then grdMyPEN_RowValidating(grdEdited, args) Else grdCutConditionName_RowValidating(grdEdited, args)
+            If args.Cancel Then Exit Sub
+        End If
+
         WkReturnResult = True
         WkReturnResults = False
         grdSelCancel = True
@@ -596,7 +604,7 @@ Friend Class KihonDB
 
                     Dim ColNum As Short
                     ColNum = grdCutConditionName.Columns.Count
-                    Dim Workstr(ColNum - 1) As String
+                    Dim Workstr(ColNum) As String
 
                     Dim buf As String
                     ' The old number is found by row position in the file on disk. That file still
@@ -957,6 +965,7 @@ FileErrorMyPens:
         Dim ColNum As Short
         Dim Pos As Short
         Dim Workstr() As String
+        Dim TokenCount As Short
 
         On Error GoTo FileError
         grdCutConditionName.Rows.Insert(0)
@@ -970,7 +979,7 @@ FileErrorMyPens:
 
         While Not EOF(1)
             buf = LineInput(1)
-            Call GetToken(buf, ",", Workstr, ColNum)
+            Call GetToken(buf, ",", Workstr, TokenCount)
             Pos = grdCutConditionName.Rows.Count - 1
             ' Same insertion above the new-row line, keeping the file's order.
             grdCutConditionName.Rows.Insert(Pos)
