@@ -15,9 +15,10 @@ Public Class KihonDBTests
     Public Sub New()
         Directory.CreateDirectory(Path.Combine(root, "S1"))
         File.WriteAllLines(Path.Combine(root, "MyPens.csv"), {"PENNO,PENNAME,PENTYPE,OFFSET,WIDTH,HEIGHT,DIAMETER,VCUTMINLENGTH", "1,TestBlade,0,0,0,0,0,0", "2,Flat blade,0,0.3,1,1,0,0", "3,V blade,1,0.5,2,2,3,10"})
-        File.WriteAllLines(Path.Combine(root, "S1", "OutputConditionNameData.csv"), {"CONDNO,CONDNAME", "1,Paper", "2,Cardboard"})
-        File.WriteAllLines(Path.Combine(root, "S1", "Conditions.csv"), {"CONDNO,UNIT,TOOLNO,CUTTERNO,CUTPRESS,CUTDOWN,CUTSPEED,CUTCOUNT,CUTDIR,RPM,ZSPEED,VUNCUT,VOFFSET", "1,1,1,2,100,0,200,1,0,0,0,0,0", "2,1,1,3,150,1,250,2,0,0,0,0,0"})
-        File.WriteAllLines(Path.Combine(root, "S1", "MyCondSet.csv"), {"CONDNO," & String.Join(",", Enumerable.Range(2, 69).Select(Function(i) "F" & i)), "1," & String.Join(",", Enumerable.Repeat("0", 69)), "2," & String.Join(",", Enumerable.Repeat("5", 69))})
+        ' The series folder as Camlink2 saves it: every row ends with a comma.
+        File.WriteAllLines(Path.Combine(root, "S1", "OutputConditionNameData.csv"), {"CONDNO,CONDNAME", "1,Paper,", "2,Cardboard,"})
+        File.WriteAllLines(Path.Combine(root, "S1", "Conditions.csv"), {"CONDNO,UNIT,TOOLNO,CUTTERNO,CUTPRESS,CUTDOWN,CUTSPEED,CUTCOUNT,CUTDIR,RPM,ZSPEED,VUNCUT,VOFFSET", "1,1,1,2,100,0,200,1,0,0,0,0,0,", "2,1,1,3,150,1,250,2,0,0,0,0,0,"})
+        File.WriteAllLines(Path.Combine(root, "S1", "MyCondSet.csv"), {"CONDNO," & String.Join(",", Enumerable.Range(2, 69).Select(Function(i) "F" & i)), "1," & String.Join(",", Enumerable.Repeat("0", 69)) & ",", "2," & String.Join(",", Enumerable.Repeat("5", 69)) & ","})
         ' As KihonDB_Load sets them: the settings folder ends with a separator.
         form.EsMyDocFolder = root & Path.DirectorySeparatorChar
         form.EsMyDocPlotterFolder = Path.Combine(root, "S1")
