@@ -649,6 +649,7 @@ Public Class MigTool_frm
                 NewLine = NewLine & "," & "0"       ''New @@@PH3 ver4.00
                 NewLine = NewLine & "," & "0"       ''New 
                 NewLine = NewLine & "," & "0"       ''New 
+                NewLine = NewLine & String.Concat(Enumerable.Repeat(",0", JokenColNum_New - 11))  ''New: the fields the new title has beyond these
                 PrintLine(1, NewLine)
 
             Next
@@ -698,6 +699,7 @@ Public Class MigTool_frm
                 NewLine = NewLine & "," & "0"       ''New
                 NewLine = NewLine & "," & "0"       ''New
                 NewLine = NewLine & "," & "0"       ''New
+                NewLine = NewLine & String.Concat(Enumerable.Repeat(",0", JokenColNum_New - 11))  ''New: the fields the new title has beyond these
                 PrintLine(1, NewLine)
 
             Next
@@ -1100,6 +1102,7 @@ Public Class MigTool_frm
                 NewLine = NewLine & "," & "0"       ''New                    '@@@PH3 ver5.20
 
 
+                NewLine = NewLine & String.Concat(Enumerable.Repeat(",0", CondSetColNum_New - 56))  ''New: the fields the new title has beyond these
                 PrintLine(1, NewLine)
 
             Next
@@ -1195,6 +1198,7 @@ Public Class MigTool_frm
                 NewLine = NewLine & "," & "0"       ''New                    '@@@PH3 ver5.20
 
 
+                NewLine = NewLine & String.Concat(Enumerable.Repeat(",0", CondSetColNum_New - 56))  ''New: the fields the new title has beyond these
                 PrintLine(1, NewLine)
             Next
             FileClose(1)

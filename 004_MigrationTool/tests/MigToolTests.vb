@@ -104,6 +104,25 @@ Public Class MigToolTests
         Assert.Equal({"215", "228", "234", "235"}, {last(Array.IndexOf(title, "SITAFLAG")), last(Array.IndexOf(title, "Unit2DEG1")), last(Array.IndexOf(title, "CircleCutCountDiameter")), last(Array.IndexOf(title, "CircleCutCountPlusCutTimes"))})
     End Sub
 
+    ''' <summary>With the shipped MGTool.CFG, into a series folder as Camlink2 saves it: its templates' titles, every row ending with a comma.</summary>
+    <Fact>
+    Public Sub ShippedSettingsMigrateIntoTheFolderCamlink2Wrote()
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "MGTool.CFG"), Path.Combine(tmp, "MigrationTool", "MGTool.CFG"))
+        SubRoutine.CFGFileRead()
+        Dim title = Function(name As String) File.ReadLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DataBase", name)).First()
+        Dim rows As New Dictionary(Of String, String) From {{"Conditions.csv", "1,0,319,0,60,0,10,1,0,0,0,0,0,"}, {"MyCondSet.csv", "1," & String.Join(",", Enumerable.Repeat("7", 69)) & ","}, {"OutputConditionNameData.csv", "1,Vinyl A,"}}
+        For Each row In rows
+            File.WriteAllLines(Path.Combine(Directory.CreateDirectory(Path.Combine(settings, series)).FullName, row.Key), {title(row.Key), row.Value})
+        Next
+        Migrate()
+        For Each row In rows
+            Assert.Equal({title(row.Key), row.Value.TrimEnd(","c)}, Lines(row.Key).Take(2))
+        Next
+        ' Migrated rows have every field of the new titles.
+        Assert.Equal("2,1,1,2,100,0,200,1,0,0,0,0,0", Lines("Conditions.csv")(2))
+        Assert.Equal(70, Lines("MyCondSet.csv")(2).Split(","c).Length)
+    End Sub
+
     <Fact>
     Public Sub SettingsFileOverridesTheDefaultsItNames()
         File.WriteAllLines(Path.Combine(tmp, "MigrationTool", "MGTool.CFG"), {"[System]", "Version=2.0.0", "[Setting]", "PenTitle_Old=PENNO,PENNAME", "PenColNum_Old=2", "[MyPens]", "HEIGHT=No"})
