@@ -374,15 +374,17 @@ Public Function oldDXF_GetLayerID(name As String) As Short
 
     For i = 0 To DXFreadL.Length - 1 Step 1
 
-        ' The name must match exactly and case-sensitively. The function returns -1 when there is
-        ' no match.
+        ' The name must match exactly and case-sensitively. A name no LAYER table gave (an R12 file
+        ' may have no TABLES section) is added to the list.
         If name.Equals(DXFreadL(i).Name) Then
             Return i
         End If
 
     Next
 
-    Return -1
+    ReDim Preserve DXFreadL(DXFreadL.Length)
+    DXFreadL(DXFreadL.Length - 1).Name = name
+    Return DXFreadL.Length - 1
 
 End Function
 
