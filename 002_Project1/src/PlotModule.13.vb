@@ -242,32 +242,18 @@ Partial Module PlotModule
 
         Do While GroupHead <> System.IntPtr.Zero
             GetGroup2(groupData, GroupHead)
-            If groupData.uiGroupID = 0 Then
-                'グループリンクならば'Mimデータアドレスは指定された
+            ' Every group, grouped shapes of several layers too, is counted per element layer.
+            mimAdr = groupData.Lpstart
 
-                mimAdr = groupData.Lpstart
-
-                Do While mimAdr <> System.IntPtr.Zero
-                    GetMim2(mimHeader, mimAdr)
-
-                    ' sCounter is indexed by layer ID, while cCount is indexed by table position.
-                    ' Every layer ID in the drawing must be below the layer table count, or this
-                    ' index is out of range.
-                    sCounter(mimHeader.uiLayerID) = sCounter(mimHeader.uiLayerID) + 1
-                    mimAdr = mimHeader.Lpafter
-                Loop
-            Else
-                'mimデータのアドレスはグループデータから得られる
-
-                mimAdr = groupData.Lpstart
+            Do While mimAdr <> System.IntPtr.Zero
                 GetMim2(mimHeader, mimAdr)
 
-                ' A real group is credited to the layer of its first element only. This matches
-                ' the serial and parallel loops, which stop a group at the first element of
-                ' another layer.
-                sCounter(mimHeader.uiLayerID) = sCounter(mimHeader.uiLayerID) + _
-                                                         groupData.uiCount
-            End If
+                ' sCounter is indexed by layer ID, while cCount is indexed by table position.
+                ' Every layer ID in the drawing must be below the layer table count, or this
+                ' index is out of range.
+                sCounter(mimHeader.uiLayerID) = sCounter(mimHeader.uiLayerID) + 1
+                mimAdr = mimHeader.Lpafter
+            Loop
 
             GroupHead = groupData.Lpafter
         Loop
@@ -435,16 +421,11 @@ Partial Module PlotModule
 
                     GetMim2(mimHeader, mimAdr)
 
-                    ' A group with ID 0 is a loose chain of elements from mixed layers, so foreign
-                    ' ones are stepped over. Any other group is taken to lie on one layer, so the
-                    ' first mismatch ends it. Skipped elements still use up one of the group's
-                    ' uiCount turns.
+                    ' A group may hold elements of several layers (group 0, or shapes grouped
+                    ' across layers), so foreign ones are stepped over. Skipped elements still
+                    ' use up one of the group's uiCount turns.
                     If currentLayerID <> mimHeader.uiLayerID Then
-                        If currentGroupID = 0 Then
-                            mimAdr = mimHeader.Lpafter
-                        Else
-                            Exit For
-                        End If
+                        mimAdr = mimHeader.Lpafter
                         Continue For
                     End If
 
@@ -767,14 +748,8 @@ Partial Module PlotModule
                             GetMim2(mimHeader, mimAdr)
 
                             If currentLayerID <> mimHeader.uiLayerID Then
-                                If currentGroupID = 0 Then
-                                    mimAdr = mimHeader.Lpafter
-                                    Continue For
-                                Else
-                                    Exit For
-
-                                End If
-
+                                mimAdr = mimHeader.Lpafter
+                                Continue For
                             End If
 
                             If EfTestComp = True Then
