@@ -1017,9 +1017,8 @@ Partial Module debug_m
     End Sub
 
     ''' <summary>
-    ''' Undoes user reordering (OrderChanged = 1, set by SetPointer): in every group holding such a
-    ''' contour, the contents go back into drawing order (by their first element) and the marks are
-    ''' cleared.
+    ''' Clears the marks of user reordering (OrderChanged = 1, set by SetPointer) before an output;
+    ''' the order the user set is kept, so the output follows it.
     ''' </summary>
     Public Function OrderInit(ByRef lpctrdata As Memorytable) As Boolean
         For Each gp As IntPtr In AllGroups(lpctrdata)
@@ -1031,7 +1030,7 @@ Partial Module debug_m
                 contents.Add(RdMim(mp))
             Next
             If Not contents.Any(Function(m) m.OrderChanged <> 0) Then Continue For
-            Dim order As List(Of M_MinData) = contents.OrderBy(Function(m) m.Lpstart.ToInt64).ToList()
+            Dim order As List(Of M_MinData) = contents
             For i As Integer = 0 To slots.Count - 1
                 Dim keep As M_MinData = RdMim(slots(i))
                 Dim m As M_MinData = order(i)
