@@ -26,7 +26,7 @@ Public Class MenuEditTests
             LayerDataEdit.addLayerTable(debug_m.Eizumenid)
             Dim l As debug_m.LayerTable
             l.Initialize()
-            l.layerName = "0"
+            l.layerName = "0" : l.working = True
             debug_m.layerTableData(debug_m.Eizumenid).Add(l)
         End If
         ' A fresh drawing for each test.

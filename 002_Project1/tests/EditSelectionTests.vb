@@ -1,0 +1,83 @@
+Imports System.Windows.Forms
+Imports Project1
+
+''' <summary>
+''' Runs in MenuEditTests (same start-up and drawing: the 10 mm square and the line (30,0)-(50,0), all
+''' selected): select all, mirror, move to layer and group each layer, double-line check. Their
+''' dialogs and message boxes are answered by SettingsTests.RunDialog's steps.
+''' </summary>
+Partial Public Class MenuEditTests
+    ''' <summary>A step that presses the button captioned text (Yes, No, OK) of the message box on top.</summary>
+    Friend Shared Function Answer(text As String) As Func(Of Form, Boolean)
+        Return Function(top As Form)
+                   Dim b = top.Controls.OfType(Of Button)().FirstOrDefault(Function(c) c.Text.Replace("&", "") = text)
+                   If b Is Nothing Then Return False
+                   top.BeginInvoke(Sub() b.PerformClick())
+                   Return True
+               End Function
+    End Function
+
+    <Fact>
+    Public Sub SelectAll_TakesEveryShapeOutsideAnEditMode()
+        Edit_m.GlobalIni()
+        main.selectall_edit_menu.PerformClick()
+        Assert.Equal(2, Edit_m.SeekCount)
+
+        ' During an edit mode it refuses.
+        main.move_edit_menu.PerformClick()
+        Edit_m.SeekCount = 0
+        SettingsTests.RunDialog(Sub() main.selectall_edit_menu.PerformClick(), Answer("OK"))
+        Assert.Equal(0, Edit_m.SeekCount)
+    End Sub
+
+    <Fact>
+    Public Sub MirrorLeftRight_FlipsTheSelectionInItsBox()
+        SettingsTests.RunDialog(Sub() main.mirror_edit_menu.PerformClick(),
+            SettingsTests.OnTop(Of MirrorSetDlg)(Sub(d)
+                                                     d.Option2.Checked = True
+                                                     d.OKButton.PerformClick()
+                                                 End Sub))
+        ' Each shape turns over top to bottom in its own box: the square's bottom edge is now its top.
+        Assert.Equal({0.0F, 10.0F, 10.0F, 10.0F}, Lines()(0))
+        Assert.Equal({30.0F, 0.0F, 50.0F, 0.0F}, Lines()(4))
+    End Sub
+
+    <Fact>
+    Public Sub MoveToLayer_ThenGroupEachLayer()
+        Dim layer1 As debug_m.LayerTable
+        layer1.Initialize()
+        layer1.layerID = 1 : layer1.layerName = "1"
+        debug_m.layerTableData(debug_m.Eizumenid).Add(layer1)
+        LayerDataEdit.createLayerFromLayerID(1, debug_m.Eizumenid)     ' as LayerDialog's OK makes a new layer
+        Try
+            Edit_m.GlobalIni()
+            Click(40, 0)                ' the line
+            SettingsTests.RunDialog(Sub() main.LayerMove_edit_menu.PerformClick(),
+                SettingsTests.OnTop(Of LayerMoveDialog)(Sub(d)
+                                                            d.ComboBox_LayerName.SelectedIndex = 1
+                                                            d.Button_OK.PerformClick()
+                                                        End Sub))
+            Edit_m.GlobalIni()
+            SettingsTests.RunDialog(Sub() main.LayerGroup_edit_menu.PerformClick(), Answer("Yes"))
+            Dim groups = debug_m.AllGroups(debug_m.Etmemory(debug_m.Eizumenid)).Select(Function(p) debug_m.RdGrp(p)).Where(Function(g) g.uiCount > 0).ToList()
+            Assert.Equal(2, groups.Count)
+            Assert.DoesNotContain(groups, Function(g) g.uiGroupID = 0)
+            Dim layers = groups.Select(Function(g) debug_m.RdEle(debug_m.RdMim(g.Lpstart).Lpstart).uiLayerID).ToList()
+            Assert.Equal({0S, 1S}, layers.OrderBy(Function(l) l))
+        Finally
+            debug_m.layerTableData(debug_m.Eizumenid).RemoveAt(1)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DoubleLineCheck_DeletesTheCopiesLaidOnTop()
+        main.wincopy_edit_menu.PerformClick()
+        main.past_edit_menu.PerformClick()
+        Assert.Equal(10, Lines().Count)
+        SettingsTests.RunDialog(Sub() main.DoubleLine_edit_menu.PerformClick(), Answer("Yes"))
+        Assert.Equal(5, Lines().Count)
+
+        SettingsTests.RunDialog(Sub() main.DoubleLine_edit_menu.PerformClick(), Answer("OK"))
+        Assert.Equal(5, Lines().Count)
+    End Sub
+End Class
