@@ -10,6 +10,7 @@ Partial Public Class MenuEditTests
     ''' <summary>A step that presses the button captioned text (Yes, No, OK) of the message box on top.</summary>
     Friend Shared Function Answer(text As String) As Func(Of Form, Boolean)
         Return Function(top As Form)
+                   If top.GetType().Name <> "MessageBoxForm" Then Return False
                    Dim b = top.Controls.OfType(Of Button)().FirstOrDefault(Function(c) c.Text.Replace("&", "") = text)
                    If b Is Nothing Then Return False
                    top.BeginInvoke(Sub() b.PerformClick())

@@ -1,0 +1,52 @@
+Imports Project1
+
+''' <summary>
+''' Runs in MenuEditTests (same start-up and drawing, scale 1, origin at 20, 20 mm): the view menu's
+''' zoom, fit, pan and grid.
+''' </summary>
+Partial Public Class MenuEditTests
+    <Fact>
+    Public Sub ZoomInByClick_FitDrawingAndWorkArea_Pan()
+        Dim id = debug_m.Eizumenid
+        main.zoomup_view_menu.PerformClick()
+        Click(5, 5)
+        Assert.Equal(0.5F, M_main.SsRitu)
+
+        main.all_view_menu.PerformClick()
+        Dim fit = M_main.SsRitu
+        main.allW_view_menu.PerformClick()          ' the 600 x 400 mm work area is larger than the drawing
+        Assert.True(M_main.SsRitu > fit, M_main.SsRitu & " " & fit)
+
+        Dim x = M_main.jele3(id).Kitenx, y = M_main.jele3(id).Kiteny
+        main.left_move_view_menu.PerformClick()
+        main.down_move_view_menu.PerformClick()
+        Assert.Equal({x + 20, y + 20}, {M_main.jele3(id).Kitenx, M_main.jele3(id).Kiteny})
+    End Sub
+
+    <Fact>
+    Public Sub GridDialog_NeedsASpacingAndThenPansByIt()
+        Dim id = debug_m.Eizumenid
+        Try
+            SettingsTests.RunDialog(Sub() main.grid_view_menu.PerformClick(),
+                SettingsTests.OnTop(Of Gridsettei)(Sub(d)
+                                                       d.Check2.CheckState = Windows.Forms.CheckState.Checked     ' as a click does; it also enables the grid
+                                                       d.Text1.Text = "0"
+                                                       d.Command1.PerformClick()
+                                                   End Sub),
+                Answer("OK"),
+                SettingsTests.OnTop(Of Gridsettei)(Sub(d)
+                                                       d.Text1.Text = "5"
+                                                       d.Text2.Text = "4"
+                                                       d.Command1.PerformClick()
+                                                   End Sub))
+            Assert.True(M_main.jele3(id).Grid_ONOFF)
+            Assert.True(M_main.jele3(id).Grid_Ctl)
+            Dim x = M_main.jele3(id).Kitenx
+            main.left_move_view_menu.PerformClick()
+            Assert.Equal(x + 5, M_main.jele3(id).Kitenx)
+        Finally
+            M_main.jele3(id).Grid_ONOFF = False
+            M_main.jele3(id).Grid_Ctl = False
+        End Try
+    End Sub
+End Class
