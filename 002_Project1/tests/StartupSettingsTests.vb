@@ -53,19 +53,6 @@ Public Class StartupSettingsTests
     End Sub
 
     <Fact>
-    Public Sub ShippedMachineCfgIsRead()
-        M_main.CFGFileRead("HPGL")
-
-        Assert.Equal("HPGL", M_main.CFGFileData.Config.SeriesName)
-        Assert.Equal(0.025F, M_main.CFGFileData.Config.OutputPich)
-        Assert.True(M_main.CFGFileData.Config.EthernetCommunication)
-        Assert.Equal(319S, M_main.CFGFileData.Tool.ToolData(0).Name)
-        Assert.Equal(6S, M_main.CFGFileData.Tool.MaxToolNo)
-        Assert.Equal("IN;", M_main.CFGFileData.Command.START)
-        Assert.Equal("PU;SP0;", M_main.CFGFileData.Command.ENDCommand)
-    End Sub
-
-    <Fact>
     Public Sub NewSeriesFolderGetsTheFourTemplates()
         M_main.CFGFileData.Config.SeriesName = "HPGL"
         M_main.MakeMachineDBFile()

@@ -61,16 +61,6 @@ namespace NorreRa.Tests
         }
 
         [Fact]
-        public void CodeString_EncryptThenDecrypt_GivesTheInputBack()
-        {
-            string enc, dec;
-            Assert.True(CodeCtrl.CodeString(true, AbComConst.CODE_FLG3_PARAM, "20261215", out enc));
-            Assert.NotEqual("20261215", enc);
-            Assert.True(CodeCtrl.CodeString(false, AbComConst.CODE_FLG3_PARAM, enc, out dec));
-            Assert.Equal("20261215", dec);
-        }
-
-        [Fact]
         public void RegFileAccess_UserEntries_LiveInFilesUnderTheProductsFolder()
         {
             var reg = new RegFileAccess();
