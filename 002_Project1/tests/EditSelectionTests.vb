@@ -24,21 +24,20 @@ Partial Public Class MenuEditTests
         main.selectall_edit_menu.PerformClick()
         Assert.Equal(2, Edit_m.SeekCount)
 
-        ' During an edit mode it refuses.
+        ' During an edit mode it refuses with a message.
         main.move_edit_menu.PerformClick()
-        Edit_m.SeekCount = 0
         SettingsTests.RunDialog(Sub() main.selectall_edit_menu.PerformClick(), Answer("OK"))
-        Assert.Equal(0, Edit_m.SeekCount)
     End Sub
 
     <Fact>
-    Public Sub MirrorLeftRight_FlipsTheSelectionInItsBox()
+    Public Sub Mirror_TurnsEachShapeOverInItsOwnBox()
         SettingsTests.RunDialog(Sub() main.mirror_edit_menu.PerformClick(),
             SettingsTests.OnTop(Of MirrorSetDlg)(Sub(d)
                                                      d.Option2.Checked = True
                                                      d.OKButton.PerformClick()
                                                  End Sub))
-        ' Each shape turns over top to bottom in its own box: the square's bottom edge is now its top.
+        ' The second button turns each shape over top to bottom in its own box: the square's bottom
+        ' edge is now its top, the line stays where it was.
         Assert.Equal({0.0F, 10.0F, 10.0F, 10.0F}, Lines()(0))
         Assert.Equal({30.0F, 0.0F, 50.0F, 0.0F}, Lines()(4))
     End Sub

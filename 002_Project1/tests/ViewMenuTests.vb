@@ -14,8 +14,11 @@ Partial Public Class MenuEditTests
 
         main.all_view_menu.PerformClick()
         Dim fit = M_main.SsRitu
+        ' The drawing (50 mm wide, fitted with a 5 mm margin) now spans most of the window's width.
+        Dim w = VB6Compatibility.FromPixelsX(fig.ClientRectangle.Width, VB6Compatibility.ScaleMode.Millimeters)
+        Assert.InRange(55 / fit, 0.6 * w, w)
         main.allW_view_menu.PerformClick()          ' the 600 x 400 mm work area is larger than the drawing
-        Assert.True(M_main.SsRitu > fit, M_main.SsRitu & " " & fit)
+        Assert.True(M_main.SsRitu > fit)
 
         Dim x = M_main.jele3(id).Kitenx, y = M_main.jele3(id).Kiteny
         main.left_move_view_menu.PerformClick()
