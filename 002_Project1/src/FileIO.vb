@@ -741,46 +741,6 @@ Partial Module debug_m
         Return True
     End Function
 
-    ''' <summary>Copies each listed group, with its contours and elements, moved by (Dx, Dy), as a new group.</summary>
-    Public Function CopyData(ByRef lpctrdata As Memorytable, ByVal lpGroupdata As IntPtr, ByVal uiCount2 As Short, ByVal Dx As Single, ByVal Dy As Single) As Boolean
-        Dim groups As New List(Of IntPtr)
-        ReadPtrArray(lpGroupdata, uiCount2, groups)
-        For Each gp As IntPtr In groups
-            Dim src As M_GroupData = RdGrp(gp)
-            Dim g As M_GroupData
-            g.Initialize()
-            g.uiGroupID = CShort(lpctrdata.Gid + 1)
-            Dim ngp As IntPtr = NewGroupRecord(lpctrdata, g)
-            If ngp = IntPtr.Zero Then Return False
-            For Each mp As IntPtr In GroupMims(src)
-                Dim sm As M_MinData = RdMim(mp)
-                Dim m As M_MinData
-                m.Initialize()
-                m.uiGroupID = g.uiGroupID
-                m.uiLayerID = sm.uiLayerID
-                Dim nmp As IntPtr = MemTake(lpctrdata, SzMim)
-                If nmp = IntPtr.Zero Then Return False
-                Dim prevE As IntPtr = IntPtr.Zero
-                For Each ep As IntPtr In MimElements(sm)
-                    Dim e As DataElement = MovedElement(RdEle(ep), Dx + src.OfsetX, Dy + src.OfsetY)
-                    e.uiGroupID = g.uiGroupID
-                    prevE = NewElementAfter(lpctrdata, prevE, e)
-                    If prevE = IntPtr.Zero Then Return False
-                    If m.uiCount = 0 Then m.Lpstart = prevE
-                    m.uiCount += 1S
-                Next
-                WrMim(nmp, m)
-                ResetMimBounds(nmp)
-                LinkMimToGroup(ngp, nmp)
-                LinkMimToLayer(lpctrdata, nmp, True)
-                lpctrdata.Boc = nmp
-                lpctrdata.cID += 1
-            Next
-            ResetGroupBounds(ngp, False)
-        Next
-        Return True
-    End Function
-
     Friend Function MovedElement(ByVal e As DataElement, ByVal dx As Single, ByVal dy As Single) As DataElement
         e.X1 += dx
         e.Y1 += dy
@@ -947,30 +907,6 @@ Partial Module debug_m
             tails(m.uiLayerID) = nmp
         Next
         lpctrdata = nt
-        Return True
-    End Function
-
-    ''' <summary>Moves the group's contours into group 0 and marks the group deleted.</summary>
-    Public Function UnGroup(ByRef lpctrdata As Memorytable, ByVal p1 As IntPtr) As Boolean
-        If p1 = IntPtr.Zero Then Return False
-        Dim g As M_GroupData = RdGrp(p1)
-        If g.uiGroupID = 0 OrElse g.LinkCopySourceGroupID <> 0 Then Return False
-        Dim zp As IntPtr = FindGroup(lpctrdata, 0)
-        If zp = IntPtr.Zero Then
-            Dim z As M_GroupData
-            z.Initialize()
-            zp = NewGroupRecord(lpctrdata, z)
-            If zp = IntPtr.Zero Then Return False
-        End If
-        For Each mp As IntPtr In GroupMims(g)
-            UnlinkMimFromGroup(p1, mp)
-            SetMimGroupId(mp, 0)
-            LinkMimToGroup(zp, mp)
-        Next
-        g = RdGrp(p1)
-        g.uiCount = -1
-        WrGrp(p1, g)
-        ResetGroupBounds(zp, False)
         Return True
     End Function
 

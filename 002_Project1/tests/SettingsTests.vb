@@ -36,6 +36,11 @@ Public Class SettingsTests
     Private Shared stepError As Exception
 
     Private Shared Sub RunDialog(ByVal dialog As Form, ByVal ParamArray steps() As Func(Of Form, Boolean))
+        RunModal(Sub() dialog.ShowDialog(), steps)
+    End Sub
+
+    ''' <summary>Runs show, which opens modal dialogs, with the steps answering them (as RunDialog).</summary>
+    Friend Shared Sub RunModal(ByVal show As Action, ByVal ParamArray steps() As Func(Of Form, Boolean))
         Dim queue As New Queue(Of Func(Of Form, Boolean))(steps)
         stepError = Nothing
         Dim started = DateTime.Now
@@ -56,14 +61,14 @@ Public Class SettingsTests
                     End If
                 End Sub
             tm.Start()
-            dialog.ShowDialog()
+            show()
         End Using
         Assert.Null(stepError)
         Assert.Empty(queue)
     End Sub
 
     ''' <summary>A step for a form of type T: when it is on top and ready, act runs there once.</summary>
-    Private Shared Function OnTop(Of T As Form)(ByVal act As Action(Of T), Optional ByVal ready As Func(Of T, Boolean) = Nothing) As Func(Of Form, Boolean)
+    Friend Shared Function OnTop(Of T As Form)(ByVal act As Action(Of T), Optional ByVal ready As Func(Of T, Boolean) = Nothing) As Func(Of Form, Boolean)
         Return Function(top As Form)
                    If Not TypeOf top Is T Then Return False
                    Dim f = DirectCast(top, T)

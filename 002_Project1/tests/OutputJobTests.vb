@@ -1,0 +1,75 @@
+Imports System.Windows.Forms
+Imports Project1
+
+''' <summary>
+''' Runs in MenuEditTests (same start-up and drawing): the output and settings menu jobs, through
+''' their menu items, with their dialogs answered as SettingsTests answers them. The plotter ports
+''' are the stand-ins' files under CAMLINK_PORT_DIR.
+''' </summary>
+Partial Public Class MenuEditTests
+    Private Shared ReadOnly portDir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "ports")
+
+    ''' <summary>
+    ''' The HPGL machine on the given port, with the drawing's layer 0 cut by condition 1 of the
+    ''' series database. Returns the file that stands for the port.
+    ''' </summary>
+    Private Shared Function Plotter(ByVal portType As String, ByVal portName As String) As String
+        PlotModule.EsMyDocFolder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "CAMLINK2")
+        M_main.CFGFileRead("HPGL")
+        Dim series = Path.Combine(PlotModule.EsMyDocFolder, "HPGL")
+        If File.ReadAllLines(Path.Combine(series, "Conditions.csv")).Length = 1 Then
+            File.AppendAllText(Path.Combine(series, "Conditions.csv"), "1,0,319,0,100,0,10,1,0,0,0,0,0," & vbCrLf)
+            File.AppendAllText(Path.Combine(series, "MyCondSet.csv"), "1,3,360" & String.Concat(Enumerable.Repeat(",0", 67)) & vbCrLf)
+            File.AppendAllText(Path.Combine(series, "OutputConditionNameData.csv"), "1,Felt," & vbCrLf)
+        End If
+        Dim l = debug_m.layerTableData(debug_m.Eizumenid)(0)
+        l.conditionID = 1
+        debug_m.layerTableData(debug_m.Eizumenid)(0) = l
+        Environment.SetEnvironmentVariable("CAMLINK_PORT_DIR", portDir)
+        Dim port = Path.Combine(portDir, If(portType = "Serial", "", portType), portName)
+        Directory.CreateDirectory(Path.GetDirectoryName(port))
+        File.WriteAllText(port, "")
+        With M_main.INIFileData.Communication
+            .PortType = portType : .PortName = portName : .Baudrate = 9600 : .DataBit = 8
+        End With
+        Return port
+    End Function
+
+    ''' <summary>A step that answers the file dialog with the given path (its name box, then its Open/Save button).</summary>
+    Private Shared Function FileChosen(ByVal dialog As FileDialog, ByVal fileName As String) As Func(Of Form, Boolean)
+        Return Function(top As Form)
+                   If Not top.GetType().Name = "DialogForm" Then Return False
+                   Dim field = Function(n As String) GetType(FileDialog).GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialog)
+                   top.BeginInvoke(Sub()
+                                       DirectCast(field("fileNameComboBox"), ComboBox).Text = fileName
+                                       DirectCast(field("openSaveButton"), Button).PerformClick()
+                                   End Sub)
+                   Return True
+               End Function
+    End Function
+
+    Private Shared Function Show(ByVal top As Form) As Boolean
+        Console.WriteLine("TOP " & top.GetType().FullName & " " & top.Text)
+        Return False
+    End Function
+
+    <Fact>
+    Public Sub PlotterOutput_ToLanUsbAndFile()
+        Dim sent = "IN;PU;SP10;FS 100, 10;VS10;PU 0, 0;PD 400, 0;PD 400, 400;PD 0, 400;PD 0, 0;PU;PU 1200, 0;PD 2000, 0;PU;SP0;"
+        For Each link In {"LAN", "USB"}
+            Dim port = Plotter(link, "plotter1")
+            SettingsTests.RunModal(Sub() main.outpurotta_out_menu.PerformClick(),
+                SettingsTests.OnTop(Of PlotFrm)(Sub(f) f.Output_Button.PerformClick()),
+                SettingsTests.OnTop(Of RetryPlot)(Sub(f) f.btnNo.PerformClick()))
+            Assert.Equal(sent, File.ReadAllText(port))
+        Next
+        Dim plt = Path.Combine(portDir, "out.plt")
+        SettingsTests.RunModal(Sub() main.outpurotta_out_menu.PerformClick(),
+            SettingsTests.OnTop(Of PlotFrm)(Sub(f)
+                                                f.OutputFile_Check.Checked = True
+                                                f.Output_Button.PerformClick()
+                                            End Sub),
+            FileChosen(main.ComD1Save, plt))
+        Assert.StartsWith(sent, File.ReadAllText(plt).Replace(vbCrLf, ""))   ' one command or more a line
+    End Sub
+End Class
