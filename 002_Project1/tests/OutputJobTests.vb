@@ -48,6 +48,11 @@ Partial Public Class MenuEditTests
                End Function
     End Function
 
+    ''' <summary>A click on a control that has no PerformClick (a picture).</summary>
+    Private Shared Sub Clicked(ByVal c As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
     Private Shared Function Show(ByVal top As Form) As Boolean
         Console.WriteLine("TOP " & top.GetType().FullName & " " & top.Text)
         Return False
@@ -71,5 +76,56 @@ Partial Public Class MenuEditTests
                                             End Sub),
             FileChosen(main.ComD1Save, plt))
         Assert.StartsWith(sent, File.ReadAllText(plt).Replace(vbCrLf, ""))   ' one command or more a line
+    End Sub
+    <Fact>
+    Public Sub CutArea_MovesTheHeadToTheDrawingsCornersPlusTheOffset()
+        Dim port = Plotter("LAN", "plotter1")
+        SettingsTests.RunModal(Sub() main.outpurotta_out_menu.PerformClick(),
+            SettingsTests.OnTop(Of PlotFrm)(Sub(f)
+                                                f.OffsetSettingX_Text.Text = "5"
+                                                f.CutArea_Button.PerformClick()
+                                            End Sub),
+            SettingsTests.OnTop(Of CutArea)(Sub(f)
+                                                Clicked(f.TopRight)
+                                                Clicked(f.BottomLeft)
+                                                f.Command5.PerformClick()
+                                            End Sub),
+            SettingsTests.OnTop(Of PlotFrm)(Sub(f) f.Cancel_Button.PerformClick()))
+        ' The drawing spans (0, 0) to (50, 10) mm; 0.025 mm units, 5 mm added to X.
+        Assert.Equal("IN;SP0;PU 2200, 400;PD;SP0;PU 200, 0;PD;PU;SP0;", File.ReadAllText(port))
+    End Sub
+
+    Private Shared Sub Key(ByVal k As Keys)
+        GetType(Form1).GetMethod("Form1_KeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(fig, {fig, New KeyEventArgs(k)})
+    End Sub
+
+    Private Shared Function Snap() As Drawing.Bitmap
+        Return New Drawing.Bitmap(fig.BackgroundImage)
+    End Function
+
+    ''' <summary>Where two pictures of the window differ: leftmost and rightmost X, in drawing mm.</summary>
+    Private Shared Function ChangedX(ByVal a As Drawing.Bitmap, ByVal b As Drawing.Bitmap) As Single()
+        Dim xs As New List(Of Integer)
+        For x = 0 To a.Width - 1
+            For y = 0 To a.Height - 1
+                If a.GetPixel(x, y) <> b.GetPixel(x, y) Then xs.Add(x)
+            Next
+        Next
+        Return {xs.Min(), xs.Max()}.Select(Function(px) CSng(VB6Compatibility.FromPixelsX(px, VB6Compatibility.ScaleMode.Millimeters)) - M_main.jele3(debug_m.Eizumenid).Kitenx).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub ScreenSimulation_EachKeyDrawsTheNextShape_ThenEnds()
+        main.outscreen_out_menu.PerformClick()
+        Assert.Equal(11.0F, fig.H_flag)
+        Dim s0 = Snap()
+        Key(Keys.Space)
+        Dim s1 = Snap()
+        Dim square = ChangedX(s0, s1)
+        Near(0, square(0)) : Near(10, square(1))
+        Key(Keys.Space)
+        Dim line = ChangedX(s1, Snap())
+        Near(30, line(0)) : Near(50, line(1))
+        Assert.Equal(0.0F, fig.H_flag)          ' the last shape ends the simulation
     End Sub
 End Class
