@@ -128,4 +128,51 @@ Partial Public Class MenuEditTests
         Near(30, line(0)) : Near(50, line(1))
         Assert.Equal(0.0F, fig.H_flag)          ' the last shape ends the simulation
     End Sub
+
+    ''' <summary>A step that answers the message box on top with the given button.</summary>
+    Private Shared Function Answer(ByVal result As DialogResult) As Func(Of Form, Boolean)
+        Return Function(top As Form)
+                   If top.GetType().Name <> "MessageBoxForm" Then Return False
+                   top.BeginInvoke(Sub() top.DialogResult = result)
+                   Return True
+               End Function
+    End Function
+
+    <Fact>
+    Public Sub StartPointAndDirection_OfTheSelectedShape()
+        Edit_m.GlobalIni()
+        Click(5, 0)                     ' the square alone
+        main.start_out_menu.PerformClick()
+        Assert.Equal(18.0F, fig.H_flag)
+        SettingsTests.RunModal(Sub() Click(10, 5), Answer(DialogResult.Yes))
+        ' The square now starts at the clicked (right) side and keeps its order.
+        Assert.Equal({({10.0F, 0, 10, 10}), ({10.0F, 10, 0, 10}), ({0.0F, 10, 0, 0}), ({0.0F, 0, 10, 0})}, Lines().Take(4))
+        Edit_m.GlobalIni()
+        Click(5, 0)
+        main.vectorset_out_menu.PerformClick()
+        Assert.Equal(16.0F, fig.H_flag)
+        Click(10, 5)
+        SettingsTests.RunModal(Sub() Key(Keys.Return), Answer(DialogResult.Yes))
+        ' The marked side is cut the other way; the rest stays.
+        Assert.Equal({({10.0F, 10, 10, 0}), ({10.0F, 10, 0, 10})}, Lines().Take(2))
+    End Sub
+
+    <Fact>
+    Public Sub SplitALine_AtADistanceFromItsEnd()
+        Edit_m.GlobalIni()
+        Click(5, 0)                     ' the square alone
+        main.divideline_out_menu.PerformClick()
+        Assert.Equal(21.0F, fig.H_flag)
+        Click(10, 5)                    ' marks the right side
+        SettingsTests.RunModal(Sub() Key(Keys.Return),
+            SettingsTests.OnTop(Of DivideDialog)(Sub(d)
+                                                     d.OptionLength.Checked = True
+                                                     d.Text1.Text = "3"
+                                                     d.Command1.PerformClick()
+                                                 End Sub),
+            Answer(DialogResult.Yes))
+        ' Split 3 mm from its end point; both parts run from their old ends to the split point.
+        Assert.Equal({({10.0F, 0, 10, 7}), ({10.0F, 10, 10, 7}), ({10.0F, 10, 0, 10})}, Lines().Skip(1).Take(3))
+        Assert.Equal(6, Lines().Count)
+    End Sub
 End Class
