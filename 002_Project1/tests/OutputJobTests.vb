@@ -175,4 +175,44 @@ Partial Public Class MenuEditTests
         Assert.Equal({({10.0F, 0, 10, 7}), ({10.0F, 10, 10, 7}), ({10.0F, 10, 0, 10})}, Lines().Skip(1).Take(3))
         Assert.Equal(6, Lines().Count)
     End Sub
+
+    <Fact>
+    Public Sub RegistrationMarks_AreSentWithTheOutput_UntilTurnedOff()
+        Dim port = Plotter("LAN", "plotter1")
+        SettingsTests.RunModal(Sub() main.tombo_recognition_menu.PerformClick(),
+            SettingsTests.OnTop(Of TomboOption)(Sub(d) d.AcceptButton.PerformClick()))
+        Assert.True(M_main.jele3(debug_m.Eizumenid).TomboInfoStruct.Tomboflag)
+        SettingsTests.RunModal(Sub() main.outpurotta_out_menu.PerformClick(),
+            SettingsTests.OnTop(Of PlotFrm)(Sub(f) f.Output_Button.PerformClick()),
+            SettingsTests.OnTop(Of RetryPlot)(Sub(f) f.btnNo.PerformClick()))
+        ' The marks' distance (the drawing's 50 x 10 mm extent) and the recognition command first.
+        Assert.StartsWith("IN;TD 2000, 400,1;TR5,5;PU;SP10;", File.ReadAllText(port))
+        main.tombo_recognition_menu.PerformClick()
+        Assert.False(M_main.jele3(debug_m.Eizumenid).TomboInfoStruct.Tomboflag)
+    End Sub
+
+    <Fact>
+    Public Sub WorkArea_SetByItsSizeAndAClick_ThenReleased()
+        Dim port = Plotter("LAN", "plotter1")
+        SettingsTests.RunModal(Sub() main.wark_view_menu.PerformClick(),
+            SettingsTests.OnTop(Of WarkSettei)(Sub(d)
+                                                   d.Rect_Option.Checked = True
+                                                   d.Rect_XSize_Text.Text = "100"
+                                                   d.Rect_YSize_Text.Text = "50"
+                                                   d.OK_Button.PerformClick()
+                                               End Sub))
+        Assert.Equal(4.0F, fig.H_flag)
+        Click(-10, -5)                  ' the work area's origin, left of and below the drawing
+        With M_main.jele3(debug_m.Eizumenid)
+            Assert.Equal({-1.0F, 100, 50}, {CSng(.WK_Flag), .WK_HL, .WK_VR})
+        End With
+        SettingsTests.RunModal(Sub() main.outpurotta_out_menu.PerformClick(),
+            SettingsTests.OnTop(Of PlotFrm)(Sub(f) f.Output_Button.PerformClick()),
+            SettingsTests.OnTop(Of RetryPlot)(Sub(f) f.btnNo.PerformClick()))
+        ' The plot is measured from the work area's origin: the square's corner is at (10, 5) mm.
+        Dim corner = File.ReadAllText(port).Split(";"c).First(Function(c) c.StartsWith("PU ")).Substring(3).Split(","c).Select(Function(v) Val(v) * 0.025).ToArray()
+        Near(10, corner(0)) : Near(5, corner(1))
+        main.wark_view_menu.PerformClick()
+        Assert.Equal(0S, M_main.jele3(debug_m.Eizumenid).WK_Flag)
+    End Sub
 End Class
