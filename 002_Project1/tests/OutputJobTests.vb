@@ -25,6 +25,7 @@ Partial Public Class MenuEditTests
         Dim l = debug_m.layerTableData(debug_m.Eizumenid)(0)
         l.conditionID = 1
         debug_m.layerTableData(debug_m.Eizumenid)(0) = l
+        PlotModule.ErXoffset = 0 : PlotModule.ErYoffset = 0   ' the output dialog keeps the last offset
         Environment.SetEnvironmentVariable("CAMLINK_PORT_DIR", portDir)
         Dim port = Path.Combine(portDir, If(portType = "Serial", "", portType), portName)
         Directory.CreateDirectory(Path.GetDirectoryName(port))
@@ -52,11 +53,6 @@ Partial Public Class MenuEditTests
     Private Shared Sub Clicked(ByVal c As Control)
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
     End Sub
-
-    Private Shared Function Show(ByVal top As Form) As Boolean
-        Console.WriteLine("TOP " & top.GetType().FullName & " " & top.Text)
-        Return False
-    End Function
 
     <Fact>
     Public Sub PlotterOutput_ToLanUsbAndFile()
@@ -214,5 +210,87 @@ Partial Public Class MenuEditTests
         Near(10, corner(0)) : Near(5, corner(1))
         main.wark_view_menu.PerformClick()
         Assert.Equal(0S, M_main.jele3(debug_m.Eizumenid).WK_Flag)
+    End Sub
+
+    <Fact>
+    Public Sub OffsetCorrection_IsRoundedAndKept_AndHeldToHalfAMillimetre()
+        SettingsTests.RunModal(Sub() main.henshin_config_menu.PerformClick(),
+            SettingsTests.OnTop(Of HenshinSet)(Sub(d)
+                                                   d.ZengoText.Text = "0.456"
+                                                   d.SayuText.Text = "-0.2"
+                                                   d.OkBtn.PerformClick()
+                                               End Sub))
+        Assert.Equal({0.46F, -0.2F}, {PlotModule.ErHenshinZengo, PlotModule.ErHenshinSayu})
+        SettingsTests.RunModal(Sub() main.henshin_config_menu.PerformClick(),
+            SettingsTests.OnTop(Of HenshinSet)(Sub(d)
+                                                   d.ZengoText.Text = "0.7"
+                                                   d.OkBtn.PerformClick()
+                                               End Sub),
+            Answer(DialogResult.OK),
+            SettingsTests.OnTop(Of HenshinSet)(Sub(d) d.CancelBtn.PerformClick()))
+        Assert.Equal(0.46F, PlotModule.ErHenshinZengo)
+    End Sub
+
+    <Fact>
+    Public Sub SendAPltFile_ToThePlotter()
+        Dim port = Plotter("LAN", "plotter1")
+        Dim plt = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "data", "sample.plt"))
+        SettingsTests.RunModal(Sub() main.outfile_out_menu.PerformClick(), FileChosen(main.ComD1Open, plt))
+        ' The file's commands as they stand, without its line break.
+        Assert.Equal(File.ReadAllText(plt).Trim(), File.ReadAllText(port))
+    End Sub
+
+    <Fact>
+    Public Sub DbBackup_CopiesTheSeriesDatabaseAndTheBladesIntoTheChosenFolder()
+        Plotter("LAN", "plotter1")
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DataBase", "MyPens.csv"), Path.Combine(PlotModule.EsMyDocFolder, "MyPens.csv"), True)
+        Dim backup = Path.Combine(portDir, "backup")
+        Directory.CreateDirectory(backup)
+        SettingsTests.RunModal(Sub() main.DBbackUp_config_menu.PerformClick(), FileChosen(main.ComD1Save, Path.Combine(backup, "MyPens.csv")))
+        For Each name In {"HPGL/Conditions.csv", "HPGL/MyCondSet.csv", "HPGL/OutputConditionNameData.csv", "MyPens.csv"}
+            Dim source = Path.Combine(PlotModule.EsMyDocFolder, If(name = "MyPens.csv", "", "HPGL"), Path.GetFileName(name))
+            Assert.Equal(File.ReadAllText(source), File.ReadAllText(Path.Combine(backup, name)))
+        Next
+    End Sub
+
+    ''' <summary>Programs this test run started whose command line holds the given name: id and command line.</summary>
+    Private Shared Function Children(ByVal name As String) As Dictionary(Of Integer, String)
+        Dim r As New Dictionary(Of Integer, String)
+        For Each d In Directory.GetDirectories("/proc")
+            Dim pid As Integer
+            If Not Integer.TryParse(Path.GetFileName(d), pid) Then Continue For
+            Try
+                Dim parent = File.ReadAllText(Path.Combine(d, "stat")).Split(")"c).Last().Trim().Split(" "c)(1)
+                Dim cmd = File.ReadAllText(Path.Combine(d, "cmdline")).Replace(ChrW(0), " ")
+                If CInt(parent) = Process.GetCurrentProcess().Id AndAlso cmd.Contains(name) Then r(pid) = cmd
+            Catch ex As IOException
+            End Try
+        Next
+        Return r
+    End Function
+
+    <Fact>
+    Public Sub BaseDbAccess_StartsDataBaseOnTheSeries_ThenBringsItForward()
+        Plotter("LAN", "plotter1")      ' a series database as CondSet saves it
+        main.DBaccess_config_menu.PerformClick()
+        Try
+            Dim started = Assert.Single(Children("DataBase.exe"))
+            Assert.EndsWith("DataBase.exe HPGL", started.Value.Trim())
+            ' Its window is found by its title (the other menus then say it is open), and it stays.
+            Dim waited = Stopwatch.StartNew()
+            SettingsTests.RunModal(Sub()
+                                       Do
+                                           Application.DoEvents()
+                                       Loop Until main.CheckBaseDatabaseOpen() OrElse waited.ElapsedMilliseconds > 25000
+                                   End Sub, Answer(DialogResult.OK))
+            Threading.Thread.Sleep(3000)
+            Assert.False(Process.GetProcessById(started.Key).HasExited)
+            main.DBaccess_config_menu.PerformClick()
+            Assert.Single(Children("DataBase.exe"))
+        Finally
+            For Each pid In Children("DataBase.exe").Keys
+                Process.GetProcessById(pid).Kill()
+            Next
+        End Try
     End Sub
 End Class

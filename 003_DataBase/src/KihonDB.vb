@@ -957,6 +957,7 @@ FileErrorMyPens:
         Dim ColNum As Short
         Dim Pos As Short
         Dim Workstr() As String
+        Dim TokenCount As Short
 
         On Error GoTo FileError
         grdCutConditionName.Rows.Insert(0)
@@ -970,7 +971,7 @@ FileErrorMyPens:
 
         While Not EOF(1)
             buf = LineInput(1)
-            Call GetToken(buf, ",", Workstr, ColNum)
+            Call GetToken(buf, ",", Workstr, TokenCount)
             Pos = grdCutConditionName.Rows.Count - 1
             ' Same insertion above the new-row line, keeping the file's order.
             grdCutConditionName.Rows.Insert(Pos)
