@@ -73,6 +73,7 @@ Partial Public Class MenuEditTests
             FileChosen(main.ComD1Save, plt))
         Assert.StartsWith(sent, File.ReadAllText(plt).Replace(vbCrLf, ""))   ' one command or more a line
     End Sub
+
     <Fact>
     Public Sub CutArea_MovesTheHeadToTheDrawingsCornersPlusTheOffset()
         Dim port = Plotter("LAN", "plotter1")
@@ -289,8 +290,13 @@ Partial Public Class MenuEditTests
             Assert.Single(Children("DataBase.exe"))
         Finally
             For Each pid In Children("DataBase.exe").Keys
-                Process.GetProcessById(pid).Kill()
+                Dim p = Process.GetProcessById(pid)
+                p.Kill()
+                p.WaitForExit()
             Next
+            ' Mono's pointer query loops for ever on a window that goes while it runs: let the X
+            ' server drop DataBase's windows before this program touches its own again.
+            Threading.Thread.Sleep(1000)
         End Try
     End Sub
 End Class
