@@ -209,4 +209,28 @@ Public Class MemoryTests
         Assert.Equal(0S, debug_m.RdGrp(gp).LinkCopyCount)
         Assert.Equal(3, debug_m.RdLay(debug_m.FindLayer(debug_m.Etmemory(0), 0)).dataCount)
     End Sub
+
+    <Fact>
+    Public Sub R12WithoutTables_IsReadWithItsThreeLayers()
+        ' An R12 DXF without a TABLES section, read by the old-format reader.
+        Dim f = Path.GetTempFileName()
+        File.WriteAllText(f, String.Join(vbCrLf, ("0 SECTION 2 HEADER 9 $ACADVER 1 AC1009 0 ENDSEC 0 SECTION 2 ENTITIES " &
+            "0 LINE 8 A 10 10 20 10 30 0 11 40 21 10 31 0 0 LINE 8 A 10 40 20 10 30 0 11 40 21 30 31 0 " &
+            "0 LINE 8 A 10 40 20 30 30 0 11 10 21 30 31 0 0 LINE 8 A 10 10 20 30 30 0 11 10 21 10 31 0 " &
+            "0 CIRCLE 8 B 10 70 20 20 30 0 40 10 0 ARC 8 B 10 100 20 20 30 0 40 8 50 0 51 180 " &
+            "0 POLYLINE 8 C 66 1 10 0 20 0 30 0 70 0 0 VERTEX 8 C 10 10 20 50 30 0 0 VERTEX 8 C 10 30 20 60 30 0 " &
+            "0 VERTEX 8 C 10 50 20 50 30 0 0 VERTEX 8 C 10 70 20 60 30 0 0 SEQEND 8 C 0 ENDSEC 0 EOF").Split(" "c)) & vbCrLf)
+        Assert.True((New DXFBase).dxfreadOld(f))
+        File.Delete(f)
+        ' Every one of the iReadcount elements is chained and carries the index of its layer's name.
+        Dim names As New List(Of String)
+        Dim p = debug_m.Etmemory(0).Sof
+        For i = 1 To DXF_m.iReadcount
+            Dim e = debug_m.RdEle(p)
+            Assert.InRange(e.uiLayerID, 0S, CShort(M_main.DXFreadL.Length - 1))
+            names.Add(M_main.DXFreadL(e.uiLayerID).Name)
+            p = e.Lpafter
+        Next
+        Assert.Equal("AAAABBCCC", String.Concat(names))
+    End Sub
 End Class

@@ -59,9 +59,7 @@ Partial Public Class MenuEditTests
         Dim sent = "IN;PU;SP10;FS 100, 10;VS10;PU 0, 0;PD 400, 0;PD 400, 400;PD 0, 400;PD 0, 0;PU;PU 1200, 0;PD 2000, 0;PU;SP0;"
         For Each link In {"LAN", "USB"}
             Dim port = Plotter(link, "plotter1")
-            SettingsTests.RunDialog(Sub() main.outpurotta_out_menu.PerformClick(),
-                SettingsTests.OnTop(Of PlotFrm)(Sub(f) f.Output_Button.PerformClick()),
-                SettingsTests.OnTop(Of RetryPlot)(Sub(f) f.btnNo.PerformClick()))
+            PlotByMenu()
             Assert.Equal(sent, File.ReadAllText(port))
         Next
         Dim plt = Path.Combine(portDir, "out.plt")
@@ -90,6 +88,13 @@ Partial Public Class MenuEditTests
             SettingsTests.OnTop(Of PlotFrm)(Sub(f) f.Cancel_Button.PerformClick()))
         ' The drawing spans (0, 0) to (50, 10) mm; 0.025 mm units, 5 mm added to X.
         Assert.Equal("IN;SP0;PU 2200, 400;PD;SP0;PU 200, 0;PD;PU;SP0;", File.ReadAllText(port))
+    End Sub
+
+    ''' <summary>Output → plotter output, its Output button, and No to the retry question.</summary>
+    Private Shared Sub PlotByMenu()
+        SettingsTests.RunDialog(Sub() main.outpurotta_out_menu.PerformClick(),
+            SettingsTests.OnTop(Of PlotFrm)(Sub(f) f.Output_Button.PerformClick()),
+            SettingsTests.OnTop(Of RetryPlot)(Sub(f) f.btnNo.PerformClick()))
     End Sub
 
     Private Shared Sub Key(ByVal k As Keys)
@@ -179,9 +184,7 @@ Partial Public Class MenuEditTests
         SettingsTests.RunDialog(Sub() main.tombo_recognition_menu.PerformClick(),
             SettingsTests.OnTop(Of TomboOption)(Sub(d) d.AcceptButton.PerformClick()))
         Assert.True(M_main.jele3(debug_m.Eizumenid).TomboInfoStruct.Tomboflag)
-        SettingsTests.RunDialog(Sub() main.outpurotta_out_menu.PerformClick(),
-            SettingsTests.OnTop(Of PlotFrm)(Sub(f) f.Output_Button.PerformClick()),
-            SettingsTests.OnTop(Of RetryPlot)(Sub(f) f.btnNo.PerformClick()))
+        PlotByMenu()
         ' The marks' distance (the drawing's 50 x 10 mm extent) and the recognition command first.
         Assert.StartsWith("IN;TD 2000, 400,1;TR5,5;PU;SP10;", File.ReadAllText(port))
         main.tombo_recognition_menu.PerformClick()
@@ -203,9 +206,7 @@ Partial Public Class MenuEditTests
         With M_main.jele3(debug_m.Eizumenid)
             Assert.Equal({-1.0F, 100, 50}, {CSng(.WK_Flag), .WK_HL, .WK_VR})
         End With
-        SettingsTests.RunDialog(Sub() main.outpurotta_out_menu.PerformClick(),
-            SettingsTests.OnTop(Of PlotFrm)(Sub(f) f.Output_Button.PerformClick()),
-            SettingsTests.OnTop(Of RetryPlot)(Sub(f) f.btnNo.PerformClick()))
+        PlotByMenu()
         ' The plot is measured from the work area's origin: the square's corner is at (10, 5) mm.
         Dim corner = File.ReadAllText(port).Split(";"c).First(Function(c) c.StartsWith("PU ")).Substring(3).Split(","c).Select(Function(v) Val(v) * 0.025).ToArray()
         Near(10, corner(0)) : Near(5, corner(1))

@@ -107,4 +107,61 @@ Public Class PlotOutputTests
         Assert.True(pass.bClosed)
         Assert.Equal(5L, pass.lCount)
     End Sub
+
+    <Fact>
+    Public Sub ShapesOfTwoLayersGrouped_ArePlottedLayerByLayerWholeInTheOutputOrderSet()
+        ' Shapes of two layers grouped together (issue 17), on a fresh memory block.
+        debug_m.GlobalFree(debug_m.Etmemory(0).Som)
+        M_main.First_M_set(debug_m.GlobalAlloc(&H40, &H1000000), &H1000000)
+        debug_m.Etmemory(0).Sol = IntPtr.Zero : debug_m.Etmemory(0).Bol = IntPtr.Zero : debug_m.Etmemory(0).LayerCnt = 0
+        debug_m.Etmemory(0).SamePointWidth = 0.01
+        DXF_m.iReadcount = 0
+        ' Layer 0 (CUT): a 20 mm square at (10, 10); layer 1 (PEN): a circle of radius 10 at (70, 20)
+        ' and a line from (60, 50) to (80, 50). Both layers are output with the comment condition.
+        debug_m.layerTableData.Clear()
+        debug_m.layerTableData.Add(New List(Of debug_m.LayerTable))
+        For Each id As Short In {0S, 1S}
+            Dim l As debug_m.LayerTable
+            l.Initialize()
+            l.layerID = id : l.output = True : l.conditionID = -2
+            debug_m.layerTableData(0).Add(l)
+        Next
+        For Each p In {({1, 10, 10, 30, 10, 0}), ({1, 30, 10, 30, 30, 0}), ({1, 30, 30, 10, 30, 0}), ({1, 10, 30, 10, 10, 0}), ({3, 70, 20, 0, 0, 1}), ({1, 60, 50, 80, 50, 1})}
+            Dim e As debug_m.DataElement
+            e.Initialize()
+            e.uiType = p(0) : e.X1 = p(1) : e.Y1 = p(2) : e.X2 = p(3) : e.Y2 = p(4) : e.uiLayerID = p(5)
+            If e.uiType = 3 Then e.angle = 10
+            DXF_m.Databuff1 = e
+            DXF_m.Mmove.ak()
+        Next
+        Assert.True(debug_m.SortData(debug_m.Etmemory(0), debug_m.Etmemory(0).Sof, DXF_m.iReadcount))
+        ' Grouped as Ch_Group does: a new group, then each contour moved into it.
+        Dim gp As IntPtr, g As debug_m.M_GroupData
+        g.Initialize()
+        Assert.True(MemoryDataEdit.SetNewGroupData(1, gp, g))
+        For Each mp In debug_m.GroupMims(debug_m.RdGrp(debug_m.FindGroup(debug_m.Etmemory(0), 0)))
+            Assert.True(MemoryDataEdit.moveMimDataToGroup(mp, 1))
+        Next
+        ' Output order line, circle, square, set as SetPointer.Edit_Exe does: each slot keeps its
+        ' links and takes the content picked for it, marked; the plotter menu then runs OrderInit.
+        Dim slots = debug_m.GroupMims(debug_m.RdGrp(gp))
+        Dim picked = {slots(2), slots(1), slots(0)}.Select(Function(x) debug_m.RdMim(x)).ToList()
+        For i = 0 To 2
+            Dim keep = debug_m.RdMim(slots(i)), m = picked(i)
+            m.OrderChanged = 1 : m.LpBefore = keep.LpBefore : m.Lpafter = keep.Lpafter
+            m.lpLayerPrev = keep.lpLayerPrev : m.lpLayerNext = keep.lpLayerNext
+            debug_m.WrMim(slots(i), m)
+        Next
+        debug_m.OrderInit(debug_m.Etmemory(0))
+        PlotModule.InitPlot()
+        PlotModule.EfFile = False
+        PlotModule.EfPlotterInitComp = False
+        Assert.True(PlotModule.OutPlotByLayer())
+        PlotModule.PlotAfter()
+        Dim cmds = File.ReadAllText(pltPath).Split({";"c}, StringSplitOptions.RemoveEmptyEntries)
+        ' The square's corner (30, 30) mm; then the line's end (80, 50) mm before the circle about
+        ' (70, 20) mm; at 0.025 mm a unit.
+        Assert.Contains("PD 1200, 1200", cmds)
+        Assert.InRange(Array.IndexOf(cmds, "PD 3200, 2000"), 0, Array.IndexOf(cmds, "AA 2800, 800, 360") - 1)
+    End Sub
 End Class
