@@ -13,8 +13,10 @@ Partial Friend Class Setup
 #Region " Private Methods "
     Private Sub Setup_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         ' Taken before any control is loaded, so it holds INIFileData as it stood when the dialog
-        ' opened.
+        ' opened; the tool and station arrays are copied, as Tool Settings changes them in place.
         SaveINIFileData = INIFileData
+        SaveINIFileData.Plotter.Tool = INIFileData.Plotter.Tool.Clone()
+        SaveINIFileData.Plotter.Station = INIFileData.Plotter.Station.Clone()
 
         ' フォームの表示位置を指定する
         Me.SetBounds((Screen.PrimaryScreen.Bounds.Width - Me.Width) / 2, (Screen.PrimaryScreen.Bounds.Height - Me.Height) / 2, 0, 0, BoundsSpecified.Location)

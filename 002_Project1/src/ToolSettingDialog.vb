@@ -52,7 +52,7 @@ Public Class ToolSettingDialog
             Me.UnitName1_ComboBox.Items.Add(strText)
         Next cnt
         Me.UnitName1_ComboBox.SelectedIndex = -1
-        For cnt = 0 To CFGFileData.Tool.NumberOfUnit - 1
+        For cnt = 0 To CFGFileData.Tool.NumberOfTool - 1
             strText = GetStrResID(CFGFileData.Tool.ToolData(cnt).Name)
             Me.ToolName1_ComboBox.Items.Add(strText)
         Next cnt
@@ -63,7 +63,7 @@ Public Class ToolSettingDialog
             Me.UnitName2_ComboBox.Items.Add(strText)
         Next cnt
         Me.UnitName2_ComboBox.SelectedIndex = -1
-        For cnt = 0 To CFGFileData.Tool.NumberOfUnit - 1
+        For cnt = 0 To CFGFileData.Tool.NumberOfTool - 1
             strText = GetStrResID(CFGFileData.Tool.ToolData(cnt).Name)
             Me.ToolName2_ComboBox.Items.Add(strText)
         Next cnt
@@ -74,7 +74,7 @@ Public Class ToolSettingDialog
             Me.UnitName3_ComboBox.Items.Add(strText)
         Next cnt
         Me.UnitName3_ComboBox.SelectedIndex = -1
-        For cnt = 0 To CFGFileData.Tool.NumberOfUnit - 1
+        For cnt = 0 To CFGFileData.Tool.NumberOfTool - 1
             strText = GetStrResID(CFGFileData.Tool.ToolData(cnt).Name)
             Me.ToolName3_ComboBox.Items.Add(strText)
         Next cnt
@@ -85,7 +85,7 @@ Public Class ToolSettingDialog
             Me.UnitName4_ComboBox.Items.Add(strText)
         Next cnt
         Me.UnitName4_ComboBox.SelectedIndex = -1
-        For cnt = 0 To CFGFileData.Tool.NumberOfUnit - 1
+        For cnt = 0 To CFGFileData.Tool.NumberOfTool - 1
             strText = GetStrResID(CFGFileData.Tool.ToolData(cnt).Name)
             Me.ToolName4_ComboBox.Items.Add(strText)
         Next cnt
@@ -96,7 +96,7 @@ Public Class ToolSettingDialog
             Me.UnitName5_ComboBox.Items.Add(strText)
         Next cnt
         Me.UnitName5_ComboBox.SelectedIndex = -1
-        For cnt = 0 To CFGFileData.Tool.NumberOfUnit - 1
+        For cnt = 0 To CFGFileData.Tool.NumberOfTool - 1
             strText = GetStrResID(CFGFileData.Tool.ToolData(cnt).Name)
             Me.ToolName5_ComboBox.Items.Add(strText)
         Next cnt
@@ -107,7 +107,7 @@ Public Class ToolSettingDialog
             Me.UnitName6_ComboBox.Items.Add(strText)
         Next cnt
         Me.UnitName6_ComboBox.SelectedIndex = -1
-        For cnt = 0 To CFGFileData.Tool.NumberOfUnit - 1
+        For cnt = 0 To CFGFileData.Tool.NumberOfTool - 1
             strText = GetStrResID(CFGFileData.Tool.ToolData(cnt).Name)
             Me.ToolName6_ComboBox.Items.Add(strText)
         Next cnt

@@ -177,6 +177,38 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub SetupCancelGivesBackTheToolsSetInToolSettings()
+        ' A model whose Tool Settings lists two tools on each of three units.
+        Dim cfgDir = Path.Combine(Path.GetDirectoryName(GetType(M_main).Assembly.Location), "MachineCFGFile")
+        Dim cfg = Path.Combine(cfgDir, "T3U2.cfg")
+        File.WriteAllText(cfg, File.ReadAllText(Path.Combine(cfgDir, "HPGL.cfg")).Replace("Model=HPGL", "Model=T3U2").Replace("ToolNameSelect=True",
+            String.Join(vbLf, "ToolNameSelect=False", "NumberOfUnit=3", "NumberOfTool=2", "Tool1_Name=321", "Tool2_Name=9001", "Unit1_Name=452", "Unit1_SelectTool=1,1",
+                        "Unit2_Name=674", "Unit2_SelectTool=1,1", "Unit3_Name=933", "Unit3_SelectTool=1,1", "PenNo_Tool1=452,9001", "PenNo_Tool2=452,321",
+                        "PenNo_Tool3=452,321", "PenNo_Tool4=674,321", "PenNo_Tool5=933,321", "PenNo_Tool6=933,321")))
+        Try
+            M_main.INIReadFirst = False
+            M_main.INIFileData.Plotter.UsePlotter = "T3U2"
+            M_main.CFGFileRead("T3U2")
+            Dim tools As Object = Nothing
+            RunDialog(Project1.My.MyProject.Forms.Setup,
+                OnTop(Of Setup)(Sub(f) f.ToolSet_Button.PerformClick()),
+                OnTop(Of ToolSettingDialog)(Sub(d)
+                                                tools = d.ToolName4_ComboBox.Items.Cast(Of String).ToArray()
+                                                d.ToolName4_ComboBox.Text = "Pen"
+                                                d.OK_Button.PerformClick()
+                                            End Sub),
+                OnTop(Of Setup)(Sub(f) f.Cancel_Button.PerformClick()))
+            Project1.My.MyProject.Forms.Setup.Dispose()
+            Project1.My.MyProject.Forms.ToolSettingDialog.Dispose()
+            Assert.Equal({"Blade", "Pen"}, tools)
+            Assert.Equal({1, 1, 1, 1, 1, 1}, M_main.INIFileData.Plotter.Tool)
+            Assert.Equal({900, 900, 900, 900, 900, 900}, M_main.INIFileData.Plotter.Station)
+        Finally
+            File.Delete(cfg)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TestCutAsksForTheOffsetAndSendsTheShapeToTheSerialPort()
         Dim portDir = Path.Combine(docFolder, "ports")
         Directory.CreateDirectory(portDir)
