@@ -35,9 +35,10 @@ Module CommentProccess
         Dim s As Double = Math.Sin(ele.angle * Math.PI / 180)
 
         Using path As New GraphicsPath()
-            path.AddString(text, CommentFont, FontStyle.Regular, ele.Y2, New PointF(0, 0), StringFormat.GenericTypographic)
+            ' Built at em 100 and scaled to the height: libgdiplus rounds glyph points at small em sizes.
+            path.AddString(text, CommentFont, FontStyle.Regular, 100, New PointF(0, 0), StringFormat.GenericTypographic)
             If path.PointCount = 0 Then Exit Sub
-            path.Flatten(Nothing, 0.02F)
+            path.Flatten(New Matrix(ele.Y2 / 100, 0, 0, ele.Y2 / 100, 0, 0), 0.02F)
             Dim pts() As PointF = path.PathPoints
             Dim types() As Byte = path.PathTypes
             Dim x(pts.Length - 1), y(pts.Length - 1) As Double
@@ -56,7 +57,8 @@ Module CommentProccess
                 Else
                     If Not PlotCtrl(FillTemplate(CFGFileData.Command.LINE, x(i - 1), y(i - 1), x(i), y(i))) Then Exit Sub
                 End If
-                If (types(i) And PathPointType.CloseSubpath) <> 0 Then
+                ' Every glyph outline is closed; libgdiplus's Flatten keeps only some close flags.
+                If i = pts.Length - 1 OrElse (types(i + 1) And PathPointType.PathTypeMask) = PathPointType.Start Then
                     If Not PlotCtrl(FillTemplate(CFGFileData.Command.LINE, x(i), y(i), x(first), y(first))) Then Exit Sub
                 End If
             Next

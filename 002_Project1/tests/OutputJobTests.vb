@@ -86,8 +86,8 @@ Partial Public Class MenuEditTests
                                                 f.Command5.PerformClick()
                                             End Sub),
             SettingsTests.OnTop(Of PlotFrm)(Sub(f) f.Cancel_Button.PerformClick()))
-        ' The drawing spans (0, 0) to (50, 10) mm; 0.025 mm units, 5 mm added to X.
-        Assert.Equal("IN;SP0;PU 2200, 400;PD;SP0;PU 200, 0;PD;PU;SP0;", File.ReadAllText(port))
+        ' The pen's SP (1 in HPGL.cfg); the drawing spans (0, 0) to (50, 10) mm; 0.025 mm units, 5 mm added to X.
+        Assert.Equal("IN;SP1;PU 2200, 400;PD;SP1;PU 200, 0;PD;PU;SP0;", File.ReadAllText(port))
     End Sub
 
     ''' <summary>Output → plotter output, its Output button, and No to the retry question.</summary>

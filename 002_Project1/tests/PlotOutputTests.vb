@@ -73,23 +73,39 @@ Public Class PlotOutputTests
     End Sub
 
     <Fact>
-    Public Sub OutPlot_Comment_IsDrawnAboveItsInsertionPoint()
+    Public Sub OutPlot_Comment_IsDrawnWithThePenAboveItsInsertionPoint_InClosedOutlines()
         ' A comment element's X1/Y1 is its insertion point; the screen (Draw1) draws the line above it.
         debug_m.GlobalFree(debug_m.Etmemory(0).Som)
         M_main.First_M_set(debug_m.GlobalAlloc(&H40, &H1000000), &H1000000)
+        debug_m.Etmemory(0).Sol = IntPtr.Zero : debug_m.Etmemory(0).Bol = IntPtr.Zero : debug_m.Etmemory(0).LayerCnt = 0
         debug_m.Etmemory(0).SamePointWidth = 0.01
         DXF_m.iReadcount = 0
-        M_main.DxfText = {New M_main.TextDataType With {.McamText = "A"}}
+        M_main.DxfText = {New M_main.TextDataType With {.McamText = "AB"}}
         Dim e As debug_m.DataElement
         e.Initialize()
-        e.uiType = 7 : e.X1 = 10 : e.Y1 = 10 : e.X2 = 2.5 : e.Y2 = 5 : e.TextIndex = 0
+        e.uiType = 7 : e.X1 = 10 : e.Y1 = 10 : e.X2 = 4 : e.Y2 = 8 : e.TextIndex = 0
         DXF_m.Databuff1 = e
         DXF_m.Mmove.ak()
         Assert.True(debug_m.SortData(debug_m.Etmemory(0), debug_m.Etmemory(0).Sof, DXF_m.iReadcount))
-        Dim ys = PlotToFile().Where(Function(c) c.StartsWith("PD ")).Select(Function(c) Val(c.Split(","c)(1))).ToList()
-        ' Between the insertion point (10 mm = 400 units) and the text height above it.
-        Assert.InRange(ys.Min(), 400, 600)
-        Assert.InRange(ys.Max(), 400, 600)
+        ' Its layer is output with the comment condition, as a comment layer is.
+        Dim l = debug_m.layerTableData(0)(0)
+        l.output = True : l.conditionID = -2
+        debug_m.layerTableData(0)(0) = l
+        PlotModule.InitPlot()
+        PlotModule.EfFile = False
+        PlotModule.EfPlotterInitComp = False
+        Assert.True(PlotModule.OutPlotByLayer())
+        PlotModule.PlotAfter()
+        Dim cmds = File.ReadAllText(pltPath).Split({";"c}, StringSplitOptions.RemoveEmptyEntries)
+        Assert.Contains("SP" & M_main.CFGFileData.Tool.ToolData.First(Function(t) t.Name = 9001).SPID, cmds)
+        Dim ys = cmds.Where(Function(c) c.StartsWith("PD ")).Select(Function(c) Val(c.Split(","c)(1))).ToList()
+        ' Capitals 8 mm high text are about 0.725 of it (5.8 mm = 232 units), above the insertion point (400).
+        Assert.InRange(ys.Min(), 400, 720)
+        Assert.InRange(ys.Max() - ys.Min(), 224, 240)
+        ' Each outline (MOVE, bare PD, then lines to the bare PU) ends where it began.
+        For k = 1 To cmds.Length - 1
+            If cmds(k) = "PD" Then Assert.Equal(cmds(k - 1).Substring(2), cmds(Array.IndexOf(cmds, "PU", k) - 1).Substring(2))
+        Next
     End Sub
 
     <Fact>
