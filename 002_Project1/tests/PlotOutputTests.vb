@@ -54,13 +54,27 @@ Public Class PlotOutputTests
     Private Function PlotToFile() As String()
         PlotModule.NowCondition(0) = New PlotModule.CUTCONDITION_grdJoken With {.Press = 10, .Number = 1, .PenNo = 1, .Speed = 10}
         PlotModule.NowCondition(1) = New PlotModule.CUTCONDITION_grdJoken
+        Return Plot(AddressOf PlotModule.OutPlot)
+    End Function
+
+    ''' <summary>Runs one plot output into the port file and returns its commands.</summary>
+    Private Function Plot(output As Func(Of Boolean)) As String()
         PlotModule.InitPlot()
         PlotModule.EfFile = False
         PlotModule.EfPlotterInitComp = False
-        Assert.True(PlotModule.OutPlot())
+        Assert.True(output())
         PlotModule.PlotAfter()
         Return File.ReadAllText(pltPath).Split({";"c}, StringSplitOptions.RemoveEmptyEntries)
     End Function
+
+    ''' <summary>Frees the square's memory and starts an empty block: no shapes and no layer chain.</summary>
+    Private Shared Sub FreshMemory()
+        debug_m.GlobalFree(debug_m.Etmemory(0).Som)
+        M_main.First_M_set(debug_m.GlobalAlloc(&H40, &H1000000), &H1000000)
+        debug_m.Etmemory(0).Sol = IntPtr.Zero : debug_m.Etmemory(0).Bol = IntPtr.Zero : debug_m.Etmemory(0).LayerCnt = 0
+        debug_m.Etmemory(0).SamePointWidth = 0.01
+        DXF_m.iReadcount = 0
+    End Sub
 
     <Fact>
     Public Sub OutPlot_ToSerialPort_SendsTheTemplatesWithTheDrawingsCoordinates()
@@ -75,11 +89,7 @@ Public Class PlotOutputTests
     <Fact>
     Public Sub OutPlot_Comment_IsDrawnWithThePenAboveItsInsertionPoint_InClosedOutlines()
         ' A comment element's X1/Y1 is its insertion point; the screen (Draw1) draws the line above it.
-        debug_m.GlobalFree(debug_m.Etmemory(0).Som)
-        M_main.First_M_set(debug_m.GlobalAlloc(&H40, &H1000000), &H1000000)
-        debug_m.Etmemory(0).Sol = IntPtr.Zero : debug_m.Etmemory(0).Bol = IntPtr.Zero : debug_m.Etmemory(0).LayerCnt = 0
-        debug_m.Etmemory(0).SamePointWidth = 0.01
-        DXF_m.iReadcount = 0
+        FreshMemory()
         M_main.DxfText = {New M_main.TextDataType With {.McamText = "AB"}}
         Dim e As debug_m.DataElement
         e.Initialize()
@@ -91,12 +101,7 @@ Public Class PlotOutputTests
         Dim l = debug_m.layerTableData(0)(0)
         l.output = True : l.conditionID = -2
         debug_m.layerTableData(0)(0) = l
-        PlotModule.InitPlot()
-        PlotModule.EfFile = False
-        PlotModule.EfPlotterInitComp = False
-        Assert.True(PlotModule.OutPlotByLayer())
-        PlotModule.PlotAfter()
-        Dim cmds = File.ReadAllText(pltPath).Split({";"c}, StringSplitOptions.RemoveEmptyEntries)
+        Dim cmds = Plot(AddressOf PlotModule.OutPlotByLayer)
         Assert.Contains("SP" & M_main.CFGFileData.Tool.ToolData.First(Function(t) t.Name = 9001).SPID, cmds)
         Dim ys = cmds.Where(Function(c) c.StartsWith("PD ")).Select(Function(c) Val(c.Split(","c)(1))).ToList()
         ' Capitals 8 mm high text are about 0.725 of it (5.8 mm = 232 units), above the insertion point (400).
@@ -127,11 +132,7 @@ Public Class PlotOutputTests
     <Fact>
     Public Sub ShapesOfTwoLayersGrouped_ArePlottedLayerByLayerWholeInTheOutputOrderSet()
         ' Shapes of two layers grouped together (issue 17), on a fresh memory block.
-        debug_m.GlobalFree(debug_m.Etmemory(0).Som)
-        M_main.First_M_set(debug_m.GlobalAlloc(&H40, &H1000000), &H1000000)
-        debug_m.Etmemory(0).Sol = IntPtr.Zero : debug_m.Etmemory(0).Bol = IntPtr.Zero : debug_m.Etmemory(0).LayerCnt = 0
-        debug_m.Etmemory(0).SamePointWidth = 0.01
-        DXF_m.iReadcount = 0
+        FreshMemory()
         ' Layer 0 (CUT): a 20 mm square at (10, 10); layer 1 (PEN): a circle of radius 10 at (70, 20)
         ' and a line from (60, 50) to (80, 50). Both layers are output with the comment condition.
         debug_m.layerTableData.Clear()
@@ -169,12 +170,7 @@ Public Class PlotOutputTests
             debug_m.WrMim(slots(i), m)
         Next
         debug_m.OrderInit(debug_m.Etmemory(0))
-        PlotModule.InitPlot()
-        PlotModule.EfFile = False
-        PlotModule.EfPlotterInitComp = False
-        Assert.True(PlotModule.OutPlotByLayer())
-        PlotModule.PlotAfter()
-        Dim cmds = File.ReadAllText(pltPath).Split({";"c}, StringSplitOptions.RemoveEmptyEntries)
+        Dim cmds = Plot(AddressOf PlotModule.OutPlotByLayer)
         ' The square's corner (30, 30) mm; then the line's end (80, 50) mm before the circle about
         ' (70, 20) mm; at 0.025 mm a unit.
         Assert.Contains("PD 1200, 1200", cmds)
