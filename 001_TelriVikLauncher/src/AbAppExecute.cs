@@ -71,6 +71,7 @@ namespace TelriVik.Launcher {
                 process.StartInfo.WorkingDirectory = (directory == null) ? null : directory.TrimEnd('\\');
                 process.StartInfo.CreateNoWindow = isWindowdisp;
                 process.Start ();
+                process.BeginOutputReadLine ();
                 if (isWaitExit)
                 {
                 process.WaitForExit ();

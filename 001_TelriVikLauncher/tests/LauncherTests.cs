@@ -34,6 +34,18 @@ namespace TelriVik.Launcher.Tests
         }
     }
 
+    /// <summary>Starts one child through the launcher's own AppExecute.</summary>
+    class ChildStart : AbAppExecute
+    {
+        public string App, Arg;
+        public int ExitCode;
+        public override bool processStart()
+        {
+            ExitCode = AppExecute(App, Arg, null, true, true);
+            return true;
+        }
+    }
+
     public class LauncherTests
     {
         static readonly string Work = Path.Combine(Path.GetTempPath(), "launcher-tests");
@@ -97,6 +109,15 @@ namespace TelriVik.Launcher.Tests
 
             Assert.Equal(Path.Combine(Work, "Rip", "Bin") + "\\AppProfileManager\\pm.bat", pm.App);
             Assert.Equal("-all", pm.Arg.Trim());
+        }
+
+        [Fact]
+        public void WaitedForChild_ThatWritesMoreThanThePipeHolds_IsWaitedToItsEnd()
+        {
+            var child = new ChildStart { App = "/bin/sh", Arg = "-c \"head -c 200000 /dev/zero; exit 3\"" };
+
+            Assert.True(System.Threading.Tasks.Task.Run(() => child.processStart()).Wait(30000));
+            Assert.Equal(3, child.ExitCode);
         }
 
         [Fact]
