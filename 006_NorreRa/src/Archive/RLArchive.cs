@@ -41,6 +41,11 @@ namespace NorreRa.Archive {
                 comp = ZipFile.Read(rlarpFile);
             　　comp.ExtractExistingFile = ExtractExistingFileAction.OverwriteSilently;
                 foreach (var entry in comp) {
+                    string basePath = Path.GetFullPath(saveFolder).TrimEnd(Path.DirectorySeparatorChar, Path.AltDirectorySeparatorChar) + Path.DirectorySeparatorChar;
+                    string destPath = Path.GetFullPath(Path.Combine(saveFolder, entry.FileName));
+                    if (!(destPath + Path.DirectorySeparatorChar).StartsWith(basePath, StringComparison.OrdinalIgnoreCase)) {
+                        throw new InvalidDataException("Invalid entry path: " + entry.FileName);
+                    }
                     entry.Extract(saveFolder);
                     fileName = System.IO.Path.GetFileName(entry.FileName);
                     unCompressName = fileName;
