@@ -27,8 +27,8 @@ namespace NorreRa.Env.Locale
         //==============================================
         // ユニットLocale取得に必要な情報
         //==============================================
-        private string langID = "";               // 言語情報
-        private string twoLangID = "";            // 言語情報(2ﾊﾞｲﾄ)
+        private string langID = null;             // 言語情報
+        private string twoLangID = null;          // 言語情報(2ﾊﾞｲﾄ)
         private string defLocaleID = "en";        // デフォルトLocale情報
         // =================================================================
         /// <summary>
