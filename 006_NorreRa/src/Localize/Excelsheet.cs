@@ -55,6 +55,7 @@ namespace NorreRa.Localize
             {
                 Console.WriteLine("Message:[" + e.Message + "]");
                 document.Close();
+                throw;
             }
         }
         //
