@@ -325,6 +325,9 @@ namespace NorreRa.Network.WinNetworkCtrl {
                 IPAddress.Parse(adress);
                 ret = true;
             }
+            catch (FormatException) {
+                // IPアドレスではない（ホスト名など）
+            }
             catch (EllerenException meExcept) {
                 meExcept.NtOutwithMode();
             }
