@@ -345,7 +345,7 @@ namespace NorreRa.ProfileMDB
             {
                 error.NtLogOut(1, "Start--->");
 
-                if (this.i_oledbCond == null) {
+                if (this.i_oledbCond == null || this.i_oledbCond.State == ConnectionState.Closed) {
                     // Connectionプロパティの作成
                     if (!this._Init()) {
                         errorstring = "Init error";
