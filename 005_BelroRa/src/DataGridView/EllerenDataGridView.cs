@@ -200,10 +200,8 @@ namespace BelroRa.DataGridView
         {
             int index;
             int size;
-            int colLess;
             index = this.RowCount;
             size = rowValue.Length;
-            colLess = this.ColumnCount - size;
 
             // 値数とカラム数が違う場合にはONOFFボタン列があると仮定する
             if ( size == this.ColumnCount )
