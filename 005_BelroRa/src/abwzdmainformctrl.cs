@@ -11,9 +11,9 @@ namespace BelroRa
         protected Form fmMain;
         protected Panel pnlMain;
 
-        protected Button bntNext;
-        protected Button bntBack;
-        protected Button bntCancel;
+        protected Button btnNext;
+        protected Button btnBack;
+        protected Button btnCancel;
 
         protected AbWzdCtrlManager objWzdCtrlManager;
 
@@ -344,20 +344,20 @@ namespace BelroRa
 
         public Button propCancelButton
         {
-            get { return this.bntCancel; }
-            set { this.bntCancel = value; }
+            get { return this.btnCancel; }
+            set { this.btnCancel = value; }
         }
 
         public Button propNextButton
         {
-            get { return this.bntNext; }
-            set { this.bntNext = value; }
+            get { return this.btnNext; }
+            set { this.btnNext = value; }
         }
 
         public Button propBackButton
         {
-            get { return this.bntBack; }
-            set { this.bntBack = value; }
+            get { return this.btnBack; }
+            set { this.btnBack = value; }
         }
     }
 }
