@@ -18,7 +18,7 @@ namespace BelroRa
 
         #region 定義宣言
 
-        protected int wzdPnlPangeNextNo = -1;
+        protected int wzdPnlPageNextNo = -1;
         protected int wzdPnlPageNo = -1;
 
         protected UserControl objUserControl   = default(UserControl);
@@ -186,11 +186,11 @@ namespace BelroRa
         {
             set
             {
-                this.wzdPnlPangeNextNo = value;
+                this.wzdPnlPageNextNo = value;
             }
             get
             {
-                return this.wzdPnlPangeNextNo;
+                return this.wzdPnlPageNextNo;
             }
         }
         #endregion propPanelPangeNo

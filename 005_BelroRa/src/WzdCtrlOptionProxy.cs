@@ -42,7 +42,7 @@ namespace BelroRa
         /// </summary>
         public WzdCtrlOptionProxy()
         {
-            wzdPnlPangeNextNo = 0;
+            wzdPnlPageNextNo = 0;
             wzdPnlPageNo = 0;
 
             isBackground = false;
@@ -70,7 +70,7 @@ namespace BelroRa
         /// </summary>
         public WzdCtrlOptionProxy(int createMode)
         {
-            wzdPnlPangeNextNo = 0;
+            wzdPnlPageNextNo = 0;
             wzdPnlPageNo = 0;
 
             isBackground = false;
@@ -101,7 +101,7 @@ namespace BelroRa
         /// <param name="myselfNo">自ページ番号</param>
         public void setPageNo(int myselfNo, int next_backNo)
         {
-            this.wzdPnlPangeNextNo = next_backNo;
+            this.wzdPnlPageNextNo = next_backNo;
             this.wzdPnlPageNo = myselfNo;
         }
         #endregion setPageNo

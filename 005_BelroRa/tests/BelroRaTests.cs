@@ -24,7 +24,7 @@ namespace BelroRa.Tests
     {
         public Page(int no, int next, bool last, bool displayOnBack)
         {
-            wzdPnlPageNo = no; wzdPnlPangeNextNo = next; isLastPanel = last; isDisplayBackCtrl = displayOnBack;
+            wzdPnlPageNo = no; wzdPnlPageNextNo = next; isLastPanel = last; isDisplayBackCtrl = displayOnBack;
             isBackBtnVisible = no > 0; isBackButton = no > 0; isNextButton = true; isCancelButton = true;
             nameNextButton = last ? "Finish" : "Next"; nameBackButton = "Back"; nameCancelButton = "Cancel";
         }
