@@ -54,7 +54,7 @@ namespace BelroRa
 
             try
             {
-                objException.NtLogOut(1, "Start--->");
+                objException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 if (!this.createPanelPage())
                     return false;
@@ -72,7 +72,7 @@ namespace BelroRa
             }
             finally
             {
-                objException.NtLogOut(1, "End <---");
+                objException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return bReturn;

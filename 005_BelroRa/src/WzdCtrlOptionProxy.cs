@@ -119,7 +119,7 @@ namespace BelroRa
 
             try
             {
-                objException.NtLogOut(1, "Start--->");
+                objException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 objUserControl = new WzdPanelPageOptProxy(i_wzCreateMode);
                 panelPage = (WzdPanelPageOptProxy)objUserControl;
@@ -139,7 +139,7 @@ namespace BelroRa
             }
             finally
             {
-                objException.NtLogOut(1, "End <---");
+                objException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return bReturn;
@@ -159,7 +159,7 @@ namespace BelroRa
 
             try
             {
-                objException.NtLogOut(1, "Start--->");
+                objException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
                 panelPage = (WzdPanelPageOptProxy)objUserControl;
                 panelPage.localizeGrpProxyServer(PropLocalize.propLiteral.getString("grpProxyServer"));
                 panelPage.localizeRbtnUse(PropLocalize.propLiteral.getString("rbtnUse"));
@@ -186,7 +186,7 @@ namespace BelroRa
             }
             finally
             {
-                objException.NtLogOut(1, "End <---");
+                objException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return bReturn;
@@ -206,7 +206,7 @@ namespace BelroRa
 
             try
             {
-                objException.NtLogOut(1, "Start--->");
+                objException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 panelPage = (WzdPanelPageOptProxy)objUserControl;
                 panelPage.ProxyUse =           InitData.Instance.ParamProxyInstance.propUse;
@@ -230,7 +230,7 @@ namespace BelroRa
             }
             finally
             {
-                objException.NtLogOut(1, "End <---");
+                objException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return bReturn;
@@ -251,7 +251,7 @@ namespace BelroRa
 
             try
             {
-                objException.NtLogOut(1, "Start--->");
+                objException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 if(this.i_IsSaveProxyInfo == true)
                 {
@@ -281,7 +281,7 @@ namespace BelroRa
             }
             finally
             {
-                objException.NtLogOut(1, "End <---");
+                objException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return bReturn;
@@ -302,7 +302,7 @@ namespace BelroRa
 
             try
             {
-                oException.NtLogOut(1, "Start--->");
+                oException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 if(eventID == WzdPanelPageOptProxy.EVENTID_CLICK_BTN_OK)
                 {
@@ -330,7 +330,7 @@ namespace BelroRa
             }
             finally
             {
-                oException.NtLogOut(1, "End <---");
+                oException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return;

@@ -33,7 +33,7 @@ namespace BelroRa
 			{
 				// 通知：処理開始
 				// IN値　　：0…処理開始、1…処理終了
-				ofException.NtLogOut( 1, "Start--->" );
+				ofException.NtLogOut( NtComConst.NT_LOG_LV_STRT, "Start--->" );
 				
 				
 				//＜MainProcessing＞
@@ -75,7 +75,7 @@ namespace BelroRa
 			{
 				// 通知：処理終了
 				// IN値　　：0…処理開始、1…処理終了
-				ofException.NtLogOut( 1, "End <---" );
+				ofException.NtLogOut( NtComConst.NT_LOG_LV_STRT, "End <---" );
 			}
 
 			// 呼び出し元へ返す
@@ -99,7 +99,7 @@ namespace BelroRa
 			{
 				// 通知：処理開始
 				// IN値　　：0…処理開始、1…処理終了
-				ofException.NtLogOut( 1, "Start--->" );
+				ofException.NtLogOut( NtComConst.NT_LOG_LV_STRT, "Start--->" );
 				
 				
 				//＜MainProcessing＞
@@ -128,7 +128,7 @@ namespace BelroRa
 			{
 				// 通知：処理終了
 				// IN値　　：0…処理開始、1…処理終了
-				ofException.NtLogOut( 1, "End <---" );
+				ofException.NtLogOut( NtComConst.NT_LOG_LV_STRT, "End <---" );
 			}
 			// 呼び出し元へ返す
 			return (bRetValue);
@@ -147,7 +147,7 @@ namespace BelroRa
 			{
 				// 通知：処理開始
 				// IN値　　：0…処理開始、1…処理終了
-				ofException.NtLogOut( 1, "Start--->" );
+				ofException.NtLogOut( NtComConst.NT_LOG_LV_STRT, "Start--->" );
 				
 				
 				//＜MainProcessing＞
@@ -176,7 +176,7 @@ namespace BelroRa
 			{
 				// 通知：処理終了
 				// IN値　　：0…処理開始、1…処理終了
-				ofException.NtLogOut( 1, "End <---" );
+				ofException.NtLogOut( NtComConst.NT_LOG_LV_STRT, "End <---" );
 			}
 			return ( bRetValue ) ;
         }
@@ -192,7 +192,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
 
                 // 処理
@@ -221,7 +221,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return (bRetValue);
         }
@@ -237,7 +237,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
 
                 // 処理
@@ -266,7 +266,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return (bRetValue);
         }
@@ -283,7 +283,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
 
                 // 処理内容
@@ -311,7 +311,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return ( bRetValue ) ;
         }
@@ -332,7 +332,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
                 //＜MainProcessing＞
                 objWzdCtrl = (AbWzdCtrl)objWzdPanelPages[0];
                 this.recordPanelPage(objWzdCtrl);
@@ -356,7 +356,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             // 呼び出し元へ返す
             return ucRet;
@@ -372,7 +372,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 処理内容
                 objWzdCtrl = this.getCurrentPanelPage();
@@ -400,7 +400,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             // 呼び出し元へ返す
             return ucRet;
@@ -420,7 +420,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // ＜MainProcessing＞
                 // 現在の画面を取得。
@@ -463,7 +463,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             // 呼び出し元へ返す
@@ -484,7 +484,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // ＜MainProcessing＞
 
@@ -523,7 +523,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             // 呼び出し元へ返す
             return ucRet;
@@ -539,7 +539,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 処理内容
                 if (this.objHistoryPanelPages.Count <= 1)
@@ -566,7 +566,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return (bRetValue) ;
 
@@ -581,7 +581,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 処理内容
                 bRetValue = this.getCurrentPanelPage().propIsLastPanel ;
@@ -601,7 +601,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return (bRetValue) ;
         }
@@ -616,7 +616,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 処理内容
                 bRetValue = this.getCurrentPanelPage().IsProcBackgound() ;
@@ -636,7 +636,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return (bRetValue) ;
         }
@@ -650,7 +650,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 処理内容
                 bRetValue = this.getCurrentPanelPage().propIsNextButton ;
@@ -670,7 +670,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return (bRetValue) ;
 
@@ -685,7 +685,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 処理内容
                 bRetValue = this.getCurrentPanelPage().propIsBackButton ;
@@ -705,7 +705,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return (bRetValue) ;
 
@@ -720,7 +720,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 処理内容
                 bRetValue = this.getCurrentPanelPage().propIsCancelButton ;
@@ -740,7 +740,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return (bRetValue) ;
 
@@ -755,7 +755,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 処理内容
                 bRetValue = this.getCurrentPanelPage().propIsNextButtonEnabled;
@@ -775,7 +775,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return (bRetValue);
 
@@ -790,7 +790,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 処理内容
                 bRetValue = this.getCurrentPanelPage().propIsBackButtonEnabled;
@@ -810,7 +810,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return (bRetValue);
 
@@ -826,7 +826,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 処理内容
                 bRetValue = this.getCurrentPanelPage().propIsCancelButtonEnabled;
@@ -846,7 +846,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return (bRetValue);
 
@@ -867,7 +867,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 処理内容
                 this.objHistoryPanelPages.Add(displayedWzdCtrl);
@@ -888,7 +888,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
         }
 
@@ -905,7 +905,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 処理内容
                 nNowPageIdx = this.objHistoryPanelPages.Count;
@@ -928,7 +928,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
         }
 
@@ -946,7 +946,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 //＜MainProcessing＞
                 //現在の表示画面を取得
@@ -968,7 +968,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return (objWzdCtrl);
         }
@@ -981,7 +981,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 処理内容
                 this.getCurrentPanelPage().changeFormButtun();
@@ -1002,7 +1002,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
         }
@@ -1017,7 +1017,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 処理内容
                 strBackButtonName = this.getCurrentPanelPage().propNameBackButton;
@@ -1037,7 +1037,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return (strBackButtonName) ;
 
@@ -1052,7 +1052,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 処理内容
                 strNextButtonName = this.getCurrentPanelPage().propNameNextButton;
@@ -1072,7 +1072,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return (strNextButtonName);
 
@@ -1087,7 +1087,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 処理内容
                 strCancelButtonName = this.getCurrentPanelPage().propNameCancelButton;
@@ -1107,7 +1107,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return (strCancelButtonName);
 

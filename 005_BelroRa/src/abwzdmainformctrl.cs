@@ -45,7 +45,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
 
                 //＜MainProcessing＞
@@ -77,7 +77,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
         }
 
@@ -95,7 +95,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 処理内容
 
@@ -127,7 +127,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             // 戻り値
@@ -148,7 +148,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 処理内容
 
@@ -189,7 +189,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return (bRetValue) ;
@@ -205,7 +205,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 処理内容
                 ucPanelPage = this.objWzdCtrlManager.getRedisplayPanelPage() ;
@@ -235,7 +235,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return (bRetValue) ;
@@ -250,7 +250,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 処理内容
                 if( this.objWzdCtrlManager.IsLastPanelPages() )
@@ -274,7 +274,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return (bRetValue) ;
@@ -289,7 +289,7 @@ namespace BelroRa
             {
                 // 通知：処理開始
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "Start--->");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 処理内容
                 this.propBackButton.Visible = this.propWzdCtrlManager.IsBackButton();
@@ -319,7 +319,7 @@ namespace BelroRa
             {
                 // 通知：処理終了
                 // IN値　　：0…処理開始、1…処理終了
-                ofException.NtLogOut(1, "End <---");
+                ofException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
         }
 
