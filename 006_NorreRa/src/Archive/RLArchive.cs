@@ -37,7 +37,7 @@ namespace NorreRa.Archive {
 
             ZipFile comp = null;
             try {
-                export.NtLogOut(1, "Start--->");
+                export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
                 comp = ZipFile.Read(rlarpFile);
             　　comp.ExtractExistingFile = ExtractExistingFileAction.OverwriteSilently;
                 foreach (var entry in comp) {
@@ -73,7 +73,7 @@ namespace NorreRa.Archive {
                 if (comp != null) {
                     comp.Dispose();
                 }
-                export.NtLogOut(1, "End <---");
+                export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return (ret);
@@ -91,7 +91,7 @@ namespace NorreRa.Archive {
             ZipFile comp = null;
             
             try {
-                export.NtLogOut(1, "Start--->");
+                export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
                 string[] files = System.IO.Directory.GetFiles(compressFolder, "*", System.IO.SearchOption.AllDirectories);
                 comp = new ZipFile(Encoding.GetEncoding("shift_jis"));
                 foreach (string fileName in files) {
@@ -112,7 +112,7 @@ namespace NorreRa.Archive {
                 if (comp != null) {
                     comp.Dispose();
                 }
-                export.NtLogOut(1, "End <---");
+                export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return (ret);
         }

@@ -65,7 +65,7 @@ namespace NorreRa.ProfileMDB
             EllerenException error = new EllerenException(this.i_className + "(_Init)");
             try
             {
-                error.NtLogOut(1, "Start--->");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 接続文字列(2回目以降は生成しない)
                 if (this.i_connectionString == null) {
@@ -115,7 +115,7 @@ namespace NorreRa.ProfileMDB
             }
             finally
             {
-                error.NtLogOut(1, "End <---");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 
             }
             return retBool;
@@ -134,7 +134,7 @@ namespace NorreRa.ProfileMDB
             EllerenException error = new EllerenException(this.i_className + "(GetModelInfo)");
             try
             {
-                error.NtLogOut(1, "Start--->");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // Connectionプロパティの作成
                 if (!this._Init())
@@ -164,7 +164,7 @@ namespace NorreRa.ProfileMDB
             }
             finally
             {
-                error.NtLogOut(1, "End <---");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 
             }
             return retBool;
@@ -188,7 +188,7 @@ namespace NorreRa.ProfileMDB
             EllerenException error = new EllerenException(this.i_className + "(GetInkInfo)");
             try
             {
-                error.NtLogOut(1, "Start--->");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // Connectionプロパティの作成
                 if (!this._Init())
@@ -225,7 +225,7 @@ namespace NorreRa.ProfileMDB
             }
             finally
             {
-                error.NtLogOut(1, "End <---");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 
             }
             return retBool;
@@ -243,7 +243,7 @@ namespace NorreRa.ProfileMDB
             EllerenException error = new EllerenException(this.i_className + "(GetAreaInfo)");
             try
             {
-                error.NtLogOut(1, "Start--->");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
 
                 // Connectionプロパティの作成
@@ -274,7 +274,7 @@ namespace NorreRa.ProfileMDB
             }
             finally
             {
-                error.NtLogOut(1, "End <---");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 
             }
             return retBool;
@@ -293,7 +293,7 @@ namespace NorreRa.ProfileMDB
             EllerenException error = new EllerenException(this.i_className + "(GetColorsetInfo)");
             try
             {
-                error.NtLogOut(1, "Start--->");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // Connectionプロパティの作成
                 if (!this._Init())
@@ -325,7 +325,7 @@ namespace NorreRa.ProfileMDB
             }
             finally
             {
-                error.NtLogOut(1, "End <---");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 
             }
             return retBool;
@@ -343,7 +343,7 @@ namespace NorreRa.ProfileMDB
             EllerenException error = new EllerenException(this.i_className + "(ConnectDB)");
             try
             {
-                error.NtLogOut(1, "Start--->");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 if (this.i_oledbCond == null || this.i_oledbCond.State == ConnectionState.Closed) {
                     // Connectionプロパティの作成
@@ -377,7 +377,7 @@ namespace NorreRa.ProfileMDB
             }
             finally
             {
-                error.NtLogOut(1, "End <---");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 
             }
             return retBool;
@@ -394,7 +394,7 @@ namespace NorreRa.ProfileMDB
             EllerenException error = new EllerenException(this.i_className + "(DisConnectDB)");
             try
             {
-                error.NtLogOut(1, "Start--->");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // OleDbCommand停止
                 if (this.i_oledbCommand != null) {
@@ -422,7 +422,7 @@ namespace NorreRa.ProfileMDB
             }
             finally
             {
-                error.NtLogOut(1, "End <---");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 
             }
             return retBool;
@@ -448,7 +448,7 @@ namespace NorreRa.ProfileMDB
             EllerenException error = new EllerenException(this.i_className + "(GetOutputSettingName)");
             try
             {
-                error.NtLogOut(1, "Start--->");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 OleDbDataReader reader;
 
@@ -502,7 +502,7 @@ namespace NorreRa.ProfileMDB
             }
             finally
             {
-                error.NtLogOut(1, "End <---");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 
             }
             return retStr;
@@ -522,7 +522,7 @@ namespace NorreRa.ProfileMDB
             EllerenException error = new EllerenException(this.i_className + "(IsInstalled)");
             try
             {
-                error.NtLogOut(1, "Start--->");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 strSql = "SELECT FileName FROM DeviceProfile WHERE FileName = ?"
                     + " AND "  + "Uninstall = " + "0";
@@ -551,7 +551,7 @@ namespace NorreRa.ProfileMDB
             }
             finally
             {
-                error.NtLogOut(1, "End <---");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 
             }
             return retBool;

@@ -42,7 +42,7 @@ namespace NorreRa.RegFile {
 				export.NtErrOutWithDialog();
 			}
 			finally {
-				export.NtLogOut(1, "End <---");
+				export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 			}
 
 			return (ret);
@@ -71,7 +71,7 @@ namespace NorreRa.RegFile {
 			StringBuilder sb = new StringBuilder(AbComConst.REG_MAX_KEY_SIZE);
 
 			try {
-				export.NtLogOut(1, "Start--->");
+				export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 				check = iCheck;
 				if (iCheck == AbComConst.RLP_ADMIN_CHECK_ON) {
 					if (IsAdmin())		// 管理者権限取得
@@ -103,7 +103,7 @@ namespace NorreRa.RegFile {
 				export.NtErrOutWithDialog();
 			}
 			finally {
-				export.NtLogOut(1, "End <---");
+				export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 			}
 
 			return (ret);
@@ -129,7 +129,7 @@ namespace NorreRa.RegFile {
 			EllerenException export = new EllerenException(i_className + "(SetSzEntry)");
 
 			try {
-				export.NtLogOut(1, "Start--->");
+				export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 				check = iCheck;
 				if (iCheck == AbComConst.RLP_ADMIN_CHECK_ON) {
 					if (IsAdmin())		// 管理者権限取得
@@ -156,7 +156,7 @@ namespace NorreRa.RegFile {
 				export.NtErrOutWithDialog();
 			}
 			finally {
-				export.NtLogOut(1, "End <---");
+				export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 			}
 
 			return (ret);
@@ -184,7 +184,7 @@ namespace NorreRa.RegFile {
 			dwInputEntry = 0;
 
 			try {
-				export.NtLogOut(1, "Start--->");
+				export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 				check = iCheck;
 				if (iCheck == AbComConst.RLP_ADMIN_CHECK_ON) {
 					if (IsAdmin())		// 管理者権限取得
@@ -213,7 +213,7 @@ namespace NorreRa.RegFile {
 				export.NtErrOutWithDialog();
 			}
 			finally {
-				export.NtLogOut(1, "End <---");
+				export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 			}
 
 			return (ret);
@@ -240,7 +240,7 @@ namespace NorreRa.RegFile {
 			EllerenException export = new EllerenException(i_className + "(SetDWordEntry)");
 
 			try {
-				export.NtLogOut(1, "Start--->");
+				export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 				check = iCheck;
 				if (iCheck == AbComConst.RLP_ADMIN_CHECK_ON) {
 					if (IsAdmin())		// 管理者権限取得
@@ -268,7 +268,7 @@ namespace NorreRa.RegFile {
 				export.NtErrOutWithDialog();
 			}
 			finally {
-				export.NtLogOut(1, "End <---");
+				export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 			}
 
 			return (ret);
@@ -293,7 +293,7 @@ namespace NorreRa.RegFile {
 			EllerenException export = new EllerenException(i_className + "(IsExistEntry)");
 
 			try {
-				export.NtLogOut(1, "Start--->");
+				export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 				check = iCheck;
 				if (iCheck == AbComConst.RLP_ADMIN_CHECK_ON) {
 					if (IsAdmin())		// 管理者権限取得
@@ -318,7 +318,7 @@ namespace NorreRa.RegFile {
 				export.NtErrOutWithDialog();
 			}
 			finally {
-				export.NtLogOut(1, "End <---");
+				export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 			}
 
 			return (ret);
@@ -343,7 +343,7 @@ namespace NorreRa.RegFile {
 			EllerenException export = new EllerenException(i_className + "(DelEntry)");
 
 			try {
-				export.NtLogOut(1, "Start--->");
+				export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 				check = iCheck;
 				if (iCheck == AbComConst.RLP_ADMIN_CHECK_ON) {
 					if (IsAdmin())		// 管理者権限取得
@@ -369,7 +369,7 @@ namespace NorreRa.RegFile {
 				export.NtErrOutWithDialog();
 			}
 			finally {
-				export.NtLogOut(1, "End <---");
+				export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 			}
 
 			return (ret);
@@ -389,7 +389,7 @@ namespace NorreRa.RegFile {
 			dataLine = null;
 
 			try {
-				export.NtLogOut(1, "Start--->");
+				export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 				if (System.IO.File.Exists(filePath)) {
 					StreamReader sr = new StreamReader(filePath, enc);
 					readLine = sr.ReadLine();
@@ -413,7 +413,7 @@ namespace NorreRa.RegFile {
 				export.NtErrOutWithDialog();
 			}
 			finally {
-				export.NtLogOut(1, "End <---");
+				export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 			}
 
 			return ret;
@@ -432,7 +432,7 @@ namespace NorreRa.RegFile {
 			dataLine = null;
 
 			try {
-				export.NtLogOut(1, "Start--->");
+				export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 				if (System.IO.File.Exists(filePath)) {
 					StreamReader sr = new StreamReader(filePath, Encoding.GetEncoding("us-ascii"));
 					readLine = sr.ReadLine();
@@ -456,7 +456,7 @@ namespace NorreRa.RegFile {
 				export.NtErrOutWithDialog();
 			}
 			finally {
-				export.NtLogOut(1, "End <---");
+				export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 			}
 
 			return ret;
@@ -474,7 +474,7 @@ namespace NorreRa.RegFile {
 			EllerenException export = new EllerenException(i_className + "(Write1Line)");
 
 			try {
-				export.NtLogOut(1, "Start--->");
+				export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 				if (dataLine != null) {
 					byte[] b = Encoding.GetEncoding("us-ascii").GetBytes(dataLine);
 					readLine = Encoding.GetEncoding("us-ascii").GetString(b);
@@ -494,7 +494,7 @@ namespace NorreRa.RegFile {
 				export.NtErrOutWithDialog();
 			}
 			finally {
-				export.NtLogOut(1, "End <---");
+				export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 			}
 
 			return ret;

@@ -89,7 +89,7 @@ namespace NorreRa.XmlParam
 
             try
             {
-                ellerenException.NtLogOut(1, "Start--->");
+                ellerenException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
                 // ファイルが存在するかチェック
 
                 if (!File.Exists(pr_xmlData.propFilePath))
@@ -173,7 +173,7 @@ namespace NorreRa.XmlParam
                 // ファイルを閉じる
                 if (reader != null)
                     reader.Close();
-                ellerenException.NtLogOut(1, "End <---");
+                ellerenException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return retState;
         }
@@ -194,7 +194,7 @@ namespace NorreRa.XmlParam
 
             try
             {
-                ellerenException.NtLogOut(1, "Start--->");
+                ellerenException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 writer = new XmlTextWriter(pr_xmlData.propFilePath, System.Text.Encoding.UTF8);
 
@@ -260,7 +260,7 @@ namespace NorreRa.XmlParam
             {
                 if (writer != null)
                     writer.Close();
-                ellerenException.NtLogOut(1, "End <---");
+                ellerenException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return retState;
         }

@@ -51,7 +51,7 @@ namespace NorreRa.Env.Locale
             EllerenException e1 = new EllerenException(this.i_className + "(initLocaleID)");
             try
             {
-                e1.NtLogOut(1, "Start--->");
+                e1.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
                 this.licenseLocaleList = new ArrayList();
                 this.licenseLocaleList.Clear();
                 this.programLocaleList = new ArrayList();
@@ -81,7 +81,7 @@ namespace NorreRa.Env.Locale
             }
             finally
             {
-                e1.NtLogOut(1, "End <---");
+                e1.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
         }
 
@@ -93,7 +93,7 @@ namespace NorreRa.Env.Locale
             EllerenException e1 = new EllerenException(this.i_className + "(getLang)");
             try
             {
-                e1.NtLogOut(1, "Start--->");
+                e1.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
                 CultureInfo ci = CultureInfo.CurrentUICulture;
                 this.langID = ci.Name;
                 this.twoLangID = ci.TwoLetterISOLanguageName;
@@ -109,7 +109,7 @@ namespace NorreRa.Env.Locale
             }
             finally
             {
-                e1.NtLogOut(1, "End <---");
+                e1.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
         }
         /// <summary>
@@ -129,7 +129,7 @@ namespace NorreRa.Env.Locale
             EllerenException e1 = new EllerenException(this.i_className + "(readLocaleList)");
             try
             {
-                e1.NtLogOut(1, "Start--->");
+                e1.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
                 StringBuilder sbValue = null;
                 // MIWSのインストール先の取得
                 if (InitData.Instance.AcsHKLM)
@@ -238,7 +238,7 @@ namespace NorreRa.Env.Locale
             }
             finally
             {
-                e1.NtLogOut(1, "End <---");
+                e1.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return ret;
         }
@@ -336,7 +336,7 @@ namespace NorreRa.Env.Locale
             EllerenException e1 = new EllerenException(this.i_className + "(ConvertRocaleID)");
             try
             {
-                e1.NtLogOut(1, "Start--->");
+                e1.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 rocaleIDList = this.GetRocaleIDList(info);
                 if (rocaleIDList.Count == 0)
@@ -368,7 +368,7 @@ namespace NorreRa.Env.Locale
             }
             finally
             {
-                e1.NtLogOut(1, "End <---");
+                e1.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return rocaleid;
         }

@@ -83,7 +83,7 @@ namespace NorreRa.Network.WinNetworkCtrl {
             EllerenException export = new EllerenException(i_className + "(_GetPrefrenceMacAddress)");
 
             try {
-                export.NtLogOut(1, "Start--->");
+                export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
                 List<NetworkInterface> allAdapters = this._GetNetworkInterfaceList();
                 List<NetworkInterface> targetAdapters;  // searchTypes内の種別に含まれているアダプタ
 
@@ -157,7 +157,7 @@ namespace NorreRa.Network.WinNetworkCtrl {
                 export.NtErrOutWithDialog();
             }
             finally {
-                export.NtLogOut(1, "End <---");
+                export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return (ret);
@@ -171,7 +171,7 @@ namespace NorreRa.Network.WinNetworkCtrl {
             EllerenException export = new EllerenException(i_className + "(_WirelessName)");
             List<string> ret = new List<string>();
             try {
-                export.NtLogOut(1, "Start--->");
+                export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 ManagementObjectSearcher searcher = new ManagementObjectSearcher(
                     @"root\WMI",
@@ -195,7 +195,7 @@ namespace NorreRa.Network.WinNetworkCtrl {
                 export.NtErrOutWithDialog();
             }
             finally {
-                export.NtLogOut(1, "End <---");
+                export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return (ret);
@@ -209,7 +209,7 @@ namespace NorreRa.Network.WinNetworkCtrl {
             EllerenException export = new EllerenException(i_className + "(_GetMacAddressList)");
             List<string> ret = null;
             try {
-                export.NtLogOut(1, "Start--->");
+                export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
                 List<NetworkInterface> NetworkInterfaceList = this._GetNetworkInterfaceList();
 
                 ret = new List<string>();
@@ -230,7 +230,7 @@ namespace NorreRa.Network.WinNetworkCtrl {
                 export.NtErrOutWithDialog();
             }
             finally {
-                export.NtLogOut(1, "End <---");
+                export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return (ret);
@@ -245,7 +245,7 @@ namespace NorreRa.Network.WinNetworkCtrl {
             EllerenException export = new EllerenException(i_className + "(_GetNetworkInterfaceList)");
             List<NetworkInterface> ret = null;
             try {
-                export.NtLogOut(1, "Start--->");
+                export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
                 ret = new List<NetworkInterface>();
                 foreach (NetworkInterfaceType type in searchTypes) {
                     foreach (NetworkInterface adapters in allAdapters) {
@@ -264,7 +264,7 @@ namespace NorreRa.Network.WinNetworkCtrl {
                 export.NtErrOutWithDialog();
             }
             finally {
-                export.NtLogOut(1, "End <---");
+                export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return (ret);
@@ -282,7 +282,7 @@ namespace NorreRa.Network.WinNetworkCtrl {
             string hostName = null;
             EllerenException export = new EllerenException(i_className + "(_GetIpAdress)");
             try {
-                export.NtLogOut(1, "Start--->");
+                export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
                 if (!this._IsIpAdress(checkAddress)) {
                     // ホストネーム？
                     ret = this._HostName2IpAddress(checkAddress);
@@ -302,7 +302,7 @@ namespace NorreRa.Network.WinNetworkCtrl {
                 export.NtErrOutWithDialog();
             }
             finally {
-                export.NtLogOut(1, "End <---");
+                export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return (ret);
@@ -321,7 +321,7 @@ namespace NorreRa.Network.WinNetworkCtrl {
             EllerenException export = new EllerenException(i_className + "(_IsIpAdress)");
 
             try {
-                export.NtLogOut(1, "Start--->");
+                export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
                 IPAddress.Parse(adress);
                 ret = true;
             }
@@ -337,7 +337,7 @@ namespace NorreRa.Network.WinNetworkCtrl {
                 export.NtErrOutWithDialog();
             }
             finally {
-                export.NtLogOut(1, "End <---");
+                export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return (ret);
@@ -352,7 +352,7 @@ namespace NorreRa.Network.WinNetworkCtrl {
             string ret = null;
             EllerenException export = new EllerenException(i_className + "(_HostName2IpAddress)");
             try {
-                export.NtLogOut(1, "Start--->");
+                export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
                 IPHostEntry host = Dns.GetHostEntry(hostName);
                 IPAddress ip = host.AddressList[0];
 
@@ -367,7 +367,7 @@ namespace NorreRa.Network.WinNetworkCtrl {
                 export.NtErrOutWithDialog();
             }
             finally {
-                export.NtLogOut(1, "End <---");
+                export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return (ret);
@@ -382,7 +382,7 @@ namespace NorreRa.Network.WinNetworkCtrl {
             string ret = null;
             EllerenException export = new EllerenException(i_className + "(_IpAddressHostName2)");
             try {
-                export.NtLogOut(1, "Start--->");
+                export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
                 IPHostEntry host = Dns.GetHostEntry(ipAddress);
                 ret = host.HostName;
             }
@@ -395,7 +395,7 @@ namespace NorreRa.Network.WinNetworkCtrl {
                 export.NtErrOutWithDialog();
             }
             finally {
-                export.NtLogOut(1, "End <---");
+                export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return (ret);

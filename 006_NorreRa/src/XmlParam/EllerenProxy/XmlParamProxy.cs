@@ -206,7 +206,7 @@ namespace NorreRa.XmlParam.EllerenProxy
 
             try
             {
-                ellerenException.NtLogOut(1, "start --->");
+                ellerenException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "start --->");
 
                 if (true == usereg)
                 {
@@ -241,7 +241,7 @@ namespace NorreRa.XmlParam.EllerenProxy
             }
             finally
             {
-                ellerenException.NtLogOut(1, "End <---");
+                ellerenException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return retState;
         }
@@ -261,7 +261,7 @@ namespace NorreRa.XmlParam.EllerenProxy
 
             try
             {
-                ellerenException.NtLogOut(1, "start --->");
+                ellerenException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "start --->");
 
                 // プロキシサーバを使わない
                 if (false == this.propUse)
@@ -304,7 +304,7 @@ namespace NorreRa.XmlParam.EllerenProxy
             }
             finally
             {
-                ellerenException.NtLogOut(1, "End <---");
+                ellerenException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return wWebProxy;
         }
