@@ -157,7 +157,7 @@ namespace NorreRa.Localize
             bool bRet = false;
             string ID = "";
             int i = 5;
-            int colcnt = 5;
+            int rowcnt = 5;
             int num = 6;
             string Alpha = null;
             string DataKey = null;
@@ -167,8 +167,8 @@ namespace NorreRa.Localize
             string keyNum = null;
             string key = null;
 
-            Excelsheet xlsDate = new Excelsheet();
-            xlsDate.Load(filePath, SheetName);         //Excelファイルを読み込む
+            Excelsheet xlsData = new Excelsheet();
+            xlsData.Load(filePath, SheetName);         //Excelファイルを読み込む
 
             try
             {
@@ -178,17 +178,17 @@ namespace NorreRa.Localize
                     Alpha = i.ToAlphabet();
                     DataKey = Alpha + "2";
                     addressKey = Alpha + "3";
-                    if (xlsDate.MultiLoad(DataKey) == "en")                             //「en文字列」のカラムを判定
+                    if (xlsData.MultiLoad(DataKey) == "en")                             //「en文字列」のカラムを判定
                     { num = i; }                                                        //英語のカラム位置を記憶
-                    if (xlsDate.MultiLoad(DataKey) == twoLangID)										//指定言語判定後アドレス情報取得開始
+                    if (xlsData.MultiLoad(DataKey) == twoLangID)										//指定言語判定後アドレス情報取得開始
                     {
-                        if (xlsDate.MultiLoad(addressKey) == "" || xlsDate.MultiLoad(addressKey) == null)       //113-19が空白ならENとみなして打ち切る※22行で英語ローカライズ処理の記述有
+                        if (xlsData.MultiLoad(addressKey) == "" || xlsData.MultiLoad(addressKey) == null)       //113-19が空白ならENとみなして打ち切る※22行で英語ローカライズ処理の記述有
                         { break; }
-                        showLang = xlsDate.MultiLoad(DataKey) + "-" + xlsDate.MultiLoad(addressKey);            //各言語記述文字(日本語、中国語)
+                        showLang = xlsData.MultiLoad(DataKey) + "-" + xlsData.MultiLoad(addressKey);            //各言語記述文字(日本語、中国語)
                         if (showLang == propLang)                                                               //言語登録との比較し言語記述文字の認識位置を特定
                         { break; }
                     }
-                    if (xlsDate.MultiLoad(DataKey) == null)
+                    if (xlsData.MultiLoad(DataKey) == null)
                     { i = num;                                                          //カラム総数16384(固定)まで問題ない文字列データが無かった場合は英語のカラム情報を格納
                         Alpha = i.ToAlphabet();                                         //そうでないなら文字情報は入っていないことになる
                         break; }
@@ -205,58 +205,58 @@ namespace NorreRa.Localize
                 try
                 {
                     //項目キー取得処理開始行位置セット
-                    key = "D" + colcnt.ToString();
+                    key = "D" + rowcnt.ToString();
 
                     //文字出力Rowセット
-                    ID = Alpha + colcnt.ToString();
+                    ID = Alpha + rowcnt.ToString();
 
                     //言語別処理
-                    if (xlsDate.MultiLoad(DataKey) == "ja")                             //ファイルに記載されている漢字フォントを日本語認定
+                    if (xlsData.MultiLoad(DataKey) == "ja")                             //ファイルに記載されている漢字フォントを日本語認定
                     {
                         //行カウンタを5にセット
-                        colcnt = 5;
+                        rowcnt = 5;
 
                         //キーパスがnullまたブランクになるまで脈絡
                         while (true)
                         {
-                            key = "D" + colcnt.ToString();
+                            key = "D" + rowcnt.ToString();
 
                             //JP用の固有配置関数へキーパスを引数に呼出、対象キーパスの項をD5から辿り
-                            keyPath = xlsDate.JPLoad(key);
+                            keyPath = xlsData.JPLoad(key);
 
                             //上記固有関数から格納した文字列を格納
                             if (keyPath == null || keyPath == "")
                                 break;
-                            ID = Alpha + colcnt.ToString();                             //工程入れ子につき再度ID定義行、上位工程以外の代替表示に対応させる処理でもある
+                            ID = Alpha + rowcnt.ToString();                             //工程入れ子につき再度ID定義行、上位工程以外の代替表示に対応させる処理でもある
 
                             //JP用の固有配置関数へ文章idを引数に呼出
-                            keyNum = xlsDate.JPLoad(ID);
+                            keyNum = xlsData.JPLoad(ID);
 
                             //上記固有関数から格納した文字列を格納
                             msgKey.Add(keyPath, keyNum);
-                            colcnt = colcnt + 1;                                        //行カウンタ+1(順次下行を比較する)
+                            rowcnt = rowcnt + 1;                                        //行カウンタ+1(順次下行を比較する)
                         }
                         bRet = true;
                     }
                     else
                     {
                         //行カウンタを5にセット
-                        colcnt = 5;
+                        rowcnt = 5;
 
                         //項目キー取得処理開始行位置セット
                         while (true)
                         {
-                            key = "D" + colcnt.ToString();
-                            keyPath = xlsDate.MultiLoad(key);
+                            key = "D" + rowcnt.ToString();
+                            keyPath = xlsData.MultiLoad(key);
                             if (keyPath == null || keyPath == "")
                                 break;
 
-                            ID = Alpha + colcnt.ToString();
-                            keyNum = xlsDate.MultiLoad(ID);     // 文章ＩＤを格納。
+                            ID = Alpha + rowcnt.ToString();
+                            keyNum = xlsData.MultiLoad(ID);     // 文章ＩＤを格納。
 
                             msgKey.Add(keyPath, keyNum);
 
-                            colcnt++;
+                            rowcnt++;
                         }
                         bRet = true;
                     }
@@ -268,7 +268,7 @@ namespace NorreRa.Localize
             }
             finally
             {
-                xlsDate.ExcelClose();
+                xlsData.ExcelClose();
             }
 
             return bRet;
