@@ -27,7 +27,7 @@ namespace NorreRa.ProfileMDB
         //***************************************************
         //	データ定義
         //***************************************************
-        private string i_ProfilemdbPass;
+        private string i_ProfilemdbPath;
         private string i_connectionString;
         private string i_LangCode;
         private OleDbConnection i_oledbCond;
@@ -43,7 +43,7 @@ namespace NorreRa.ProfileMDB
         /// </summary>
         public ProfilemdbCtrl()
         {
-            this.i_ProfilemdbPass = null;
+            this.i_ProfilemdbPath = null;
             this.i_connectionString = null;
             this.i_LangCode = null;
             this.i_oledbCond = null;
@@ -70,9 +70,9 @@ namespace NorreRa.ProfileMDB
                 // 接続文字列(2回目以降は生成しない)
                 if (this.i_connectionString == null) {
                     // PrinterProfile.mdb格納先のパスの取得
-                    this.i_ProfilemdbPass = this._GetMDBPass();
+                    this.i_ProfilemdbPath = this._GetMDBPath();
 
-                    if (this.i_ProfilemdbPass == null) {
+                    if (this.i_ProfilemdbPath == null) {
                         errorstring = "Registry value not get.(" + ComConst.AbComConst.REG_KEY_PROFILE + ")";
                         error.SetParameter(EllerenException.OUT_MODE_ERROUT, errorstring);
                         throw error;
@@ -82,7 +82,7 @@ namespace NorreRa.ProfileMDB
                     CodeCtrl.CodeString(false, AbComConst.CODE_FLG1_NW, "SfaS4ufvOqTQZceaI0BfL2LmG36TD2j4RvqhtXdhhamc9L6W45R56b07gqLSfJ5Q/IT12R2pZlIXgw54ZKcj8Q==", out decodestring);
 
                     this.i_connectionString = "Provider=Microsoft.Jet.OLEDB.4.0; Data Source="
-                                            + i_ProfilemdbPass + decodestring;
+                                            + i_ProfilemdbPath + decodestring;
 
                     decodestring = null;
 
@@ -561,7 +561,7 @@ namespace NorreRa.ProfileMDB
         /// Profilemdbの取得
         /// </summary>
         /// <returns>strFullname</returns>
-        private string _GetMDBPass()
+        private string _GetMDBPath()
         {
             //Product.regのパス格納用
             StringBuilder path = new StringBuilder(AbComConst.REG_MAX_KEY_SIZE);
@@ -591,7 +591,7 @@ namespace NorreRa.ProfileMDB
             string msg = null;
 
             //profmdb取得(変数に格納しない)
-            msg = this._GetMDBPass();
+            msg = this._GetMDBPath();
 
             //profmdbのフルパス確認
             if (msg != null && File.Exists(msg))
