@@ -30,7 +30,7 @@ namespace NorreRa.ProfileMDB
         private string i_ProfilemdbPath;
         private string i_connectionString;
         private string i_LangCode;
-        private OleDbConnection i_oledbCond;
+        private OleDbConnection i_oledbConn;
         private OleDbCommand i_oledbCommand;
         private string i_className = "ProfilemdbCtrl";
 
@@ -46,7 +46,7 @@ namespace NorreRa.ProfileMDB
             this.i_ProfilemdbPath = null;
             this.i_connectionString = null;
             this.i_LangCode = null;
-            this.i_oledbCond = null;
+            this.i_oledbConn = null;
             this.i_oledbCommand = null;
         }
 
@@ -345,7 +345,7 @@ namespace NorreRa.ProfileMDB
             {
                 error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
-                if (this.i_oledbCond == null || this.i_oledbCond.State == ConnectionState.Closed) {
+                if (this.i_oledbConn == null || this.i_oledbConn.State == ConnectionState.Closed) {
                     // Connectionプロパティの作成
                     if (!this._Init()) {
                         errorstring = "Init error";
@@ -354,13 +354,13 @@ namespace NorreRa.ProfileMDB
                     }
 
                     //Connectionオブジェクトの作成
-                    this.i_oledbCond = new OleDbConnection(i_connectionString);
+                    this.i_oledbConn = new OleDbConnection(i_connectionString);
 
                     // OleDbCommandを作成（初期化時のみ)
-                    this.i_oledbCommand = this.i_oledbCond.CreateCommand();
+                    this.i_oledbCommand = this.i_oledbConn.CreateCommand();
 
                     //コネクションを開く
-                    this.i_oledbCond.Open();
+                    this.i_oledbConn.Open();
                 }
 
                 //返却値のセット
@@ -402,9 +402,9 @@ namespace NorreRa.ProfileMDB
                 }
 
                 // OleDbConnection停止
-                if (this.i_oledbCond != null) {
-                    this.i_oledbCond.Close();
-                    this.i_oledbCond = null; 
+                if (this.i_oledbConn != null) {
+                    this.i_oledbConn.Close();
+                    this.i_oledbConn = null; 
                 }
 
                 //返却値のセット
