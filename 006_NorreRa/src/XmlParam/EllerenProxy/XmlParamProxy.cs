@@ -43,7 +43,7 @@ namespace NorreRa.XmlParam.EllerenProxy
         /// <summary>
         /// 属性名：パスワード
         /// </summary>
-        static private string XML_ELEMENT_PROXY_PASSED = "password";
+        static private string XML_ELEMENT_PROXY_PASSWORD = "password";
         //--------------------------
         // 内部変数
         //--------------------------
@@ -168,8 +168,8 @@ namespace NorreRa.XmlParam.EllerenProxy
         /// </summary>
 		public string propPassword
 		{
-			get { return (string)this.i_xmlElementData[XmlParamProxy.XML_ELEMENT_PROXY_PASSED];}
-			set { this.i_xmlElementData[XmlParamProxy.XML_ELEMENT_PROXY_PASSED] = value;}
+			get { return (string)this.i_xmlElementData[XmlParamProxy.XML_ELEMENT_PROXY_PASSWORD];}
+			set { this.i_xmlElementData[XmlParamProxy.XML_ELEMENT_PROXY_PASSWORD] = value;}
 		}
 
         /// <summary>
@@ -183,14 +183,14 @@ namespace NorreRa.XmlParam.EllerenProxy
             string wProxyPort = "8080";
             string wProxyAccount = "false";
             string wProxyUser = "";
-            string wProxyPassed = "";
+            string wProxyPassword = "";
             this.i_xmlElementData.Add(AbXmlParam.XML_ELEMENT_FILEVERSION,version);
             this.i_xmlElementData.Add(XmlParamProxy.XML_ELEMENT_PROXY_USE,wProxyUse);
             this.i_xmlElementData.Add(XmlParamProxy.XML_ELEMENT_PROXY_ADDRESS,wProxyAddress);
             this.i_xmlElementData.Add(XmlParamProxy.XML_ELEMENT_PROXY_PORT,wProxyPort);
             this.i_xmlElementData.Add(XmlParamProxy.XML_ELEMENT_PROXY_ACCOUNT,wProxyAccount);
             this.i_xmlElementData.Add(XmlParamProxy.XML_ELEMENT_PROXY_USER,wProxyUser);
-            this.i_xmlElementData.Add(XmlParamProxy.XML_ELEMENT_PROXY_PASSED,wProxyPassed);
+            this.i_xmlElementData.Add(XmlParamProxy.XML_ELEMENT_PROXY_PASSWORD,wProxyPassword);
         }
 
         /// <summary>
