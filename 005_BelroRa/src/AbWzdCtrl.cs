@@ -18,7 +18,7 @@ namespace BelroRa
 
         #region 定義宣言
 
-        protected int wzdPnlPangeNextNo = -1;
+        protected int wzdPnlPageNextNo = -1;
         protected int wzdPnlPageNo = -1;
 
         protected UserControl objUserControl   = default(UserControl);
@@ -54,7 +54,7 @@ namespace BelroRa
 
             try
             {
-                objException.NtLogOut(1, "Start--->");
+                objException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 if (!this.createPanelPage())
                     return false;
@@ -72,7 +72,7 @@ namespace BelroRa
             }
             finally
             {
-                objException.NtLogOut(1, "End <---");
+                objException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return bReturn;
@@ -186,11 +186,11 @@ namespace BelroRa
         {
             set
             {
-                this.wzdPnlPangeNextNo = value;
+                this.wzdPnlPageNextNo = value;
             }
             get
             {
-                return this.wzdPnlPangeNextNo;
+                return this.wzdPnlPageNextNo;
             }
         }
         #endregion propPanelPangeNo

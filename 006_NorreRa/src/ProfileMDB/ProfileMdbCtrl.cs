@@ -27,10 +27,10 @@ namespace NorreRa.ProfileMDB
         //***************************************************
         //	データ定義
         //***************************************************
-        private string i_ProfilemdbPass;
+        private string i_ProfilemdbPath;
         private string i_connectionString;
         private string i_LangCode;
-        private OleDbConnection i_oledbCond;
+        private OleDbConnection i_oledbConn;
         private OleDbCommand i_oledbCommand;
         private string i_className = "ProfilemdbCtrl";
 
@@ -43,10 +43,10 @@ namespace NorreRa.ProfileMDB
         /// </summary>
         public ProfilemdbCtrl()
         {
-            this.i_ProfilemdbPass = null;
+            this.i_ProfilemdbPath = null;
             this.i_connectionString = null;
             this.i_LangCode = null;
-            this.i_oledbCond = null;
+            this.i_oledbConn = null;
             this.i_oledbCommand = null;
         }
 
@@ -65,14 +65,14 @@ namespace NorreRa.ProfileMDB
             EllerenException error = new EllerenException(this.i_className + "(_Init)");
             try
             {
-                error.NtLogOut(1, "Start--->");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 接続文字列(2回目以降は生成しない)
                 if (this.i_connectionString == null) {
                     // PrinterProfile.mdb格納先のパスの取得
-                    this.i_ProfilemdbPass = this._GetMDBPass();
+                    this.i_ProfilemdbPath = this._GetMDBPath();
 
-                    if (this.i_ProfilemdbPass == null) {
+                    if (this.i_ProfilemdbPath == null) {
                         errorstring = "Registry value not get.(" + ComConst.AbComConst.REG_KEY_PROFILE + ")";
                         error.SetParameter(EllerenException.OUT_MODE_ERROUT, errorstring);
                         throw error;
@@ -82,7 +82,7 @@ namespace NorreRa.ProfileMDB
                     CodeCtrl.CodeString(false, AbComConst.CODE_FLG1_NW, "SfaS4ufvOqTQZceaI0BfL2LmG36TD2j4RvqhtXdhhamc9L6W45R56b07gqLSfJ5Q/IT12R2pZlIXgw54ZKcj8Q==", out decodestring);
 
                     this.i_connectionString = "Provider=Microsoft.Jet.OLEDB.4.0; Data Source="
-                                            + i_ProfilemdbPass + decodestring;
+                                            + i_ProfilemdbPath + decodestring;
 
                     decodestring = null;
 
@@ -115,7 +115,7 @@ namespace NorreRa.ProfileMDB
             }
             finally
             {
-                error.NtLogOut(1, "End <---");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 
             }
             return retBool;
@@ -134,7 +134,7 @@ namespace NorreRa.ProfileMDB
             EllerenException error = new EllerenException(this.i_className + "(GetModelInfo)");
             try
             {
-                error.NtLogOut(1, "Start--->");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // Connectionプロパティの作成
                 if (!this._Init())
@@ -164,7 +164,7 @@ namespace NorreRa.ProfileMDB
             }
             finally
             {
-                error.NtLogOut(1, "End <---");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 
             }
             return retBool;
@@ -188,7 +188,7 @@ namespace NorreRa.ProfileMDB
             EllerenException error = new EllerenException(this.i_className + "(GetInkInfo)");
             try
             {
-                error.NtLogOut(1, "Start--->");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // Connectionプロパティの作成
                 if (!this._Init())
@@ -225,7 +225,7 @@ namespace NorreRa.ProfileMDB
             }
             finally
             {
-                error.NtLogOut(1, "End <---");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 
             }
             return retBool;
@@ -243,7 +243,7 @@ namespace NorreRa.ProfileMDB
             EllerenException error = new EllerenException(this.i_className + "(GetAreaInfo)");
             try
             {
-                error.NtLogOut(1, "Start--->");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
 
                 // Connectionプロパティの作成
@@ -274,7 +274,7 @@ namespace NorreRa.ProfileMDB
             }
             finally
             {
-                error.NtLogOut(1, "End <---");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 
             }
             return retBool;
@@ -293,7 +293,7 @@ namespace NorreRa.ProfileMDB
             EllerenException error = new EllerenException(this.i_className + "(GetColorsetInfo)");
             try
             {
-                error.NtLogOut(1, "Start--->");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // Connectionプロパティの作成
                 if (!this._Init())
@@ -325,7 +325,7 @@ namespace NorreRa.ProfileMDB
             }
             finally
             {
-                error.NtLogOut(1, "End <---");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 
             }
             return retBool;
@@ -343,9 +343,9 @@ namespace NorreRa.ProfileMDB
             EllerenException error = new EllerenException(this.i_className + "(ConnectDB)");
             try
             {
-                error.NtLogOut(1, "Start--->");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
-                if (this.i_oledbCond == null || this.i_oledbCond.State == ConnectionState.Closed) {
+                if (this.i_oledbConn == null || this.i_oledbConn.State == ConnectionState.Closed) {
                     // Connectionプロパティの作成
                     if (!this._Init()) {
                         errorstring = "Init error";
@@ -354,13 +354,13 @@ namespace NorreRa.ProfileMDB
                     }
 
                     //Connectionオブジェクトの作成
-                    this.i_oledbCond = new OleDbConnection(i_connectionString);
+                    this.i_oledbConn = new OleDbConnection(i_connectionString);
 
                     // OleDbCommandを作成（初期化時のみ)
-                    this.i_oledbCommand = this.i_oledbCond.CreateCommand();
+                    this.i_oledbCommand = this.i_oledbConn.CreateCommand();
 
                     //コネクションを開く
-                    this.i_oledbCond.Open();
+                    this.i_oledbConn.Open();
                 }
 
                 //返却値のセット
@@ -377,7 +377,7 @@ namespace NorreRa.ProfileMDB
             }
             finally
             {
-                error.NtLogOut(1, "End <---");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 
             }
             return retBool;
@@ -394,7 +394,7 @@ namespace NorreRa.ProfileMDB
             EllerenException error = new EllerenException(this.i_className + "(DisConnectDB)");
             try
             {
-                error.NtLogOut(1, "Start--->");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // OleDbCommand停止
                 if (this.i_oledbCommand != null) {
@@ -402,9 +402,9 @@ namespace NorreRa.ProfileMDB
                 }
 
                 // OleDbConnection停止
-                if (this.i_oledbCond != null) {
-                    this.i_oledbCond.Close();
-                    this.i_oledbCond = null; 
+                if (this.i_oledbConn != null) {
+                    this.i_oledbConn.Close();
+                    this.i_oledbConn = null; 
                 }
 
                 //返却値のセット
@@ -422,7 +422,7 @@ namespace NorreRa.ProfileMDB
             }
             finally
             {
-                error.NtLogOut(1, "End <---");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 
             }
             return retBool;
@@ -448,7 +448,7 @@ namespace NorreRa.ProfileMDB
             EllerenException error = new EllerenException(this.i_className + "(GetOutputSettingName)");
             try
             {
-                error.NtLogOut(1, "Start--->");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 OleDbDataReader reader;
 
@@ -502,7 +502,7 @@ namespace NorreRa.ProfileMDB
             }
             finally
             {
-                error.NtLogOut(1, "End <---");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 
             }
             return retStr;
@@ -522,7 +522,7 @@ namespace NorreRa.ProfileMDB
             EllerenException error = new EllerenException(this.i_className + "(IsInstalled)");
             try
             {
-                error.NtLogOut(1, "Start--->");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 strSql = "SELECT FileName FROM DeviceProfile WHERE FileName = ?"
                     + " AND "  + "Uninstall = " + "0";
@@ -551,7 +551,7 @@ namespace NorreRa.ProfileMDB
             }
             finally
             {
-                error.NtLogOut(1, "End <---");
+                error.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
 
             }
             return retBool;
@@ -561,7 +561,7 @@ namespace NorreRa.ProfileMDB
         /// Profilemdbの取得
         /// </summary>
         /// <returns>strFullname</returns>
-        private string _GetMDBPass()
+        private string _GetMDBPath()
         {
             //Product.regのパス格納用
             StringBuilder path = new StringBuilder(AbComConst.REG_MAX_KEY_SIZE);
@@ -591,7 +591,7 @@ namespace NorreRa.ProfileMDB
             string msg = null;
 
             //profmdb取得(変数に格納しない)
-            msg = this._GetMDBPass();
+            msg = this._GetMDBPath();
 
             //profmdbのフルパス確認
             if (msg != null && File.Exists(msg))
