@@ -208,7 +208,7 @@ Friend Class KihonDB
         End If
     End Sub
 
-    Private Sub dataGridView1_RowValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdCutConditionName.RowValidated
+    Private Sub grdCutConditionName_RowValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdCutConditionName.RowValidated
         Dim senderGrid = DirectCast(sender, DataGridView)
         ' Clears the error mark once the row has validated.
         senderGrid.Rows(e.RowIndex).ErrorText = Nothing
