@@ -1245,7 +1245,7 @@ FileError:
             PrintLine(1, New Object() {"CONDNO,CONDNAME"})
             For record = 0 To rowcnt - 2
                 Dim ConditionID As String
-                Dim ConditionNo As String
+                Dim outStr As String
                 Dim ConditionName As String
 
                 ConditionID = grdCutConditionName.Item(Column_CutConditionID.Index, record).Value
@@ -1254,8 +1254,8 @@ FileError:
                 If ConditionID IsNot Nothing And ConditionName IsNot Nothing Then
                     If ConditionName <> "" Then
                         Call ConvertComma(ConditionName, gCode)
-                        ConditionNo = ConditionID & "," & gCode
-                        PrintLine(1, New Object() {ConditionNo})
+                        outStr = ConditionID & "," & gCode
+                        PrintLine(1, New Object() {outStr})
                     End If
                 End If
 
