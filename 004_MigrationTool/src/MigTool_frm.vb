@@ -1252,25 +1252,25 @@ Public Class MigTool_frm
         Dim MyString As String
         Dim L_Cnt As Short
         Dim MaxCondNo As Short
-        Dim MyPenFileExit As Boolean
+        Dim CondNameFileExists As Boolean
         Dim i As Short
         Dim FilePath As String
 
         Dim TempCL2Cond(SubRoutine.CFGFileData.Setting.OutputNameColNum_New) As String
 
         L_Cnt = 0
-        MyPenFileExit = True
+        CondNameFileExists = True
         FilePath = CType(CreateObject("WScript.Shell", ""), Object).SpecialFolders("MyDocuments")
         FilePath = FilePath + "\" + MYSETTING_FOLDER_NAME + PlotterName_ComboBox.SelectedItem + "\" + "OutputConditionNameData.csv"
 
         ' A missing file leaves the maximum at 0, so imported condition numbers keep their
         ' original values.
         If VB.Dir(FilePath, FileAttribute.Directory) = "" Then
-            MyPenFileExit = False
+            CondNameFileExists = False
             L_Cnt = 0
         End If
 
-        If MyPenFileExit = True Then
+        If CondNameFileExists = True Then
 
             FileOpen(1, FilePath, OpenMode.Input)
             MyString = LineInput(1) 'タイトル行を読み飛ばす
