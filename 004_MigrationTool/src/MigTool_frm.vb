@@ -1361,7 +1361,7 @@ Public Class MigTool_frm
         Dim CountString As Short
         Dim t As Short
         Dim i As Short
-        Dim MatName As String
+        Dim Thickness As String
 
         Dim MTempStr(SubRoutine.CFGFileData.Setting.MtlColNum_Old) As String
 
@@ -1393,11 +1393,11 @@ Public Class MigTool_frm
         For i = 0 To CountString - 1
             ' The last matching row wins. No match returns Nothing.
             If S_Temp(0, i) = THICKNESSID Then
-                MatName = S_Temp(1, i)
+                Thickness = S_Temp(1, i)
             End If
         Next i
 
-        GetThicknessFromTHICKNESSID = MatName
+        GetThicknessFromTHICKNESSID = Thickness
 
     End Function
 End Class
