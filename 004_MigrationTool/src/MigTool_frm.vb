@@ -649,7 +649,7 @@ Public Class MigTool_frm
                 NewLine = NewLine & "," & "0"       ''New @@@PH3 ver4.00
                 NewLine = NewLine & "," & "0"       ''New 
                 NewLine = NewLine & "," & "0"       ''New 
-                NewLine = NewLine & String.Concat(Enumerable.Repeat(",0", JokenColNum_New - 11))  ''New: the fields the new title has beyond these
+                NewLine = NewLine & String.Concat(Enumerable.Repeat(",0", JokenColNum_New - JokenColNum))  ''New: the fields the new title has beyond these
                 PrintLine(1, NewLine)
 
             Next
@@ -699,7 +699,7 @@ Public Class MigTool_frm
                 NewLine = NewLine & "," & "0"       ''New
                 NewLine = NewLine & "," & "0"       ''New
                 NewLine = NewLine & "," & "0"       ''New
-                NewLine = NewLine & String.Concat(Enumerable.Repeat(",0", JokenColNum_New - 11))  ''New: the fields the new title has beyond these
+                NewLine = NewLine & String.Concat(Enumerable.Repeat(",0", JokenColNum_New - JokenColNum))  ''New: the fields the new title has beyond these
                 PrintLine(1, NewLine)
 
             Next
@@ -1102,7 +1102,7 @@ Public Class MigTool_frm
                 NewLine = NewLine & "," & "0"       ''New                    '@@@PH3 ver5.20
 
 
-                NewLine = NewLine & String.Concat(Enumerable.Repeat(",0", CondSetColNum_New - 56))  ''New: the fields the new title has beyond these
+                NewLine = NewLine & String.Concat(Enumerable.Repeat(",0", CondSetColNum_New - CondSetColNum))  ''New: the fields the new title has beyond these
                 PrintLine(1, NewLine)
 
             Next
@@ -1198,7 +1198,7 @@ Public Class MigTool_frm
                 NewLine = NewLine & "," & "0"       ''New                    '@@@PH3 ver5.20
 
 
-                NewLine = NewLine & String.Concat(Enumerable.Repeat(",0", CondSetColNum_New - 56))  ''New: the fields the new title has beyond these
+                NewLine = NewLine & String.Concat(Enumerable.Repeat(",0", CondSetColNum_New - CondSetColNum))  ''New: the fields the new title has beyond these
                 PrintLine(1, NewLine)
             Next
             FileClose(1)
