@@ -75,7 +75,7 @@ Public Class MigTool_frm
         Dim EsMyDocFolder As String
         ' This is a late-bound COM call to WScript.Shell, and it compiles only because Option
         ' Strict is Off.
-        EsMyDocFolder = CType(CreateObject("WScript.Shell", ""), Object).SpecialFolders("MyDocuments")
+        EsMyDocFolder = CreateObject("WScript.Shell", "").SpecialFolders("MyDocuments")
         EsMyDocFolder = EsMyDocFolder + "\" + MYSETTING_FOLDER_NAME
         ' The field keeps the folder path without the extension. The local variable then has "cfx"
         ' appended, so EsMyDocPlotterFolder ends in "CAMLINK2\cfx".
@@ -335,7 +335,7 @@ Public Class MigTool_frm
 
         'ﾌｧｲﾙパスの設定
         Dim FilePath As String
-        FilePath = CType(CreateObject("WScript.Shell", ""), Object).SpecialFolders("MyDocuments")
+        FilePath = CreateObject("WScript.Shell", "").SpecialFolders("MyDocuments")
         ' MyPens.csv sits directly under the CAMLINK2 settings folder and is shared by all
         ' machines. The condition files go into the per-machine subfolder.
         FilePath = FilePath & "\" & MYSETTING_FOLDER_NAME & "\" & "MyPens.csv"
@@ -561,7 +561,7 @@ Public Class MigTool_frm
 
         'ﾌｧｲﾙパスの設定
         Dim FilePath As String
-        FilePath = CType(CreateObject("WScript.Shell", ""), Object).SpecialFolders("MyDocuments")
+        FilePath = CreateObject("WScript.Shell", "").SpecialFolders("MyDocuments")
         FilePath = FilePath + "\" + MYSETTING_FOLDER_NAME + PlotterName_ComboBox.SelectedItem + "\" + "Conditions.csv"
 
         ''区切りで文字列を取得する
@@ -617,7 +617,7 @@ Public Class MigTool_frm
             ' The per-machine folder is created only on this path. Because MigrationConditions
             ' runs first, MigrationOutputConditionName can write into the folder without creating
             ' it.
-            Dir = CType(CreateObject("WScript.Shell", ""), Object).SpecialFolders("MyDocuments") + "\" + MYSETTING_FOLDER_NAME + PlotterName_ComboBox.SelectedItem
+            Dir = CreateObject("WScript.Shell", "").SpecialFolders("MyDocuments") + "\" + MYSETTING_FOLDER_NAME + PlotterName_ComboBox.SelectedItem
             If System.IO.Directory.Exists(Dir) = False Then
                 MkDir(Dir)
             End If
@@ -774,7 +774,7 @@ Public Class MigTool_frm
 
         'ﾌｧｲﾙパスの設定
         Dim FilePath As String
-        FilePath = CType(CreateObject("WScript.Shell", ""), Object).SpecialFolders("MyDocuments")
+        FilePath = CreateObject("WScript.Shell", "").SpecialFolders("MyDocuments")
         FilePath = FilePath + "\" + MYSETTING_FOLDER_NAME + PlotterName_ComboBox.SelectedItem + "\" + "OutputConditionNameData.csv"
 
         ''区切りで文字列を取得する
@@ -975,7 +975,7 @@ Public Class MigTool_frm
 
         'ﾌｧｲﾙパスの設定
         Dim FilePath As String
-        FilePath = CType(CreateObject("WScript.Shell", ""), Object).SpecialFolders("MyDocuments")
+        FilePath = CreateObject("WScript.Shell", "").SpecialFolders("MyDocuments")
         FilePath = FilePath + "\" + MYSETTING_FOLDER_NAME + PlotterName_ComboBox.SelectedItem + "\" + "MyCondSet.csv"
 
 
@@ -1027,7 +1027,7 @@ Public Class MigTool_frm
 
             ' This creates the machine folder if it does not exist yet, since MigrationMyCondSet
             ' may be the first to write into it.
-            Dir = CType(CreateObject("WScript.Shell", ""), Object).SpecialFolders("MyDocuments") + "\" + MYSETTING_FOLDER_NAME + PlotterName_ComboBox.SelectedItem
+            Dir = CreateObject("WScript.Shell", "").SpecialFolders("MyDocuments") + "\" + MYSETTING_FOLDER_NAME + PlotterName_ComboBox.SelectedItem
             If System.IO.Directory.Exists(Dir) = False Then
                 MkDir(Dir)
             End If
@@ -1260,7 +1260,7 @@ Public Class MigTool_frm
 
         L_Cnt = 0
         CondNameFileExists = True
-        FilePath = CType(CreateObject("WScript.Shell", ""), Object).SpecialFolders("MyDocuments")
+        FilePath = CreateObject("WScript.Shell", "").SpecialFolders("MyDocuments")
         FilePath = FilePath + "\" + MYSETTING_FOLDER_NAME + PlotterName_ComboBox.SelectedItem + "\" + "OutputConditionNameData.csv"
 
         ' A missing file leaves the maximum at 0, so imported condition numbers keep their
