@@ -520,7 +520,6 @@ Public Class MigTool_frm
         Dim JokenColNum_Old As Short  '旧CAM1プロファイルの項目数
         Dim JokenColNum_New As Short  '新CAM1プロファイルの項目数
         Dim s As Short
-        Dim MatListString As String
         Dim TempStr(SubRoutine.CFGFileData.Setting.JokenColNum_Old) As String
         Dim MigStr(SubRoutine.CFGFileData.Setting.JokenColNum_New) As String
 
@@ -532,7 +531,6 @@ Public Class MigTool_frm
 
         JokenColNum_Old = SubRoutine.CFGFileData.Setting.JokenColNum_Old
         JokenColNum_New = SubRoutine.CFGFileData.Setting.JokenColNum_New
-        MatListString = PlotterName_ComboBox.Items.ToString
 
         '区切りで文字列を取得する
         CsvLineVal = CalcCsvRowCount(DBFolder_Text.Text + "\" + "Conditions.csv")
@@ -933,7 +931,6 @@ Public Class MigTool_frm
         Dim CondSetColNum_Old As Short  '旧CAM1プロファイルの項目数
         Dim CondSetColNum_New As Short  '新CAM1プロファイルの項目数
         Dim s As Short
-        Dim Temp_CL2CondVal() As String
 
         Dim TempStr(SubRoutine.CFGFileData.Setting.CondSetColNum_Old) As String
         Dim MigStr(SubRoutine.CFGFileData.Setting.CondSetColNum_New) As String
@@ -949,8 +946,6 @@ Public Class MigTool_frm
         '区切りで文字列を取得する
         CsvLineVal = CalcCsvRowCount(DBFolder_Text.Text + "\" + "MyCondSet.csv")
         Dim S_Temp(CondSetColNum_Old - 1, CsvLineVal - 1) As String
-
-        ReDim Temp_CL2CondVal(CsvLineVal)
 
         FileOpen(1, DBFolder_Text.Text + "\" + "MyCondSet.csv", OpenMode.Input)
         MyString = LineInput(1) 'タイトル行を読み飛ばす
