@@ -68,10 +68,10 @@ Friend Class KihonDB
             MessageBox.Show(My.Resources.str315, SelMode.ToString, MessageBoxButtons.OK)
             System.Windows.Forms.Application.Exit()
         Else
-            Dim ReadLine As String()
+            Dim cmdTokens As String()
             ' Only the first space-separated token is used as the settings subfolder name.
-            ReadLine = cmds.Split(" "c)        ' スペースで分離
-            Dim mySettingFolderName As String = ReadLine(0)  'PLOTTER
+            cmdTokens = cmds.Split(" "c)        ' スペースで分離
+            Dim mySettingFolderName As String = cmdTokens(0)  'PLOTTER
 
             AplName = My.Resources.str106
 
