@@ -68,10 +68,10 @@ Friend Class KihonDB
             MessageBox.Show(My.Resources.str315, SelMode.ToString, MessageBoxButtons.OK)
             System.Windows.Forms.Application.Exit()
         Else
-            Dim ReadLine As String()
+            Dim cmdTokens As String()
             ' Only the first space-separated token is used as the settings subfolder name.
-            ReadLine = cmds.Split(" "c)        ' スペースで分離
-            Dim mySettingFolderName As String = ReadLine(0)  'PLOTTER
+            cmdTokens = cmds.Split(" "c)        ' スペースで分離
+            Dim mySettingFolderName As String = cmdTokens(0)  'PLOTTER
 
             AplName = My.Resources.str106
 
@@ -208,7 +208,7 @@ Friend Class KihonDB
         End If
     End Sub
 
-    Private Sub dataGridView1_RowValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdCutConditionName.RowValidated
+    Private Sub grdCutConditionName_RowValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdCutConditionName.RowValidated
         Dim senderGrid = DirectCast(sender, DataGridView)
         ' Clears the error mark once the row has validated.
         senderGrid.Rows(e.RowIndex).ErrorText = Nothing
@@ -1245,7 +1245,7 @@ FileError:
             PrintLine(1, New Object() {"CONDNO,CONDNAME"})
             For record = 0 To rowcnt - 2
                 Dim ConditionID As String
-                Dim ConditionNo As String
+                Dim outStr As String
                 Dim ConditionName As String
 
                 ConditionID = grdCutConditionName.Item(Column_CutConditionID.Index, record).Value
@@ -1254,8 +1254,8 @@ FileError:
                 If ConditionID IsNot Nothing And ConditionName IsNot Nothing Then
                     If ConditionName <> "" Then
                         Call ConvertComma(ConditionName, gCode)
-                        ConditionNo = ConditionID & "," & gCode
-                        PrintLine(1, New Object() {ConditionNo})
+                        outStr = ConditionID & "," & gCode
+                        PrintLine(1, New Object() {outStr})
                     End If
                 End If
 

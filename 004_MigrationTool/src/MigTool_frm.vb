@@ -75,7 +75,7 @@ Public Class MigTool_frm
         Dim EsMyDocFolder As String
         ' This is a late-bound COM call to WScript.Shell, and it compiles only because Option
         ' Strict is Off.
-        EsMyDocFolder = CType(CreateObject("WScript.Shell", ""), Object).SpecialFolders("MyDocuments")
+        EsMyDocFolder = CreateObject("WScript.Shell", "").SpecialFolders("MyDocuments")
         EsMyDocFolder = EsMyDocFolder + "\" + MYSETTING_FOLDER_NAME
         ' The field keeps the folder path without the extension. The local variable then has "cfx"
         ' appended, so EsMyDocPlotterFolder ends in "CAMLINK2\cfx".
@@ -335,7 +335,7 @@ Public Class MigTool_frm
 
         'ﾌｧｲﾙパスの設定
         Dim FilePath As String
-        FilePath = CType(CreateObject("WScript.Shell", ""), Object).SpecialFolders("MyDocuments")
+        FilePath = CreateObject("WScript.Shell", "").SpecialFolders("MyDocuments")
         ' MyPens.csv sits directly under the CAMLINK2 settings folder and is shared by all
         ' machines. The condition files go into the per-machine subfolder.
         FilePath = FilePath & "\" & MYSETTING_FOLDER_NAME & "\" & "MyPens.csv"
@@ -520,7 +520,6 @@ Public Class MigTool_frm
         Dim JokenColNum_Old As Short  '旧CAM1プロファイルの項目数
         Dim JokenColNum_New As Short  '新CAM1プロファイルの項目数
         Dim s As Short
-        Dim MatListString As String
         Dim TempStr(SubRoutine.CFGFileData.Setting.JokenColNum_Old) As String
         Dim MigStr(SubRoutine.CFGFileData.Setting.JokenColNum_New) As String
 
@@ -532,7 +531,6 @@ Public Class MigTool_frm
 
         JokenColNum_Old = SubRoutine.CFGFileData.Setting.JokenColNum_Old
         JokenColNum_New = SubRoutine.CFGFileData.Setting.JokenColNum_New
-        MatListString = PlotterName_ComboBox.Items.ToString
 
         '区切りで文字列を取得する
         CsvLineVal = CalcCsvRowCount(DBFolder_Text.Text + "\" + "Conditions.csv")
@@ -561,7 +559,7 @@ Public Class MigTool_frm
 
         'ﾌｧｲﾙパスの設定
         Dim FilePath As String
-        FilePath = CType(CreateObject("WScript.Shell", ""), Object).SpecialFolders("MyDocuments")
+        FilePath = CreateObject("WScript.Shell", "").SpecialFolders("MyDocuments")
         FilePath = FilePath + "\" + MYSETTING_FOLDER_NAME + PlotterName_ComboBox.SelectedItem + "\" + "Conditions.csv"
 
         ''区切りで文字列を取得する
@@ -617,7 +615,7 @@ Public Class MigTool_frm
             ' The per-machine folder is created only on this path. Because MigrationConditions
             ' runs first, MigrationOutputConditionName can write into the folder without creating
             ' it.
-            Dir = CType(CreateObject("WScript.Shell", ""), Object).SpecialFolders("MyDocuments") + "\" + MYSETTING_FOLDER_NAME + PlotterName_ComboBox.SelectedItem
+            Dir = CreateObject("WScript.Shell", "").SpecialFolders("MyDocuments") + "\" + MYSETTING_FOLDER_NAME + PlotterName_ComboBox.SelectedItem
             If System.IO.Directory.Exists(Dir) = False Then
                 MkDir(Dir)
             End If
@@ -649,7 +647,7 @@ Public Class MigTool_frm
                 NewLine = NewLine & "," & "0"       ''New @@@PH3 ver4.00
                 NewLine = NewLine & "," & "0"       ''New 
                 NewLine = NewLine & "," & "0"       ''New 
-                NewLine = NewLine & String.Concat(Enumerable.Repeat(",0", JokenColNum_New - 11))  ''New: the fields the new title has beyond these
+                NewLine = NewLine & String.Concat(Enumerable.Repeat(",0", JokenColNum_New - JokenColNum))  ''New: the fields the new title has beyond these
                 PrintLine(1, NewLine)
 
             Next
@@ -699,7 +697,7 @@ Public Class MigTool_frm
                 NewLine = NewLine & "," & "0"       ''New
                 NewLine = NewLine & "," & "0"       ''New
                 NewLine = NewLine & "," & "0"       ''New
-                NewLine = NewLine & String.Concat(Enumerable.Repeat(",0", JokenColNum_New - 11))  ''New: the fields the new title has beyond these
+                NewLine = NewLine & String.Concat(Enumerable.Repeat(",0", JokenColNum_New - JokenColNum))  ''New: the fields the new title has beyond these
                 PrintLine(1, NewLine)
 
             Next
@@ -774,7 +772,7 @@ Public Class MigTool_frm
 
         'ﾌｧｲﾙパスの設定
         Dim FilePath As String
-        FilePath = CType(CreateObject("WScript.Shell", ""), Object).SpecialFolders("MyDocuments")
+        FilePath = CreateObject("WScript.Shell", "").SpecialFolders("MyDocuments")
         FilePath = FilePath + "\" + MYSETTING_FOLDER_NAME + PlotterName_ComboBox.SelectedItem + "\" + "OutputConditionNameData.csv"
 
         ''区切りで文字列を取得する
@@ -933,7 +931,6 @@ Public Class MigTool_frm
         Dim CondSetColNum_Old As Short  '旧CAM1プロファイルの項目数
         Dim CondSetColNum_New As Short  '新CAM1プロファイルの項目数
         Dim s As Short
-        Dim Temp_CL2CondVal() As String
 
         Dim TempStr(SubRoutine.CFGFileData.Setting.CondSetColNum_Old) As String
         Dim MigStr(SubRoutine.CFGFileData.Setting.CondSetColNum_New) As String
@@ -949,8 +946,6 @@ Public Class MigTool_frm
         '区切りで文字列を取得する
         CsvLineVal = CalcCsvRowCount(DBFolder_Text.Text + "\" + "MyCondSet.csv")
         Dim S_Temp(CondSetColNum_Old - 1, CsvLineVal - 1) As String
-
-        ReDim Temp_CL2CondVal(CsvLineVal)
 
         FileOpen(1, DBFolder_Text.Text + "\" + "MyCondSet.csv", OpenMode.Input)
         MyString = LineInput(1) 'タイトル行を読み飛ばす
@@ -975,7 +970,7 @@ Public Class MigTool_frm
 
         'ﾌｧｲﾙパスの設定
         Dim FilePath As String
-        FilePath = CType(CreateObject("WScript.Shell", ""), Object).SpecialFolders("MyDocuments")
+        FilePath = CreateObject("WScript.Shell", "").SpecialFolders("MyDocuments")
         FilePath = FilePath + "\" + MYSETTING_FOLDER_NAME + PlotterName_ComboBox.SelectedItem + "\" + "MyCondSet.csv"
 
 
@@ -1027,7 +1022,7 @@ Public Class MigTool_frm
 
             ' This creates the machine folder if it does not exist yet, since MigrationMyCondSet
             ' may be the first to write into it.
-            Dir = CType(CreateObject("WScript.Shell", ""), Object).SpecialFolders("MyDocuments") + "\" + MYSETTING_FOLDER_NAME + PlotterName_ComboBox.SelectedItem
+            Dir = CreateObject("WScript.Shell", "").SpecialFolders("MyDocuments") + "\" + MYSETTING_FOLDER_NAME + PlotterName_ComboBox.SelectedItem
             If System.IO.Directory.Exists(Dir) = False Then
                 MkDir(Dir)
             End If
@@ -1102,7 +1097,7 @@ Public Class MigTool_frm
                 NewLine = NewLine & "," & "0"       ''New                    '@@@PH3 ver5.20
 
 
-                NewLine = NewLine & String.Concat(Enumerable.Repeat(",0", CondSetColNum_New - 56))  ''New: the fields the new title has beyond these
+                NewLine = NewLine & String.Concat(Enumerable.Repeat(",0", CondSetColNum_New - CondSetColNum))  ''New: the fields the new title has beyond these
                 PrintLine(1, NewLine)
 
             Next
@@ -1198,7 +1193,7 @@ Public Class MigTool_frm
                 NewLine = NewLine & "," & "0"       ''New                    '@@@PH3 ver5.20
 
 
-                NewLine = NewLine & String.Concat(Enumerable.Repeat(",0", CondSetColNum_New - 56))  ''New: the fields the new title has beyond these
+                NewLine = NewLine & String.Concat(Enumerable.Repeat(",0", CondSetColNum_New - CondSetColNum))  ''New: the fields the new title has beyond these
                 PrintLine(1, NewLine)
             Next
             FileClose(1)
@@ -1252,25 +1247,25 @@ Public Class MigTool_frm
         Dim MyString As String
         Dim L_Cnt As Short
         Dim MaxCondNo As Short
-        Dim MyPenFileExit As Boolean
+        Dim CondNameFileExists As Boolean
         Dim i As Short
         Dim FilePath As String
 
         Dim TempCL2Cond(SubRoutine.CFGFileData.Setting.OutputNameColNum_New) As String
 
         L_Cnt = 0
-        MyPenFileExit = True
-        FilePath = CType(CreateObject("WScript.Shell", ""), Object).SpecialFolders("MyDocuments")
+        CondNameFileExists = True
+        FilePath = CreateObject("WScript.Shell", "").SpecialFolders("MyDocuments")
         FilePath = FilePath + "\" + MYSETTING_FOLDER_NAME + PlotterName_ComboBox.SelectedItem + "\" + "OutputConditionNameData.csv"
 
         ' A missing file leaves the maximum at 0, so imported condition numbers keep their
         ' original values.
         If VB.Dir(FilePath, FileAttribute.Directory) = "" Then
-            MyPenFileExit = False
+            CondNameFileExists = False
             L_Cnt = 0
         End If
 
-        If MyPenFileExit = True Then
+        If CondNameFileExists = True Then
 
             FileOpen(1, FilePath, OpenMode.Input)
             MyString = LineInput(1) 'タイトル行を読み飛ばす
@@ -1361,7 +1356,7 @@ Public Class MigTool_frm
         Dim CountString As Short
         Dim t As Short
         Dim i As Short
-        Dim MatName As String
+        Dim Thickness As String
 
         Dim MTempStr(SubRoutine.CFGFileData.Setting.MtlColNum_Old) As String
 
@@ -1393,11 +1388,11 @@ Public Class MigTool_frm
         For i = 0 To CountString - 1
             ' The last matching row wins. No match returns Nothing.
             If S_Temp(0, i) = THICKNESSID Then
-                MatName = S_Temp(1, i)
+                Thickness = S_Temp(1, i)
             End If
         Next i
 
-        GetThicknessFromTHICKNESSID = MatName
+        GetThicknessFromTHICKNESSID = Thickness
 
     End Function
 End Class
