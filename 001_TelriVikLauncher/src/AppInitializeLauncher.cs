@@ -52,7 +52,7 @@ namespace TelriVik.Launcher
 
             try
             {
-                domiwsException.NtLogOut(1, "Start--->");
+                domiwsException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // ZENRAVIKClientインストールフォルダ
                 sbKeyUrl = new System.Text.StringBuilder(AbComConst.REG_MAX_KEY_SIZE);
@@ -113,7 +113,7 @@ namespace TelriVik.Launcher
             }
             finally
             {
-                domiwsException.NtLogOut(1, "End <---");
+                domiwsException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return ret;
@@ -133,7 +133,7 @@ namespace TelriVik.Launcher
 
             try
             {
-                myException.NtLogOut(1, "Start--->");
+                myException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 /*  Registry 情報チェック */
                 // Ripバージョン情報の確認
@@ -178,7 +178,7 @@ namespace TelriVik.Launcher
             }
             finally
             {
-                myException.NtLogOut(1, "End <---");
+                myException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return ret;
@@ -195,7 +195,7 @@ namespace TelriVik.Launcher
 
             try
             {
-                myException.NtLogOut(1, "Start--->");
+                myException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 /*  Registry 情報チェック */
                 regPath = InitData.Instance.RegRLP;
@@ -216,7 +216,7 @@ namespace TelriVik.Launcher
             }
             finally
             {
-                myException.NtLogOut(1, "End <---");
+                myException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return ret;
@@ -239,7 +239,7 @@ namespace TelriVik.Launcher
 
             try
             {
-                myException.NtLogOut(1, "Start--->");
+                myException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // コントロールファイルのフルパス名を作成
                 gName = i_oRegFileAccess.GetRegFileName(InitData.Instance.RegRLP, AbComConst.REG_KEY_RIP_VERSION);
@@ -284,7 +284,7 @@ namespace TelriVik.Launcher
             }
             finally
             {
-                myException.NtLogOut(1, "End <---");
+                myException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return ret;
@@ -305,7 +305,7 @@ namespace TelriVik.Launcher
 
             try
             {
-                myException.NtLogOut(1, "Start--->");
+                myException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
 
                 /*  Registry 情報チェック */
@@ -388,7 +388,7 @@ namespace TelriVik.Launcher
             }
             finally
             {
-                myException.NtLogOut(1, "End <---");
+                myException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return ret;
@@ -405,7 +405,7 @@ namespace TelriVik.Launcher
 
             try
             {
-                myException.NtLogOut(1, "Start--->");
+                myException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 /*  Registry 情報チェック */
                 regPath = AbComConst.REG_KEY_ROOT;
@@ -426,7 +426,7 @@ namespace TelriVik.Launcher
             }
             finally
             {
-                myException.NtLogOut(1, "End <---");
+                myException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return ret;
@@ -443,7 +443,7 @@ namespace TelriVik.Launcher
 
             try
             {
-                myException.NtLogOut(1, "Start--->");
+                myException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 // 環境情報共有用ファイルの確認
                 oPropResource = new PropResourceIO();
@@ -468,7 +468,7 @@ namespace TelriVik.Launcher
             }
             finally
             {
-                myException.NtLogOut(1, "End <---");
+                myException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return ret;
@@ -484,7 +484,7 @@ namespace TelriVik.Launcher
 
             try
             {
-                myException.NtLogOut(1, "Start--->");
+                myException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 PropResourceIO oPropResource = new PropResourceIO();
                 if ((filePath = createResourceDllPath()) == null)
@@ -514,7 +514,7 @@ namespace TelriVik.Launcher
             }
             finally
             {
-                myException.NtLogOut(1, "End <---");
+                myException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return ret;
@@ -531,7 +531,7 @@ namespace TelriVik.Launcher
 
             try
             {
-                myException.NtLogOut(1, "Start--->");
+                myException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 PropResourceIO oPropResource = new PropResourceIO();
                 if ((filePath = createResourceDllPath()) == null)
@@ -561,7 +561,7 @@ namespace TelriVik.Launcher
             }
             finally
             {
-                myException.NtLogOut(1, "End <---");
+                myException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return ret;
@@ -578,7 +578,7 @@ namespace TelriVik.Launcher
 
             try
             {
-                myException.NtLogOut(1, "Start--->");
+                myException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 PropResourceIO oPropResource = new PropResourceIO();
                 PropResource.propRipPrn.propAuthDate = PropResource.propCopyCat.propAuthDate;
@@ -619,7 +619,7 @@ namespace TelriVik.Launcher
             }
             finally
             {
-                myException.NtLogOut(1, "End <---");
+                myException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return ret;
@@ -634,7 +634,7 @@ namespace TelriVik.Launcher
 
             try
             {
-                myException.NtLogOut(1, "Start--->");
+                myException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 if (PropResource.propRipPrn.propAuthDate != PropResource.propResourceDef.propAuthDate)
                 {
@@ -692,7 +692,7 @@ namespace TelriVik.Launcher
             }
             finally
             {
-                myException.NtLogOut(1, "End <---");
+                myException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return ret;
@@ -711,7 +711,7 @@ namespace TelriVik.Launcher
 
             try
             {
-                myException.NtLogOut(1, "Start--->");
+                myException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 if (InitData.Instance.AcsHKLM)
                 {
@@ -757,7 +757,7 @@ namespace TelriVik.Launcher
             }
             finally
             {
-                myException.NtLogOut(1, "End <---");
+                myException.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return dataPath;

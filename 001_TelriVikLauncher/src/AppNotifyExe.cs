@@ -49,7 +49,7 @@ namespace TelriVik.Launcher
             EllerenException                 mioe = new EllerenException(i_className + "(processStart)");
 			try
 			{
-            	mioe.NtLogOut(1 , "Start--->");
+            	mioe.NtLogOut(NtComConst.NT_LOG_LV_STRT , "Start--->");
 
 				path = ActionInfoLauncher.Instance.ZenravikClientPath + "\\Bin\\" + moduleName;
 
@@ -75,7 +75,7 @@ namespace TelriVik.Launcher
 			}
 			finally
 			{
-				mioe.NtLogOut(1 , "End <---");
+				mioe.NtLogOut(NtComConst.NT_LOG_LV_STRT , "End <---");
 			}
 			
 			if (ret == (int)AppExecRC.EXEC_END_SUCC)

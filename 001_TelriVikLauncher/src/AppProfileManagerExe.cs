@@ -53,7 +53,7 @@ namespace TelriVik.Launcher
 			}
 			finally
 			{
-				mioe.NtLogOut(1 , "End <---");
+				mioe.NtLogOut(NtComConst.NT_LOG_LV_STRT , "End <---");
 			}
 			return result;
 		}
@@ -104,7 +104,7 @@ namespace TelriVik.Launcher
 			}
 			finally
 			{
-				mioe.NtLogOut(1 , "End <---");
+				mioe.NtLogOut(NtComConst.NT_LOG_LV_STRT , "End <---");
 			}
 			
 			if (ret == (int)AppExecRC.EXEC_END_SUCC)
@@ -131,7 +131,7 @@ namespace TelriVik.Launcher
 			EllerenException                 mioe = new EllerenException(i_className + "(InstallProfile)");
 			try
 			{
-            	mioe.NtLogOut(1 , "Start--->");
+            	mioe.NtLogOut(NtComConst.NT_LOG_LV_STRT , "Start--->");
 
 				//インストールリストの存在を確認（インストールリストのPath）
 				instPath = ActionInfoLauncher.Instance.ZenravikClientPath + 
@@ -167,7 +167,7 @@ namespace TelriVik.Launcher
 			}
 			finally
 			{
-				mioe.NtLogOut(1 , "End <---");
+				mioe.NtLogOut(NtComConst.NT_LOG_LV_STRT , "End <---");
 			}
 		}
 		

@@ -70,7 +70,7 @@ namespace TelriVik.Launcher
 			}
 			finally
 			{
-				mioe.NtLogOut(1 , "End <---");
+				mioe.NtLogOut(NtComConst.NT_LOG_LV_STRT , "End <---");
 			}
 
 			return result;
@@ -91,7 +91,7 @@ namespace TelriVik.Launcher
 			EllerenException                 mioe = new EllerenException(i_className + "(processStart)");
 			try
 			{
-            	mioe.NtLogOut(1 , "Start--->");
+            	mioe.NtLogOut(NtComConst.NT_LOG_LV_STRT , "Start--->");
 
 				//メモリ上のパスを取得
 				Assembly myAssembly = Assembly.GetEntryAssembly();
@@ -136,7 +136,7 @@ namespace TelriVik.Launcher
 			}
 			finally
 			{
-				mioe.NtLogOut(1 , "End <---");
+				mioe.NtLogOut(NtComConst.NT_LOG_LV_STRT , "End <---");
 			}
 			
 			if (ret == (int)AppExecRC.EXEC_END_SUCC)

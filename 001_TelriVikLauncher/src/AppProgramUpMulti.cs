@@ -50,7 +50,7 @@ namespace TelriVik.Launcher
 
             try 
             {
-                nute.NtLogOut(1, "Start--->");
+                nute.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 //Setting情報を読み込む
                 //リソース情報を取得
@@ -112,7 +112,7 @@ namespace TelriVik.Launcher
             }
             finally
             {
-                nute.NtLogOut(1, "End <---");
+                nute.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
             return re;
         }
@@ -175,7 +175,7 @@ namespace TelriVik.Launcher
 
             try
             {
-                nute.NtLogOut(1, "Start--->");
+                nute.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 string settingpath = InitData.Instance.AppSettingPath;
                 if (!File.Exists(settingpath))
@@ -212,7 +212,7 @@ namespace TelriVik.Launcher
             }
             finally 
             {
-                nute.NtLogOut(1, "End <---");
+                nute.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return list;
@@ -297,7 +297,7 @@ namespace TelriVik.Launcher
 
             try 
             {
-                nute.NtLogOut(1, "Start--->");
+                nute.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 if (list == null)
                     return;
@@ -369,7 +369,7 @@ namespace TelriVik.Launcher
             }
             finally 
             {
-                nute.NtLogOut(1, "End <---");
+                nute.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
         }

@@ -65,7 +65,7 @@ namespace TelriVik.Launcher
 			EllerenException                   mioe = new EllerenException(i_className + "(initializeApp)");
 			try
 			{
-            	mioe.NtLogOut(1 , "Start--->");
+            	mioe.NtLogOut(NtComConst.NT_LOG_LV_STRT , "Start--->");
 
 				//起動バッチファイル名の作成
 				splitFileName(InitData.Instance.ArgBat, out fileName, out arg);
@@ -122,7 +122,7 @@ namespace TelriVik.Launcher
 			}
 			finally
 			{
-				mioe.NtLogOut(1 , "End <---");
+				mioe.NtLogOut(NtComConst.NT_LOG_LV_STRT , "End <---");
 			}
 
 			return result;
@@ -157,7 +157,7 @@ namespace TelriVik.Launcher
             EllerenException                 mioe = new EllerenException(i_className + "(processStart)");
 			try
 			{
-            	mioe.NtLogOut(1 , "Start--->");
+            	mioe.NtLogOut(NtComConst.NT_LOG_LV_STRT , "Start--->");
 
 				//OSバージョンを取得する
 				os = Environment.OSVersion;
@@ -305,7 +305,7 @@ namespace TelriVik.Launcher
 					actPgUp.processFinish();
 				}
 				//現在のプロセスは終了される
-				mioe.NtLogOut(1 , "End <---");
+				mioe.NtLogOut(NtComConst.NT_LOG_LV_STRT , "End <---");
 			}
 
 			if (ret == (int)AppExecRC.EXEC_END_SUCC)
@@ -341,7 +341,7 @@ namespace TelriVik.Launcher
 			EllerenException     mioe = new EllerenException(i_className + "(splitFileName)");
 			try
 			{
-            	mioe.NtLogOut(1 , "Start--->");
+            	mioe.NtLogOut(NtComConst.NT_LOG_LV_STRT , "Start--->");
 
 				splitRet1 = pr_src.Split(divChr, StringSplitOptions.None);
 				splitRet2 = new string[splitRet1.Length];
@@ -379,7 +379,7 @@ namespace TelriVik.Launcher
 				pr_fileName = outFileName;
 				pr_arg = outArg;
 
-				mioe.NtLogOut(1 , "End <---");
+				mioe.NtLogOut(NtComConst.NT_LOG_LV_STRT , "End <---");
 			}
 
 			return result;
@@ -403,7 +403,7 @@ namespace TelriVik.Launcher
 			EllerenException mioe = new EllerenException(i_className + "(checkDLProgram)");
 			try
 			{
-            	mioe.NtLogOut(1 , "Start--->");
+            	mioe.NtLogOut(NtComConst.NT_LOG_LV_STRT , "Start--->");
 
 				//プログラムのフォルダを作成
 				pgFolder = ActionInfoLauncher.Instance.ZenravikClientPath + AbComConst.DOWNLOAD_FOLDER_PROGRAM;
@@ -484,7 +484,7 @@ namespace TelriVik.Launcher
 			}
 			finally
 			{
-				mioe.NtLogOut(1 , "End <---");
+				mioe.NtLogOut(NtComConst.NT_LOG_LV_STRT , "End <---");
 			}
 
 			return result;
@@ -504,7 +504,7 @@ namespace TelriVik.Launcher
 			EllerenException        mioe = new EllerenException(i_className + "(checkCancelKey)");
 			try
 			{
-            	mioe.NtLogOut(1 , "Start--->");
+            	mioe.NtLogOut(NtComConst.NT_LOG_LV_STRT , "Start--->");
 
 				//一時フォルダバス作成
 				tempPath = Path.GetTempPath() + AbComConst.UNZIP_TEMP_FOLDER;
@@ -540,7 +540,7 @@ namespace TelriVik.Launcher
 			}
 			finally
 			{
-				mioe.NtLogOut(1 , "End <---");
+				mioe.NtLogOut(NtComConst.NT_LOG_LV_STRT , "End <---");
 			}
 
 			return result;

@@ -47,7 +47,7 @@ namespace TelriVik.Launcher
 
             try
             {
-                nute.NtLogOut(1, "Start--->");
+                nute.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 if (i_licenseCheck)
                 {
@@ -82,7 +82,7 @@ namespace TelriVik.Launcher
             }
             finally 
             {
-                nute.NtLogOut(1, "End <---");
+                nute.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return re;
@@ -287,7 +287,7 @@ namespace TelriVik.Launcher
                 new EllerenException(i_className + "(InstallProfile)");
             try
             {
-                nute.NtLogOut(1, "Start--->");
+                nute.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
                 string exepath = ActionInfoLauncher.Instance.ZenravikClientPath + AbComConst.DOWNLOAD_FOLDER_PROFILE + "\\" + AbComConst.PROFILE_INSTALL_LIST;
                 if (File.Exists(exepath))
                 {
@@ -315,7 +315,7 @@ namespace TelriVik.Launcher
             }
             finally
             {
-                    nute.NtLogOut(1, "End <---");
+                    nute.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
         }

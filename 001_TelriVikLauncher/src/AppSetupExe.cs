@@ -46,7 +46,7 @@ namespace TelriVik.Launcher
 
             try
             {
-                nute.NtLogOut(1, "Start--->");
+                nute.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 //ライセンスチェック
                 NorreRa.License.Confirm.ConfirmLicense e_ConfirmLicense = new NorreRa.License.Confirm.ConfirmLicense();
@@ -128,7 +128,7 @@ namespace TelriVik.Launcher
             }
             finally
             {
-                nute.NtLogOut(1, "End <---");
+                nute.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return re;
@@ -156,7 +156,7 @@ namespace TelriVik.Launcher
 
             try
             {
-                nute.NtLogOut(1, "Start--->");
+                nute.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
                 AppProgramUpMulti aur = new AppProgramUpMulti();
                 List<UpdateLaunchCtrl> list = aur.LoadSettingXml();
 
@@ -260,7 +260,7 @@ namespace TelriVik.Launcher
             }
             finally
             {
-                nute.NtLogOut(1, "End <---");
+                nute.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
         }
         #endregion 
