@@ -128,7 +128,7 @@ namespace TelriVik.Launcher
             {
                 mex.NtLogOut(NtComDllCtrl.NT_COM_LOG_DEBUG_MIDDLE, "End <---");
             }
-            if (iRet != 1)
+            if (iRet != (int)AppExecRC.EXEC_END_SUCC)
             {
                 return false;
             }
