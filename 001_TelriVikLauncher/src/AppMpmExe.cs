@@ -245,7 +245,7 @@ namespace TelriVik.Launcher
                 inex.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
-            if (ret != (int)NtComConst.NT_COMDLL_SUCCESS_OK)
+            if (ret != NtComConst.NT_COMDLL_SUCCESS_OK)
             {
                 return false;
             }
