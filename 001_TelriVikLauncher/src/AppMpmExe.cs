@@ -203,7 +203,7 @@ namespace TelriVik.Launcher
                 String wrk_EXE_CHECK = String.Format(ActionInfoLauncher.ARG_EXE_CHECK, (33331 + checkNum));
 
                 //MPM.exe名称
-                string POP_EXE_NAME = ActionInfoLauncher.Instance.RipPath + "\\Bin\\" + "mpm3.exe";
+                string MPM_EXE_NAME = ActionInfoLauncher.Instance.RipPath + "\\Bin\\" + "mpm3.exe";
 
                 //MPM.exeパス
                 string MPM_EXE_PATH = ActionInfoLauncher.Instance.RipPath + "\\" + "Bin" + "\\";
@@ -223,7 +223,7 @@ namespace TelriVik.Launcher
                 // mpm.exeを実行する
                 //------------------------
                 ret = AppExecute(
-                     POP_EXE_NAME,
+                     MPM_EXE_NAME,
                      EXE_ARG,
                      MPM_EXE_PATH,
                      false,
