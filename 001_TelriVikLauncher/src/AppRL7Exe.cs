@@ -288,15 +288,15 @@ namespace TelriVik.Launcher
             try
             {
                 nute.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
-                string exepath = ActionInfoLauncher.Instance.ZenravikClientPath + AbComConst.DOWNLOAD_FOLDER_PROFILE + "\\" + AbComConst.PROFILE_INSTALL_LIST;
-                if (File.Exists(exepath))
+                string installListPath = ActionInfoLauncher.Instance.ZenravikClientPath + AbComConst.DOWNLOAD_FOLDER_PROFILE + "\\" + AbComConst.PROFILE_INSTALL_LIST;
+                if (File.Exists(installListPath))
                 {
                     new AppProfileManagerExe();
 
                     string file = ActionInfoLauncher.Instance.RipPath + "\\Bin\\AppProfileManager\\" + AbAppExecute.profileManager_exe;
                     string path = ActionInfoLauncher.Instance.RipPath + "\\Bin\\AppProfileManager\\";
 
-                    string param = ActionInfoLauncher.ARG_HIDE + string.Format(ActionInfoLauncher.ARG_PF_INST_LIST, exepath);
+                    string param = ActionInfoLauncher.ARG_HIDE + string.Format(ActionInfoLauncher.ARG_PF_INST_LIST, installListPath);
                     AppExecute(file, param, path, true, true);
 
                     MoveProfiletoBackupDir();
