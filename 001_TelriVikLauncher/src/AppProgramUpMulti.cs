@@ -340,10 +340,10 @@ namespace TelriVik.Launcher
 
                                 string[] exes = Directory.GetFiles(UnzipPath, ctrl.UpdaterName, SearchOption.AllDirectories);
 
-                                foreach(string fullpass in exes)
+                                foreach(string fullpath in exes)
                                 {
-                                    string dirpath = System.IO.Path.GetDirectoryName(fullpass);
-                                    AppExecute(fullpass, "", dirpath, ctrl.IsWait, false);
+                                    string dirpath = System.IO.Path.GetDirectoryName(fullpath);
+                                    AppExecute(fullpath, "", dirpath, ctrl.IsWait, false);
                                 }
 
                             }
