@@ -150,7 +150,7 @@ namespace TelriVik.Launcher {
         {
             string profileInstallListFile = null;
             string dir = null;
-            string fileName = null;
+            string backupDir = null;
             string destfilename = null;
             string[] fileList;
 
@@ -159,15 +159,15 @@ namespace TelriVik.Launcher {
             {
                 mex.NtLogOut(NtComDllCtrl.NT_COM_LOG_DEBUG_MIDDLE, "Start--->");
                 dir = ActionInfoLauncher.Instance.ZenravikClientPath + AbComConst.DOWNLOAD_FOLDER_PROFILE + AbComConst.TEMP_FOLDER;
-                fileName = ActionInfoLauncher.Instance.ZenravikClientPath + AbComConst.BACKUP_PROFILE_FOLDER + "\\" + System.DateTime.Now.ToString(ActionInfoLauncher.dtFormat);
+                backupDir = ActionInfoLauncher.Instance.ZenravikClientPath + AbComConst.BACKUP_PROFILE_FOLDER + "\\" + System.DateTime.Now.ToString(ActionInfoLauncher.dtFormat);
 
                 fileList = Directory.GetFiles(dir, "*", SearchOption.TopDirectoryOnly);
                 if (fileList.Length > 0)
                 {
-                    Directory.CreateDirectory(fileName);
+                    Directory.CreateDirectory(backupDir);
                     for (int i = 0; i < fileList.Length; i++)
                     {
-                        destfilename = fileName + "\\" + Path.GetFileName(fileList[i]);
+                        destfilename = backupDir + "\\" + Path.GetFileName(fileList[i]);
                         File.Move(fileList[i], destfilename);
                     }
                 }
