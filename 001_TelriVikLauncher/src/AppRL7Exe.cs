@@ -47,7 +47,7 @@ namespace TelriVik.Launcher
 
             try
             {
-                nute.NtLogOut(1, "Start--->");
+                nute.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
 
                 if (i_licenseCheck)
                 {
@@ -82,7 +82,7 @@ namespace TelriVik.Launcher
             }
             finally 
             {
-                nute.NtLogOut(1, "End <---");
+                nute.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
             return re;
@@ -287,16 +287,16 @@ namespace TelriVik.Launcher
                 new EllerenException(i_className + "(InstallProfile)");
             try
             {
-                nute.NtLogOut(1, "Start--->");
-                string exepath = ActionInfoLauncher.Instance.ZenravikClientPath + AbComConst.DOWNLOAD_FOLDER_PROFILE + "\\" + AbComConst.PROFILE_INSTALL_LIST;
-                if (File.Exists(exepath))
+                nute.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
+                string installListPath = ActionInfoLauncher.Instance.ZenravikClientPath + AbComConst.DOWNLOAD_FOLDER_PROFILE + "\\" + AbComConst.PROFILE_INSTALL_LIST;
+                if (File.Exists(installListPath))
                 {
                     new AppProfileManagerExe();
 
                     string file = ActionInfoLauncher.Instance.RipPath + "\\Bin\\AppProfileManager\\" + AbAppExecute.profileManager_exe;
                     string path = ActionInfoLauncher.Instance.RipPath + "\\Bin\\AppProfileManager\\";
 
-                    string param = ActionInfoLauncher.ARG_HIDE + string.Format(ActionInfoLauncher.ARG_PF_INST_LIST, exepath);
+                    string param = ActionInfoLauncher.ARG_HIDE + string.Format(ActionInfoLauncher.ARG_PF_INST_LIST, installListPath);
                     AppExecute(file, param, path, true, true);
 
                     MoveProfiletoBackupDir();
@@ -315,7 +315,7 @@ namespace TelriVik.Launcher
             }
             finally
             {
-                    nute.NtLogOut(1, "End <---");
+                    nute.NtLogOut(NtComConst.NT_LOG_LV_STRT, "End <---");
             }
 
         }
