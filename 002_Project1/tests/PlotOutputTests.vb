@@ -131,7 +131,7 @@ Public Class PlotOutputTests
 
     <Fact>
     Public Sub ShapesOfTwoLayersGrouped_ArePlottedLayerByLayerWholeInTheOutputOrderSet()
-        ' Shapes of two layers grouped together (issue 17), on a fresh memory block.
+        ' Shapes of two layers grouped together, on a fresh memory block.
         FreshMemory()
         ' Layer 0 (CUT): a 20 mm square at (10, 10); layer 1 (PEN): a circle of radius 10 at (70, 20)
         ' and a line from (60, 50) to (80, 50). Both layers are output with the comment condition.
