@@ -392,7 +392,7 @@ Partial Module debug_m
     Friend Function ElementPoints(ByVal e As DataElement) As List(Of PointF)
         Dim pts As New List(Of PointF)
         Select Case e.uiType
-            Case 2
+            Case ElementArc
                 ' Start at (X1,Y1), centre (X2,Y2), sweep angle in degrees.
                 Dim r As Double = Math.Sqrt((e.X1 - e.X2) ^ 2 + (e.Y1 - e.Y2) ^ 2)
                 Dim a0 As Double = Math.Atan2(e.Y1 - e.Y2, e.X1 - e.X2)
@@ -414,7 +414,7 @@ Partial Module debug_m
                     Dim u As Double = e.X2 * Math.Cos(a), v As Double = e.Y2 * Math.Sin(a)
                     pts.Add(New PointF(CSng(e.X1 + u * Math.Cos(rot) - v * Math.Sin(rot)), CSng(e.Y1 + u * Math.Sin(rot) + v * Math.Cos(rot))))
                 Next
-            Case 7
+            Case DataType.dxfText
                 ' X2 is the character width, Y2 the height, TextValue the length in bytes.
                 Dim w As Double = e.X2 * Math.Max(1, CInt(e.TextValue)), h As Double = e.Y2
                 Dim rot As Double = e.angle * Math.PI / 180
@@ -438,7 +438,7 @@ Partial Module debug_m
         Return New PointF(e.X1, e.Y1)
     End Function
     Friend Function ElementEnd(ByVal e As DataElement) As PointF
-        If e.uiType = 2 Then
+        If e.uiType = ElementArc Then
             Dim pts As List(Of PointF) = ElementPoints(e)
             Return pts(pts.Count - 1)
         End If
@@ -543,7 +543,7 @@ Partial Module debug_m
         Dim closed As Boolean, inSpline As Boolean
         For i As Integer = 0 To els.Count - 1
             Dim e As DataElement = els(i)
-            Dim chain As Boolean = (e.uiType = 1 OrElse e.uiType = 2 OrElse e.uiType = 5 OrElse e.uiType = 6)
+            Dim chain As Boolean = (e.uiType = ElementLine OrElse e.uiType = ElementArc OrElse e.uiType = 5 OrElse e.uiType = ElementSpline)
             Dim joined As Boolean = False
             If cur IsNot Nothing AndAlso chain Then
                 Dim prev As DataElement = els(i - 1)
@@ -551,7 +551,7 @@ Partial Module debug_m
                     If inSpline Then
                         joined = True
                         endPt = ElementEnd(e)
-                    ElseIf Not closed AndAlso (prev.uiType = 1 OrElse prev.uiType = 2 OrElse prev.uiType = 5 OrElse prev.uiType = 6) Then
+                    ElseIf Not closed AndAlso (prev.uiType = ElementLine OrElse prev.uiType = ElementArc OrElse prev.uiType = 5 OrElse prev.uiType = ElementSpline) Then
                         If Near(ElementStart(e), endPt, tol) Then
                             joined = True
                             endPt = ElementEnd(e)
@@ -572,7 +572,7 @@ Partial Module debug_m
                 closed = Not chain
                 inSpline = False
             End If
-            If e.uiType = 6 Then inSpline = Not inSpline
+            If e.uiType = ElementSpline Then inSpline = Not inSpline
             If chain AndAlso Not inSpline AndAlso cur(1) > 1 AndAlso Near(endPt, startPt, tol) Then closed = True
         Next
 
@@ -744,7 +744,7 @@ Partial Module debug_m
     Friend Function MovedElement(ByVal e As DataElement, ByVal dx As Single, ByVal dy As Single) As DataElement
         e.X1 += dx
         e.Y1 += dy
-        If e.uiType <> 3 AndAlso e.uiType <> 4 AndAlso e.uiType <> 7 Then
+        If e.uiType <> 3 AndAlso e.uiType <> 4 AndAlso e.uiType <> DataType.dxfText Then
             e.X2 += dx
             e.Y2 += dy
         End If
@@ -789,7 +789,7 @@ Partial Module debug_m
             Dim x As Double = e.X1 - ox, y As Double = e.Y1 - oy
             e.X1 = CSng(ox + x * c - y * s)
             e.Y1 = CSng(oy + x * s + y * c)
-            If e.uiType = 4 OrElse e.uiType = 7 Then
+            If e.uiType = 4 OrElse e.uiType = DataType.dxfText Then
                 e.angle = CSng(e.angle + rad * 180 / Math.PI)
             ElseIf e.uiType <> 3 Then
                 x = e.X2 - ox : y = e.Y2 - oy
