@@ -507,8 +507,7 @@ Partial Module debug_m
 
     ''' <summary>Links *lpData on at the end of the element chain.</summary>
     Public Function SetMimData(ByRef lpctrdata As Memorytable, ByRef lpData As DataElement) As Boolean
-        Dim e As DataElement = lpData
-        Return NewElementAfter(lpctrdata, lpctrdata.Boe, e) <> IntPtr.Zero
+        Return NewElementAfter(lpctrdata, lpctrdata.Boe, lpData) <> IntPtr.Zero
     End Function
 
     Public Function GetMimData(ByVal lpSrc As IntPtr, ByRef lpDest As DataElement) As Boolean
@@ -966,10 +965,9 @@ Partial Module debug_m
                 contents.Add(RdMim(mp))
             Next
             If Not contents.Any(Function(m) m.OrderChanged <> 0) Then Continue For
-            Dim order As List(Of M_MinData) = contents
             For i As Integer = 0 To slots.Count - 1
                 Dim keep As M_MinData = RdMim(slots(i))
-                Dim m As M_MinData = order(i)
+                Dim m As M_MinData = contents(i)
                 m.OrderChanged = 0
                 m.LpBefore = keep.LpBefore : m.Lpafter = keep.Lpafter
                 m.lpLayerPrev = keep.lpLayerPrev : m.lpLayerNext = keep.lpLayerNext
