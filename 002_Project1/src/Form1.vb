@@ -403,7 +403,7 @@ Friend Class Form1
         Call Draw_m.DeleteObject(RetCode)
         tmp = Draw_m.SetTextAlign(Me.Handle.ToInt32, &H18)
 
-        Etmemory(eizumenid).Som = GlobalLock(GlobalAlloc(&H40, lmemoryspace))
+        Etmemory(eizumenid).Som = GlobalLock(GlobalAlloc(GMEM_ZEROINIT, lmemoryspace))
         First_M_set(Etmemory(eizumenid).Som, lmemoryspace)
         Call InitCondMCB()
 

@@ -222,9 +222,9 @@ Partial Class MDIForm1
                 CFGFileRead(INIFileData.Plotter.UsePlotter)
                 MakeMachineDBFile()
             End If
-            UndoBuf.Adress = GlobalLock(GlobalAlloc(&H40, lmemoryspace))
-            RedoBuf.Adress = GlobalLock(GlobalAlloc(&H40, lmemoryspace))
-            TempBoad.Som = GlobalLock(GlobalAlloc(&H40, lmemoryspace)) : TempBoad.Noa = TempBoad.Som
+            UndoBuf.Adress = GlobalLock(GlobalAlloc(GMEM_ZEROINIT, lmemoryspace))
+            RedoBuf.Adress = GlobalLock(GlobalAlloc(GMEM_ZEROINIT, lmemoryspace))
+            TempBoad.Som = GlobalLock(GlobalAlloc(GMEM_ZEROINIT, lmemoryspace)) : TempBoad.Noa = TempBoad.Som
             PlotInitIn = InitOperation()
             DBaccess_config_menu.Enabled = EfAccessDB
             If PlotInitIn = False Then
