@@ -10,7 +10,7 @@ Public Class HpglReadTests
         ReDim debug_m.Etmemory(0)
         ReDim M_main.jele3(0)
         debug_m.Eizumenid = 0
-        M_main.First_M_set(debug_m.GlobalAlloc(&H40, &H100000), &H100000)
+        M_main.First_M_set(debug_m.GlobalAlloc(debug_m.GMEM_ZEROINIT, &H100000), &H100000)
         DXF_m.iReadcount = 0
         M_main.HPGLJIKKOU = True
         DXF_m.NextData = True       ' a failed read then returns False without its message box

@@ -11,7 +11,7 @@ Public Class MemoryTests
         ReDim debug_m.Etmemory(0)
         ReDim M_main.jele3(0)
         debug_m.Eizumenid = 0
-        M_main.First_M_set(debug_m.GlobalAlloc(&H40, &H1000000), &H1000000)
+        M_main.First_M_set(debug_m.GlobalAlloc(debug_m.GMEM_ZEROINIT, M_main.lmemoryspace), M_main.lmemoryspace)
         debug_m.Etmemory(0).SamePointWidth = 0.01
         M_main.jele3(0).First_Read = False
         DXF_m.iReadcount = 0
@@ -66,7 +66,7 @@ Public Class MemoryTests
         Assert.Equal(3, debug_m.RdLay(debug_m.FindLayer(t, 0)).dataCount)
         Assert.Equal(1, debug_m.RdLay(debug_m.FindLayer(t, 1)).dataCount)
         ' InOutData marks the inner square of group 1 (bit 0) and not the outer one.
-        Dim arr = debug_m.GlobalAlloc(&H40, IntPtr.Size)
+        Dim arr = debug_m.GlobalAlloc(debug_m.GMEM_ZEROINIT, IntPtr.Size)
         Runtime.InteropServices.Marshal.WriteIntPtr(arr, debug_m.AllGroups(t)(1))
         debug_m.InOutData(debug_m.Etmemory(0), IntPtr.Zero, arr, 0, 1)
         Dim flags = debug_m.GroupMims(Groups()(1)).Select(Function(p) debug_m.RdEle(debug_m.RdMim(p).Lpstart).Uiflag And 1).ToArray()
@@ -79,7 +79,7 @@ Public Class MemoryTests
         SmallDrawing()
         Dim circle = debug_m.GroupMims(Groups()(0))(1)
         MemoryDataEdit.DeleteMimData(circle, 0)
-        Dim fresh = debug_m.GlobalAlloc(&H40, &H1000000)
+        Dim fresh = debug_m.GlobalAlloc(debug_m.GMEM_ZEROINIT, M_main.lmemoryspace)
         Dim old = debug_m.Etmemory(0).Som
         Assert.True(debug_m.Garbage(debug_m.Etmemory(0), fresh))
         debug_m.GlobalFree(old)
@@ -114,7 +114,7 @@ Public Class MemoryTests
     <Fact>
     Public Sub CalcRotate_TurnsGroupsAboutThePivot()
         SmallDrawing()
-        Dim arr = debug_m.GlobalAlloc(&H40, IntPtr.Size)
+        Dim arr = debug_m.GlobalAlloc(debug_m.GMEM_ZEROINIT, IntPtr.Size)
         Runtime.InteropServices.Marshal.WriteIntPtr(arr, debug_m.AllGroups(debug_m.Etmemory(0))(1))
         Assert.True(debug_m.CalcRotate(debug_m.Etmemory(0), IntPtr.Zero, arr, 0, 1, 100, 0, Math.PI / 2))
         debug_m.GlobalFree(arr)
@@ -154,7 +154,7 @@ Public Class MemoryTests
         Assert.True(MemoryDataEdit.CheckDataMemorySizeOver(free + 1, vol, over))
         Assert.True(over)
         Assert.False(vol)
-        Assert.True(MemoryDataEdit.CheckDataMemorySizeOver(&H1000001, vol, over))
+        Assert.True(MemoryDataEdit.CheckDataMemorySizeOver(M_main.lmemoryspace + 1, vol, over))
         Assert.True(vol)
         Assert.True(MemoryDataEdit.CheckGroupCountOver(29999, vol, over))
         Assert.False(over)

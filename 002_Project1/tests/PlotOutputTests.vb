@@ -19,7 +19,7 @@ Public Class PlotOutputTests
         ReDim M_main.jele3(0)
         M_main.jele3(0).Initialize()
         debug_m.Eizumenid = 0
-        M_main.First_M_set(debug_m.GlobalAlloc(&H40, &H1000000), &H1000000)
+        M_main.First_M_set(debug_m.GlobalAlloc(debug_m.GMEM_ZEROINIT, M_main.lmemoryspace), M_main.lmemoryspace)
         debug_m.Etmemory(0).SamePointWidth = 0.01
         M_main.jele3(0).First_Read = False
         DXF_m.iReadcount = 0
@@ -70,7 +70,7 @@ Public Class PlotOutputTests
     ''' <summary>Frees the square's memory and starts an empty block: no shapes and no layer chain.</summary>
     Private Shared Sub FreshMemory()
         debug_m.GlobalFree(debug_m.Etmemory(0).Som)
-        M_main.First_M_set(debug_m.GlobalAlloc(&H40, &H1000000), &H1000000)
+        M_main.First_M_set(debug_m.GlobalAlloc(debug_m.GMEM_ZEROINIT, M_main.lmemoryspace), M_main.lmemoryspace)
         debug_m.Etmemory(0).Sol = IntPtr.Zero : debug_m.Etmemory(0).Bol = IntPtr.Zero : debug_m.Etmemory(0).LayerCnt = 0
         debug_m.Etmemory(0).SamePointWidth = 0.01
         DXF_m.iReadcount = 0
