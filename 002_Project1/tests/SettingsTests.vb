@@ -28,13 +28,13 @@ Public Class SettingsTests
         Directory.Delete(docFolder, True)
     End Sub
 
+    Private Shared stepError As Exception
+
     ''' <summary>
     ''' Shows dialog modally; each step runs (from the message loop) once its form is the topmost
     ''' visible one and its condition holds. After 30 s every open dialog is closed so the test fails
     ''' instead of hanging.
     ''' </summary>
-    Private Shared stepError As Exception
-
     Private Shared Sub RunDialog(ByVal dialog As Form, ByVal ParamArray steps() As Func(Of Form, Boolean))
         RunDialog(Sub() dialog.ShowDialog(), steps)
     End Sub
