@@ -222,7 +222,7 @@ Friend Class EditData
         Dim nowGroupData As M_GroupData
         Dim nowMinData As M_MinData
         Dim newGroupPtr As IntPtr
-        Dim tibair As Boolean
+        Dim overVol As Boolean
         Dim overFlag As Boolean
         Dim memSize As Integer
 
@@ -242,11 +242,11 @@ Friend Class EditData
         Count = 1
         memSize = Count * Marshal.SizeOf(GetType(M_GroupData))
         ' The check returns False when it cannot run, which shows the general failure message. A
-        ' True result with overFlag set means the limit would be passed, and tibair chooses which
+        ' True result with overFlag set means the limit would be passed, and overVol chooses which
         ' message to show.
-        If CheckDataMemorySizeOver(memSize, tibair, overFlag) Then
+        If CheckDataMemorySizeOver(memSize, overVol, overFlag) Then
             If overFlag Then
-                If tibair = True Then
+                If overVol = True Then
                     MsgBox(My.Resources.str1333)
                 Else
                     MsgBox(My.Resources.str1080)
@@ -257,9 +257,9 @@ Friend Class EditData
             MsgBox(My.Resources.str1333)
             Return csta
         End If
-        If CheckGroupCountOver(1, tibair, overFlag) Then
+        If CheckGroupCountOver(1, overVol, overFlag) Then
             If overFlag Then
-                If tibair = True Then
+                If overVol = True Then
                     MsgBox(My.Resources.str1333)
                 Else
                     MsgBox(My.Resources.str1080)
@@ -364,7 +364,7 @@ ErrorLine:
         ' emptied groups.
         Dim Count As Integer
         Dim csta As Boolean = False
-        Dim tibair As Boolean
+        Dim overVol As Boolean
         Dim overFlag As Boolean
 
         On Error GoTo ErrorLine
@@ -395,9 +395,9 @@ ErrorLine:
         ' Group 0 is about to be created, so space for the used part of TempBoad and one more
         ' group is checked first.
         If CheckTargetGroupExists(0) = False Then
-            If CheckDataMemorySizeOver(CInt(TempBoad.Noa.Decrement(TempBoad.Som)), tibair, overFlag) Then
+            If CheckDataMemorySizeOver(CInt(TempBoad.Noa.Decrement(TempBoad.Som)), overVol, overFlag) Then
                 If overFlag Then
-                    If tibair = True Then
+                    If overVol = True Then
                         MsgBox(My.Resources.str1333)
                     Else
                         MsgBox(My.Resources.str1080)
@@ -408,9 +408,9 @@ ErrorLine:
                 MsgBox(My.Resources.str1333)
                 Return csta
             End If
-            If CheckGroupCountOver(1, tibair, overFlag) Then
+            If CheckGroupCountOver(1, overVol, overFlag) Then
                 If overFlag Then
-                    If tibair = True Then
+                    If overVol = True Then
                         MsgBox(My.Resources.str1333)
                     Else
                         MsgBox(My.Resources.str1080)
@@ -754,7 +754,7 @@ ErrorLine:
         Dim textDataInfo As DataElement
         Dim nowgroup As M_GroupData
 
-        Dim tibair As Boolean
+        Dim overVol As Boolean
         Dim csta2 As Boolean
 
         On Error GoTo ErrorLine
@@ -798,7 +798,7 @@ ErrorLine:
                                 If CheckTargetGroupExists(0) = False Then
                                     'グループデータ用にメモリを追加
                                     memSize += Marshal.SizeOf(GetType(M_GroupData))
-                                    If CheckGroupCountOver(1, tibair, csta2) Then
+                                    If CheckGroupCountOver(1, overVol, csta2) Then
                                         If csta2 Then
                                             If keepTomboFlag Then
                                                 deleteLayerFromLayerID(0, Eizumenid)
@@ -813,7 +813,7 @@ ErrorLine:
                                     End If
                                 End If
 
-                                If CheckDataMemorySizeOver(memSize, tibair, csta2) Then
+                                If CheckDataMemorySizeOver(memSize, overVol, csta2) Then
                                     If csta2 Then
                                         If keepTomboFlag Then
                                             deleteLayerFromLayerID(0, Eizumenid)
@@ -984,7 +984,7 @@ ErrorLine:
 ' csta2 holds the over-limit flag from the checks above. Limit failures only redraw. Other
 ' failures roll back with UndoOnly(2).
 ErrorLine:
-        If csta2 = True And tibair = False Then
+        If csta2 = True And overVol = False Then
             MsgBox(My.Resources.str1080)
         Else
             If dataMaxCountOverErr Then
