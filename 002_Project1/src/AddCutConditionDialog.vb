@@ -14,7 +14,7 @@ Public Class AddCutConditionDialog
     Public setMakeCondStationID As Short
     Public setMakeCondToolID As Short
     Public setMakeCondBladeID As Short
-    Public setMakeCondCurDirID As Short
+    Public setMakeCondCutDirID As Short
     Public setMakeCondWorkParam As Single
     Public setMakeCondSpeedParam As Single
     Public setMakeCondPressParam As Single
@@ -130,7 +130,7 @@ Public Class AddCutConditionDialog
             setMakeCondStationID = MakeCondition.MakeCondStationID
             setMakeCondToolID = MakeCondition.MakeCondToolID
             setMakeCondBladeID = MakeCondition.MakeCondBladeID
-            setMakeCondCurDirID = MakeCondition.MakeCondCurDirID
+            setMakeCondCutDirID = MakeCondition.MakeCondCutDirID
             setMakeCondWorkParam = MakeCondition.MakeCondWorkParam
             setMakeCondSpeedParam = MakeCondition.MakeCondSpeedParam
             setMakeCondPressParam = MakeCondition.MakeCondPressParam

@@ -123,7 +123,7 @@ Partial Friend Class CondSet
                 Call Conditions_DataGrid_SetgrdJoken(CuttingCount_Column.Index, changedRow)
             End If
             If M_main.CFGFileData.Tool.ToolData(toolIndex).UpDownCutSet Then
-                Conditions_DataGrid(UpDownCut_Column.Index, changedRow).Value = GetCutDirName(My.Forms.AddCutConditionDialog.setMakeCondCurDirID)
+                Conditions_DataGrid(UpDownCut_Column.Index, changedRow).Value = GetCutDirName(My.Forms.AddCutConditionDialog.setMakeCondCutDirID)
                 Call Conditions_DataGrid_SetgrdJoken(UpDownCut_Column.Index, changedRow)
             End If
             If M_main.CFGFileData.Tool.ToolData(toolIndex).RpmSet Then
@@ -239,7 +239,7 @@ Partial Friend Class CondSet
             If M_main.CFGFileData.Tool.BaseToolParam.UpDownCutSet Then
                 ' The direction ID is used as a row index into grdPEN, so it must name an existing
                 ' row there. Name mode uses GetCutDirName instead.
-                Conditions_DataGrid(UpDownCut_Column.Index, changedRow).Value = (grdPEN(grdPEN_PENNAME_Column.Index, My.Forms.AddCutConditionDialog.setMakeCondCurDirID).Value)
+                Conditions_DataGrid(UpDownCut_Column.Index, changedRow).Value = (grdPEN(grdPEN_PENNAME_Column.Index, My.Forms.AddCutConditionDialog.setMakeCondCutDirID).Value)
                 Call Conditions_DataGrid_SetgrdJoken(UpDownCut_Column.Index, changedRow)
             End If
             If M_main.CFGFileData.Tool.BaseToolParam.RpmSet Then

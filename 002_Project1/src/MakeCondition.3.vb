@@ -161,7 +161,7 @@ Partial Public Class MakeCondition
         MakeCondStationID = MakeCondStation_ComboBox.SelectedIndex
         MakeCondToolID = MakeCondTool_ComboBox.SelectedIndex
         MakeCondBladeID = CondSet.getBladeIDFromName(MakeCondBlade_ComboBox.Text)
-        MakeCondCurDirID = MakeCondCutDir_ComboBox.SelectedIndex
+        MakeCondCutDirID = MakeCondCutDir_ComboBox.SelectedIndex
         SetFlag = True
         Me.Close()
     End Sub
@@ -198,7 +198,7 @@ Partial Public Class MakeCondition
     End Sub
 
     Private Sub MakeCondCutDir_ComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MakeCondCutDir_ComboBox.SelectedIndexChanged
-        MakeCondCurDirID = MakeCondCutDir_ComboBox.SelectedIndex
+        MakeCondCutDirID = MakeCondCutDir_ComboBox.SelectedIndex
     End Sub
 
     ''' <summary>

@@ -17,7 +17,7 @@ Partial Public Class MakeCondition
     ''' </summary>
     Public MakeCondToolID As Short            '使用工具ID
     Public MakeCondBladeID As Short           '使用刃先ID
-    Public MakeCondCurDirID As Short          '切削方向
+    Public MakeCondCutDirID As Short          '切削方向
 
     ''' <summary>
     ''' The parameters are Single, which keeps only about seven significant digits, so long decimal
