@@ -7,7 +7,7 @@ Imports System.Runtime.InteropServices
 
 ''' <summary>
 ''' The drawing-memory engine that the program declared as fileio.dll. It works on one drawing's
-''' 16 MiB block through the Get*/Set* accessors above: elements, contours (M_MinData), groups and
+''' 16 MiB block through debug_m's Get*/Set* accessors: elements, contours (M_MinData), groups and
 ''' layers are records written at Noa and joined by their links.
 ''' </summary>
 Partial Module debug_m
