@@ -156,9 +156,9 @@ Public Class MemoryTests
         Assert.False(vol)
         Assert.True(MemoryDataEdit.CheckDataMemorySizeOver(M_main.lmemoryspace + 1, vol, over))
         Assert.True(vol)
-        Assert.True(MemoryDataEdit.CheckGroupCountOver(29999, vol, over))
+        Assert.True(MemoryDataEdit.CheckGroupCountOver(MemoryDataEdit.MaxDataCount - 1, vol, over))
         Assert.False(over)
-        Assert.True(MemoryDataEdit.CheckGroupCountOver(30000, vol, over))
+        Assert.True(MemoryDataEdit.CheckGroupCountOver(MemoryDataEdit.MaxDataCount, vol, over))
         Assert.True(over)
     End Sub
 
