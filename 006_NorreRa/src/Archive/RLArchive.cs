@@ -40,8 +40,8 @@ namespace NorreRa.Archive {
                 export.NtLogOut(NtComConst.NT_LOG_LV_STRT, "Start--->");
                 comp = ZipFile.Read(rlarpFile);
             　　comp.ExtractExistingFile = ExtractExistingFileAction.OverwriteSilently;
+                string basePath = Path.GetFullPath(saveFolder).TrimEnd(Path.DirectorySeparatorChar, Path.AltDirectorySeparatorChar) + Path.DirectorySeparatorChar;
                 foreach (var entry in comp) {
-                    string basePath = Path.GetFullPath(saveFolder).TrimEnd(Path.DirectorySeparatorChar, Path.AltDirectorySeparatorChar) + Path.DirectorySeparatorChar;
                     string destPath = Path.GetFullPath(Path.Combine(saveFolder, entry.FileName));
                     if (!(destPath + Path.DirectorySeparatorChar).StartsWith(basePath, StringComparison.OrdinalIgnoreCase)) {
                         throw new InvalidDataException("Invalid entry path: " + entry.FileName);
