@@ -42,14 +42,7 @@ Partial Public Class MenuEditTests
         debug_m.Etmemory(id).Sol = IntPtr.Zero : debug_m.Etmemory(id).Bol = IntPtr.Zero : debug_m.Etmemory(id).LayerCnt = 0
         M_main.SHape_Adrs = debug_m.Etmemory(id).Noa
         DXF_m.iReadcount = 0
-        For Each p In {({1, 0, 0, 10, 0, 0}), ({1, 10, 0, 10, 10, 0}), ({1, 10, 10, 0, 10, 0}), ({1, 0, 10, 0, 0, 0}), ({3, 40, 5, 0, 0, 1})}
-            Dim e As debug_m.DataElement
-            e.Initialize()
-            e.uiType = p(0) : e.X1 = p(1) : e.Y1 = p(2) : e.X2 = p(3) : e.Y2 = p(4) : e.uiLayerID = p(5)
-            If e.uiType = 3 Then e.angle = 5
-            DXF_m.Databuff1 = e
-            DXF_m.Mmove.ak()
-        Next
+        PlotOutputTests.ReadElements(5, {1, 0, 0, 10, 0, 0}, {1, 10, 0, 10, 10, 0}, {1, 10, 10, 0, 10, 0}, {1, 0, 10, 0, 0, 0}, {3, 40, 5, 0, 0, 1})
         Assert.True(debug_m.SortData(debug_m.Etmemory(id), M_main.SHape_Adrs, DXF_m.iReadcount))
         Edit_m.GlobalIni()
         Click(5, 0)                 ' the square alone

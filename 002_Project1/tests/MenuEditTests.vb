@@ -38,13 +38,7 @@ Public Class MenuEditTests
         M_main.jele3(id).AutoGroup = 0
         M_main.SHape_Adrs = debug_m.Etmemory(id).Noa
         DXF_m.iReadcount = 0
-        For Each p In {({0, 0, 10, 0}), ({10, 0, 10, 10}), ({10, 10, 0, 10}), ({0, 10, 0, 0}), ({30, 0, 50, 0})}
-            Dim e As debug_m.DataElement
-            e.Initialize()
-            e.uiType = 1 : e.X1 = p(0) : e.Y1 = p(1) : e.X2 = p(2) : e.Y2 = p(3)
-            DXF_m.Databuff1 = e
-            DXF_m.Mmove.ak()
-        Next
+        PlotOutputTests.ReadElements(0, {1, 0, 0, 10, 0, 0}, {1, 10, 0, 10, 10, 0}, {1, 10, 10, 0, 10, 0}, {1, 0, 10, 0, 0, 0}, {1, 30, 0, 50, 0, 0})
         Assert.True(debug_m.SortData(debug_m.Etmemory(id), M_main.SHape_Adrs, DXF_m.iReadcount))
         M_main.SsRitu = 1 : M_main.jele3(id).NowRitu = 1
         M_main.jele3(id).Kitenx = 20 : M_main.jele3(id).Kiteny = 20

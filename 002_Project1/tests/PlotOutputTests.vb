@@ -36,14 +36,21 @@ Public Class PlotOutputTests
         debug_m.layerTableData.Clear()
         debug_m.layerTableData.Add(New List(Of debug_m.LayerTable) From {layer})
         ' A 20 mm square at (10, 10), one contour of four lines.
-        For Each p In {({10, 10, 30, 10}), ({30, 10, 30, 30}), ({30, 30, 10, 30}), ({10, 30, 10, 10})}
+        ReadElements(0, {1, 10, 10, 30, 10, 0}, {1, 30, 10, 30, 30, 0}, {1, 30, 30, 10, 30, 0}, {1, 10, 30, 10, 10, 0})
+        Assert.True(debug_m.SortData(debug_m.Etmemory(0), debug_m.Etmemory(0).Sof, DXF_m.iReadcount))
+    End Sub
+
+    ''' <summary>Reads elements into drawing memory as the DXF reader does. Each row is (type, x1, y1, x2, y2, layer);
+    ''' a circle (type 3) gets circleRadius.</summary>
+    Friend Shared Sub ReadElements(circleRadius As Single, ParamArray rows As Integer()())
+        For Each p In rows
             Dim e As debug_m.DataElement
             e.Initialize()
-            e.uiType = 1 : e.X1 = p(0) : e.Y1 = p(1) : e.X2 = p(2) : e.Y2 = p(3)
+            e.uiType = p(0) : e.X1 = p(1) : e.Y1 = p(2) : e.X2 = p(3) : e.Y2 = p(4) : e.uiLayerID = p(5)
+            If e.uiType = 3 Then e.angle = circleRadius
             DXF_m.Databuff1 = e
             DXF_m.Mmove.ak()
         Next
-        Assert.True(debug_m.SortData(debug_m.Etmemory(0), debug_m.Etmemory(0).Sof, DXF_m.iReadcount))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -143,14 +150,7 @@ Public Class PlotOutputTests
             l.layerID = id : l.output = True : l.conditionID = -2
             debug_m.layerTableData(0).Add(l)
         Next
-        For Each p In {({1, 10, 10, 30, 10, 0}), ({1, 30, 10, 30, 30, 0}), ({1, 30, 30, 10, 30, 0}), ({1, 10, 30, 10, 10, 0}), ({3, 70, 20, 0, 0, 1}), ({1, 60, 50, 80, 50, 1})}
-            Dim e As debug_m.DataElement
-            e.Initialize()
-            e.uiType = p(0) : e.X1 = p(1) : e.Y1 = p(2) : e.X2 = p(3) : e.Y2 = p(4) : e.uiLayerID = p(5)
-            If e.uiType = 3 Then e.angle = 10
-            DXF_m.Databuff1 = e
-            DXF_m.Mmove.ak()
-        Next
+        ReadElements(10, {1, 10, 10, 30, 10, 0}, {1, 30, 10, 30, 30, 0}, {1, 30, 30, 10, 30, 0}, {1, 10, 30, 10, 10, 0}, {3, 70, 20, 0, 0, 1}, {1, 60, 50, 80, 50, 1})
         Assert.True(debug_m.SortData(debug_m.Etmemory(0), debug_m.Etmemory(0).Sof, DXF_m.iReadcount))
         ' Grouped as Ch_Group does: a new group, then each contour moved into it.
         Dim gp As IntPtr, g As debug_m.M_GroupData
