@@ -149,6 +149,7 @@ Public Class AddCutConditionDialog
             ' When the builder is cancelled this dialog stays open, so the user can press OK, try
             ' the builder again or cancel.
             MakeCondFlag = False
+            setCutConditionName = ""
             MakeCondition.Dispose()
         End If
 
