@@ -293,7 +293,7 @@ Private Sub StartPenPressCorrect_Text_Leave( _
     End If
 
     p_strInput = StartPenPressCorrect_Text.Text
-    ' Full-width digits are narrowed for Japanese so that IsNumeric and Val read them as ordinary
+    ' Full-width digits are narrowed for Japanese so that IsNumeric and CDbl read them as ordinary
     ' digits.
     If AppLang = "JP" Then p_strInput = StrConv(p_strInput, VbStrConv.Narrow)
 
@@ -308,9 +308,9 @@ Private Sub StartPenPressCorrect_Text_Leave( _
 
     p_decimal = NowCondSetParam.StartPenPressCorrect.DecimalPoint
 
-    ' IsNumeric accepts thousands separators but Val stops at the first comma, so "1,000" passes
-    ' the test and is read as 1.
-    p_sngInput = Val(p_strInput)
+    ' CDbl reads the text with the same culture rules as IsNumeric, so "1,000" keeps its full
+    ' value.
+    p_sngInput = CDbl(p_strInput)
     ' DecimalPoint acts as a scale factor, not a digit count: floor(x * factor) / factor keeps
     ' only the allowed places. With a factor of 100, 12.345 becomes 1234.5, then 1234, then 12.34.
     ' Floor moves toward minus infinity, so -1.25 with a factor of 10 becomes -1.3, not -1.2.
@@ -391,7 +391,7 @@ Private Sub MinDiameter_Text_Leave( _
 
     p_decimal = NowCondSetParam.MinDiameter.DecimalPoint
 
-    p_sngInput = Val(p_strInput)
+    p_sngInput = CDbl(p_strInput)
     ' Truncation works as in StartPenPressCorrect_Text_Leave, using MinDiameter.DecimalPoint as
     ' the scale factor.
     p_sngInput *= p_decimal
@@ -465,7 +465,7 @@ Private Sub MinArcRadius_Text_Leave( _
 
     p_decimal = NowCondSetParam.MinArcRadius.DecimalPoint
 
-    p_sngInput = Val(p_strInput)
+    p_sngInput = CDbl(p_strInput)
     ' Truncation works as in StartPenPressCorrect_Text_Leave, using MinArcRadius.DecimalPoint as
     ' the scale factor.
     p_sngInput *= p_decimal
@@ -539,7 +539,7 @@ Private Sub MinDiameterToolNum_Text_Leave( _
 
     p_decimal = NowCondSetParam.MinDiameterToolNum.DecimalPoint
 
-    p_sngInput = Val(p_strInput)
+    p_sngInput = CDbl(p_strInput)
     ' Truncation works as in StartPenPressCorrect_Text_Leave, using
     ' MinDiameterToolNum.DecimalPoint as the scale factor.
     p_sngInput *= p_decimal
@@ -627,7 +627,7 @@ Private Sub MinDiameterPress_Text_Leave( _
         Exit Sub
     End If
 
-    p_sngInput = Val(p_strInput)
+    p_sngInput = CDbl(p_strInput)
     ' The scale factor comes from the selected tool's PressParam, not from NowCondSetParam.
     p_sngInput *= p_decimal
     p_sngInput = Math.Floor(p_sngInput)
@@ -734,7 +734,7 @@ Private Sub MinDiameterZPos_Text_Leave( _
         Exit Sub
     End If
 
-    p_sngInput = Val(p_strInput)
+    p_sngInput = CDbl(p_strInput)
     ' The truncation applies to the shown value, before conversion to saved units.
     p_sngInput *= p_decimal
     p_sngInput = Math.Floor(p_sngInput)
@@ -827,11 +827,11 @@ Private Sub MinDiameterSpeed_Text_Leave( _
     If AppLang = "JP" Then p_strInput = StrConv(p_strInput, VbStrConv.Narrow)
 
     If IsNumeric(p_strInput) = False Then
-        MinDiameterSpeed_Text.Text = p_strInit
+        MinDiameterSpeed_Text.Text = ChangeSpeedUnit_mmToPlotterUnit(CSng(Val(p_strInit)))
         Exit Sub
     End If
 
-    p_sngInput = Val(p_strInput)
+    p_sngInput = CDbl(p_strInput)
     p_sngInput *= p_decimal
     p_sngInput = Math.Floor(p_sngInput)
     p_sngInput /= p_decimal
