@@ -49,9 +49,9 @@ Partial Class CondSet
 			Dim idecd As Short
 			idecd = 10
 			Dim dd As Single
-			' Val reads only "." as the decimal point and stops at the first character it cannot
-			' read. Text that IsNumeric accepts, such as "1,000", becomes 1 here.
-			dd = Val(setVal)
+			' CDbl reads the text with the same culture rules as IsNumeric, so text that IsNumeric
+			' accepts, such as "1,000", keeps its full value here.
+			dd = CDbl(setVal)
 			dd = dd * idecd
 			dd = Math.Floor(dd)
 			dd = dd / idecd
@@ -62,7 +62,7 @@ Partial Class CondSet
 
 			' The check runs on the truncated value rather than the typed one, so the value tested
 			' is the one that gets stored.
-			If checkParam(Val(setVal), dfcMax, dfcMin, overMax) = False Then
+			If checkParam(CDbl(setVal), dfcMax, dfcMin, overMax) = False Then
 				' overMax, set by checkParam, picks the limit that replaces the value: True gives
 				' dfcMax, False gives dfcMin.
 				If overMax Then
@@ -105,14 +105,14 @@ Partial Class CondSet
 			Dim idecd As Short
 			idecd = 10
 			Dim dd As Single
-			dd = Val(setVal)
+			dd = CDbl(setVal)
 			dd = dd * idecd
 			dd = Math.Floor(dd)
 			dd = dd / idecd
 			setVal = dd.ToString
 			CircleThetaCorrectSitaHead2Text7.Text = setVal
 
-			If checkParam(Val(setVal), dfcMax, dfcMin, overMax) = False Then
+			If checkParam(CDbl(setVal), dfcMax, dfcMin, overMax) = False Then
 				If overMax Then
 					CircleThetaCorrectSitaHead2Text7.Text = CStr(dfcMax)
 				Else
@@ -152,14 +152,14 @@ Partial Class CondSet
 			Dim idecd As Short
 			idecd = 10
 			Dim dd As Single
-			dd = Val(setVal)
+			dd = CDbl(setVal)
 			dd = dd * idecd
 			dd = Math.Floor(dd)
 			dd = dd / idecd
 			setVal = dd.ToString
 			CircleThetaCorrectSitaHead3Text1.Text = setVal
 
-			If checkParam(Val(setVal), dfcMax, dfcMin, overMax) = False Then
+			If checkParam(CDbl(setVal), dfcMax, dfcMin, overMax) = False Then
 				If overMax Then
 					CircleThetaCorrectSitaHead3Text1.Text = CStr(dfcMax)
 				Else
@@ -196,14 +196,14 @@ Partial Class CondSet
 			Dim idecd As Short
 			idecd = 10
 			Dim dd As Single
-			dd = Val(setVal)
+			dd = CDbl(setVal)
 			dd = dd * idecd
 			dd = Math.Floor(dd)
 			dd = dd / idecd
 			setVal = dd.ToString
 			CircleThetaCorrectSitaHead3Text2.Text = setVal
 
-			If checkParam(Val(setVal), dfcMax, dfcMin, overMax) = False Then
+			If checkParam(CDbl(setVal), dfcMax, dfcMin, overMax) = False Then
 				If overMax Then
 					CircleThetaCorrectSitaHead3Text2.Text = CStr(dfcMax)
 				Else
@@ -240,14 +240,14 @@ Partial Class CondSet
 			Dim idecd As Short
 			idecd = 10
 			Dim dd As Single
-			dd = Val(setVal)
+			dd = CDbl(setVal)
 			dd = dd * idecd
 			dd = Math.Floor(dd)
 			dd = dd / idecd
 			setVal = dd.ToString
 			CircleThetaCorrectSitaHead3Text3.Text = setVal
 
-			If checkParam(Val(setVal), dfcMax, dfcMin, overMax) = False Then
+			If checkParam(CDbl(setVal), dfcMax, dfcMin, overMax) = False Then
 				If overMax Then
 					CircleThetaCorrectSitaHead3Text3.Text = CStr(dfcMax)
 				Else
@@ -284,14 +284,14 @@ Partial Class CondSet
 			Dim idecd As Short
 			idecd = 10
 			Dim dd As Single
-			dd = Val(setVal)
+			dd = CDbl(setVal)
 			dd = dd * idecd
 			dd = Math.Floor(dd)
 			dd = dd / idecd
 			setVal = dd.ToString
 			CircleThetaCorrectSitaHead3Text4.Text = setVal
 
-			If checkParam(Val(setVal), dfcMax, dfcMin, overMax) = False Then
+			If checkParam(CDbl(setVal), dfcMax, dfcMin, overMax) = False Then
 				If overMax Then
 					CircleThetaCorrectSitaHead3Text4.Text = CStr(dfcMax)
 				Else
@@ -328,14 +328,14 @@ Partial Class CondSet
 			Dim idecd As Short
 			idecd = 10
 			Dim dd As Single
-			dd = Val(setVal)
+			dd = CDbl(setVal)
 			dd = dd * idecd
 			dd = Math.Floor(dd)
 			dd = dd / idecd
 			setVal = dd.ToString
 			CircleThetaCorrectSitaHead3Text5.Text = setVal
 
-			If checkParam(Val(setVal), dfcMax, dfcMin, overMax) = False Then
+			If checkParam(CDbl(setVal), dfcMax, dfcMin, overMax) = False Then
 				If overMax Then
 					CircleThetaCorrectSitaHead3Text5.Text = CStr(dfcMax)
 				Else
@@ -372,14 +372,14 @@ Partial Class CondSet
 			Dim idecd As Short
 			idecd = 10
 			Dim dd As Single
-			dd = Val(setVal)
+			dd = CDbl(setVal)
 			dd = dd * idecd
 			dd = Math.Floor(dd)
 			dd = dd / idecd
 			setVal = dd.ToString
 			CircleThetaCorrectSitaHead3Text6.Text = setVal
 
-			If checkParam(Val(setVal), dfcMax, dfcMin, overMax) = False Then
+			If checkParam(CDbl(setVal), dfcMax, dfcMin, overMax) = False Then
 				If overMax Then
 					CircleThetaCorrectSitaHead3Text6.Text = CStr(dfcMax)
 				Else
@@ -419,14 +419,14 @@ Partial Class CondSet
 			Dim idecd As Short
 			idecd = 10
 			Dim dd As Single
-			dd = Val(setVal)
+			dd = CDbl(setVal)
 			dd = dd * idecd
 			dd = Math.Floor(dd)
 			dd = dd / idecd
 			setVal = dd.ToString
 			CircleThetaCorrectSitaHead3Text7.Text = setVal
 
-			If checkParam(Val(setVal), dfcMax, dfcMin, overMax) = False Then
+			If checkParam(CDbl(setVal), dfcMax, dfcMin, overMax) = False Then
 				If overMax Then
 					CircleThetaCorrectSitaHead3Text7.Text = CStr(dfcMax)
 				Else
@@ -472,14 +472,14 @@ Partial Class CondSet
 			' then 3.45. A value of 0 would divide 0 by 0, and the value must fit in a Short.
 			idecd = NowCondSetParam.CircleCutCountDiameter.DecimalPoint
 			Dim dd As Single
-			dd = Val(setVal)
+			dd = CDbl(setVal)
 			dd = dd * idecd
 			dd = Math.Floor(dd)
 			dd = dd / idecd
 			setVal = dd.ToString
 			CircleCutCountDiameter_Text.Text = setVal
 
-			If checkParam(Val(setVal), dfcMax, dfcMin, overMax) = False Then
+			If checkParam(CDbl(setVal), dfcMax, dfcMin, overMax) = False Then
 				If overMax Then
 					CircleCutCountDiameter_Text.Text = CStr(dfcMax)
 				Else
@@ -522,14 +522,14 @@ Partial Class CondSet
 			Dim idecd As Short
 			idecd = NowCondSetParam.CircleCutCountPlusCutTimes.DecimalPoint
 			Dim dd As Single
-			dd = Val(setVal)
+			dd = CDbl(setVal)
 			dd = dd * idecd
 			dd = Math.Floor(dd)
 			dd = dd / idecd
 			setVal = dd.ToString
 			CircleCutCountPlusCutTimes_Text.Text = setVal
 
-			If checkParam(Val(setVal), dfcMax, dfcMin, overMax) = False Then
+			If checkParam(CDbl(setVal), dfcMax, dfcMin, overMax) = False Then
 				If overMax Then
 					CircleCutCountPlusCutTimes_Text.Text = CStr(dfcMax)
 				Else
@@ -574,14 +574,14 @@ Partial Class CondSet
 			Dim idecd As Short
 			idecd = NowCondSetParam.MillingJointNum.DecimalPoint
 			Dim dd As Single
-			dd = Val(setVal)
+			dd = CDbl(setVal)
 			dd = dd * idecd
 			dd = Math.Floor(dd)
 			dd = dd / idecd
 			setVal = dd.ToString
 			MillingJointNum_Text.Text = setVal
 
-			If checkParam(Val(setVal), dfcMax, dfcMin, overMax) = False Then
+			If checkParam(CDbl(setVal), dfcMax, dfcMin, overMax) = False Then
 				If overMax Then
 					MillingJointNum_Text.Text = CStr(dfcMax)
 				Else
@@ -624,14 +624,14 @@ Partial Class CondSet
 			Dim idecd As Short
 			idecd = NowCondSetParam.MillingJointLong.DecimalPoint
 			Dim dd As Single
-			dd = Val(setVal)
+			dd = CDbl(setVal)
 			dd = dd * idecd
 			dd = Math.Floor(dd)
 			dd = dd / idecd
 			setVal = dd.ToString
 			MillingJointLong_Text.Text = setVal
 
-			If checkParam(Val(setVal), dfcMax, dfcMin, overMax) = False Then
+			If checkParam(CDbl(setVal), dfcMax, dfcMin, overMax) = False Then
 				If overMax Then
 					MillingJointLong_Text.Text = CStr(dfcMax)
 				Else
@@ -674,14 +674,14 @@ Partial Class CondSet
 			Dim idecd As Short
 			idecd = NowCondSetParam.MillingJointHeight.DecimalPoint
 			Dim dd As Single
-			dd = Val(setVal)
+			dd = CDbl(setVal)
 			dd = dd * idecd
 			dd = Math.Floor(dd)
 			dd = dd / idecd
 			setVal = dd.ToString
 			MillingJointHeight_Text.Text = setVal
 
-			If checkParam(Val(setVal), dfcMax, dfcMin, overMax) = False Then
+			If checkParam(CDbl(setVal), dfcMax, dfcMin, overMax) = False Then
 				If overMax Then
 					MillingJointHeight_Text.Text = CStr(dfcMax)
 				Else
