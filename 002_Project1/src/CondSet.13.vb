@@ -39,7 +39,7 @@ Partial Friend Class CondSet
 		
 		KEY = MillingFinishOffset_Text.Text
 		If AppLang = "JP" Then
-			' Full-width digits and signs are narrowed so that IsNumeric and Val see half-width
+			' Full-width digits and signs are narrowed so that IsNumeric and CSng see half-width
 			' characters when input is typed with a Japanese IME.
 			KEY = StrConv(KEY, VbStrConv.Narrow)
 		End If
@@ -48,10 +48,8 @@ Partial Friend Class CondSet
 			MillingFinishOffset_Text.Text = Chk_str
 			grdCondSet(grdCondSet_mFinishOffset_Column.Index, CondSetID).Value = MillingFinishOffset_Text.Text
 		Else
-			DecimalPoint = NowCondSetParam.MillingJointLong.DecimalPoint
-			' Val always reads a period as the decimal mark and stops at the first character it
-			' cannot parse, so text that IsNumeric accepts, such as "1,000", can be read as 1.
-			DecimalParam = CSng(Val(KEY))
+			DecimalPoint = NowCondSetParam.MillingFinishOffset.DecimalPoint
+			DecimalParam = CSng(KEY)
 			' DecimalPoint is a scale factor, not a digit count, and must be nonzero. With 100,
 			' 1.237 becomes 123.7, Int gives 123, and the result is 1.23. Int rounds toward
 			' negative infinity, so -1.237 becomes -1.24, not -1.23.
@@ -107,7 +105,7 @@ Partial Friend Class CondSet
 			grdCondSet(grdCondSet_mHatchSpace_Column.Index, CondSetID).Value = MillingHatchSpace_Text.Text
 		Else
 			DecimalPoint = NowCondSetParam.MillingHatchSpace.DecimalPoint
-			DecimalParam = CSng(Val(KEY))
+			DecimalParam = CSng(KEY)
 			DecimalParam = DecimalParam * DecimalPoint
 			DecimalParam = Int(DecimalParam)
 			DecimalParam = DecimalParam / DecimalPoint
@@ -238,7 +236,7 @@ Partial Friend Class CondSet
 		Else
 			'小数点有効数字処理
 			DecimalPoint = NowCondSetParam.VCutFoldW.DecimalPoint
-			DecimalParam = CSng(Val(KEY))
+			DecimalParam = CSng(KEY)
 			DecimalParam = DecimalParam * DecimalPoint
 			DecimalParam = Int(DecimalParam)
 			DecimalParam = DecimalParam / DecimalPoint
@@ -294,7 +292,7 @@ Partial Friend Class CondSet
 		Else
 			'小数点有効数字処理
 			DecimalPoint = NowCondSetParam.VCutZUncutSingle.DecimalPoint
-			DecimalParam = CSng(Val(KEY))
+			DecimalParam = CSng(KEY)
 			DecimalParam = DecimalParam * DecimalPoint
 			DecimalParam = Int(DecimalParam)
 			DecimalParam = DecimalParam / DecimalPoint
@@ -357,7 +355,7 @@ Partial Friend Class CondSet
 		Else
 			'小数点有効数字処理
 			DecimalPoint = NowCondSetParam.VCutZUncutDouble.DecimalPoint
-			DecimalParam = CSng(Val(KEY))
+			DecimalParam = CSng(KEY)
 			DecimalParam = DecimalParam * DecimalPoint
 			DecimalParam = Int(DecimalParam)
 			DecimalParam = DecimalParam / DecimalPoint
@@ -418,7 +416,7 @@ Partial Friend Class CondSet
 		Else
 			'小数点有効数字処理
 			DecimalPoint = NowCondSetParam.VCutFoldWSingle.DecimalPoint
-			DecimalParam = CSng(Val(KEY))
+			DecimalParam = CSng(KEY)
 			DecimalParam = DecimalParam * DecimalPoint
 			DecimalParam = Int(DecimalParam)
 			DecimalParam = DecimalParam / DecimalPoint
@@ -556,7 +554,7 @@ Partial Friend Class CondSet
 		Else
 			'小数点有効数字処理
 			DecimalPoint = NowCondSetParam.VCutTheta.DecimalPoint
-			DecimalParam = CSng(Val(KEY))
+			DecimalParam = CSng(KEY)
 			DecimalParam = DecimalParam * DecimalPoint
 			DecimalParam = Int(DecimalParam)
 			DecimalParam = DecimalParam / DecimalPoint
@@ -628,7 +626,7 @@ Partial Friend Class CondSet
 			grdCondSet(grdCondSet_FlutePressure_Column.Index, CondSetID).Value = FlutePress_Text.Text
 		Else
 			'小数点有効数字処理
-			DecimalParam = CSng(Val(KEY))
+			DecimalParam = CSng(KEY)
 			DecimalParam = DecimalParam * DecimalPoint
 			DecimalParam = Int(DecimalParam)
 			DecimalParam = DecimalParam / DecimalPoint
@@ -700,7 +698,7 @@ Partial Friend Class CondSet
 			grdCondSet(grdCondSet_FluteZpos_Column.Index, CondSetID).Value = FluteZPos_Text.Text
 		Else
 			'小数点有効数字処理
-			DecimalParam = CSng(Val(KEY))
+			DecimalParam = CSng(KEY)
 			DecimalParam = DecimalParam * DecimalPoint
 			DecimalParam = Int(DecimalParam)
 			DecimalParam = DecimalParam / DecimalPoint
@@ -776,7 +774,7 @@ Partial Friend Class CondSet
 		Else
 			'小数点有効数字処理
 			DecimalPoint = NowCondSetParam.FluteDeg.DecimalPoint
-			DecimalParam = CSng(Val(KEY))
+			DecimalParam = CSng(KEY)
 			DecimalParam = DecimalParam * DecimalPoint
 			DecimalParam = Int(DecimalParam)
 			DecimalParam = DecimalParam / DecimalPoint
