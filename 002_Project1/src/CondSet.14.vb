@@ -6,6 +6,7 @@ Partial Friend Class CondSet
 		
 		Dim CutCondSetID As Short
 		CutCondSetID = FindCondSetID(lCondNo)
+		If CutCondSetID = -1 Then Exit Sub
 		
 		Dim Temp As String
 		Temp = GrdCondSet(grdCondSet_FluteSpeed_Column.Index, CutCondSetID).Value
@@ -16,9 +17,9 @@ Partial Friend Class CondSet
 		Dim ToolNo As Short
 		ToolNo = getToolDataIndexFromName(BaseTool_Combo.Text)
 		
-		' With tool names selectable, limits come from the tool in BaseTool_Combo. Otherwise the
-		' base tool parameters apply.
-		If Not (CFGFileData.Tool.ToolNameSelect) Then
+		' With tool names selectable and a named tool in BaseTool_Combo, limits come from that
+		' tool. Otherwise the base tool parameters apply.
+		If Not (CFGFileData.Tool.ToolNameSelect) OrElse ToolNo = -1 Then
 			DefaultParam = CFGFileData.Tool.BaseToolParam.SpeedParam.DefaultParam
 			MaxParam = CFGFileData.Tool.BaseToolParam.SpeedParam.MaxParam
 			MinParam = CFGFileData.Tool.BaseToolParam.SpeedParam.MinParam
@@ -31,17 +32,17 @@ Partial Friend Class CondSet
 		End If
 		
 		If Temp Is Nothing Then
-			' A missing stored value falls back to the default, converted to plotter units.
-			Temp = ChangeSpeedUnit_mmToPlotterUnit(DefaultParam)
+			' A missing stored value falls back to the default, in mm like the stored value.
+			Temp = DefaultParam
 		End If
 		
 		If Not (checkParam(Val(Temp), MaxParam, MinParam, ChangeFlag)) Then
-			Temp = ChangeSpeedUnit_mmToPlotterUnit(DefaultParam)
+			Temp = DefaultParam
 		End If
 		
 		CutCondition = FluteSpeed_Text.Text
 		' With the Japanese UI, full-width characters are narrowed first so that full-width digits
-		' pass IsNumeric and Val.
+		' pass IsNumeric and CSng.
 		If AppLang = "JP" Then
 			CutCondition = StrConv(CutCondition, VbStrConv.Narrow)
 		End If
@@ -49,12 +50,12 @@ Partial Friend Class CondSet
 		' Non-numeric text is discarded. Box and grid are set from the stored value, which was
 		' replaced by the default when missing or out of range.
 		If Not IsNumeric(CutCondition) Then
-			FluteSpeed_Text.Text = ChangeSpeedUnit_PlotterUnitTomm(CSng(Temp))
-			GrdCondSet(grdCondSet_FluteSpeed_Column.Index, CutCondSetID).Value = ChangeSpeedUnit_PlotterUnitTomm(CSng(Temp))
+			FluteSpeed_Text.Text = ChangeSpeedUnit_mmToPlotterUnit(CSng(Temp))
+			GrdCondSet(grdCondSet_FluteSpeed_Column.Index, CutCondSetID).Value = CSng(Temp)
 		Else
 			
 			Dim lTempData As Single
-			lTempData = Val(CutCondition)
+			lTempData = CSng(CutCondition)
 			' DecimalPoint is a scale factor, not a digit count. With 10, an entry of 12.37
 			' becomes floor(123.7)/10 = 12.3. Floor rounds downward, so -1.25 becomes -1.3. A
 			' DecimalPoint of 0 gives 0/0, which is NaN for Single.
@@ -119,7 +120,7 @@ Partial Friend Class CondSet
 			
 			DecimalPoint = NowCondSetParam.WorkThickness.DecimalPoint
 			Dim lTempData As Single
-			lTempData = Val(CutCondition)
+			lTempData = CSng(CutCondition)
 			lTempData = lTempData * DecimalPoint
 			lTempData = Math.Floor(lTempData)
 			lTempData = lTempData / DecimalPoint
@@ -181,7 +182,7 @@ Partial Friend Class CondSet
 		
 		Dim Row As Short
 		' The last grid row is the dummy line. It is removed before the blank check and re-added
-		' by AddConditionDummyLine after the new condition loads, which keeps it last.
+		' by AddConditionDummyLine afterwards, which keeps it last.
 		Row = Conditions_DataGrid.Rows.Count - 1
 		Conditions_DataGrid.Rows.RemoveAt(Row)
 		If CheckCutConditionBlangk() = False Then
@@ -189,6 +190,7 @@ Partial Friend Class CondSet
 			' The old selection is restored with the flag cleared, so this reset is not handled as
 			' a user change.
 			CutConditionComboBox.SelectedIndex = getCutConditionComboBoxIDFromCutConditionID(lCondNo)
+			AddConditionDummyLine()
 			Exit Sub
 		End If
 		
@@ -495,7 +497,11 @@ Partial Friend Class CondSet
 		GrdCondSet(grdCondSet_MINRZPOS_Column.Index, CutCondSetID).Value = ZPosParameter
 		
 		
-		GrdCondSet(grdCondSet_MINRSPEED_Column.Index, CutCondSetID).Value = ChangeSpeedUnit_PlotterUnitTomm(CSng(MinDiameterSpeed_Text.Text))
+		If MinDiameterSpeed_Text.Text = "" Then
+			GrdCondSet(grdCondSet_MINRSPEED_Column.Index, CutCondSetID).Value = 0
+		Else
+			GrdCondSet(grdCondSet_MINRSPEED_Column.Index, CutCondSetID).Value = ChangeSpeedUnit_PlotterUnitTomm(CSng(MinDiameterSpeed_Text.Text))
+		End If
 		
 		GrdCondSet(grdCondSet_MINRZSPEED_Column.Index, CutCondSetID).Value = MinDiameterZSpeed_Text.Text
 	End Sub
@@ -561,19 +567,24 @@ Partial Friend Class CondSet
 		Dim rtnCode As Short
 		Dim index As Integer
 		Dim conditionName As String
+		Dim comboIndex As Integer
 		
 		rtnCode = -1
+		comboIndex = 0
 		conditionName = getCutConditionNameFromID(cutConditionID)
 		If conditionName = "" Then Return rtnCode
 		
 		If grdCutConditionName Is Nothing Then Return rtnCode
 		
-		' The result is a grid row index that is used as a combo index. The two agree only while
-		' no earlier row has an empty name, because SetCombo_CutConditionName skips those rows.
+		' The result counts only rows with a non-empty name, matching the combo, because
+		' SetCombo_CutConditionName skips rows with an empty name.
 		For index = 0 To grdCutConditionName.Rows.Count - 1
 			If grdCutConditionName(grdCutConditionName_CutConditionName_Column.Index, index).Value = conditionName Then
-				rtnCode = index
+				rtnCode = comboIndex
 				Exit For
+			End If
+			If grdCutConditionName(grdCutConditionName_CutConditionName_Column.Index, index).Value <> "" Then
+				comboIndex = comboIndex + 1
 			End If
 		Next 
 		getCutConditionComboBoxIDFromCutConditionID = rtnCode

@@ -149,6 +149,35 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub FluteSpeedTypoPutsTheStoredSpeedBackInCmPerSecond()
+        M_main.MakeMachineDBFile()
+        Dim cs = Project1.My.MyProject.Forms.CondSet
+        Dim shown As String = Nothing, stored As Object = Nothing
+        RunDialog(cs,
+            OnTop(Of CondSet)(Sub(f) f.AddCutCondition_Button.PerformClick()),
+            OnTop(Of AddCutConditionDialog)(Sub(d)
+                                                d.AddCutConditionName_TextBox.Text = "Felt"
+                                                d.MakeCond_Button.PerformClick()
+                                            End Sub),
+            OnTop(Of MakeCondition)(Sub(d) d.OK_Button.PerformClick()),
+            OnTop(Of CondSet)(Sub(f)
+                                  ' The grid holds mm/s; a cm/s machine shows a tenth of it.
+                                  Dim row = PlotModule.FindCondSetID(1)
+                                  f.grdCondSet(f.grdCondSet_FluteSpeed_Column.Index, row).Value = "50"
+                                  M_main.CFGFileData.Config.SpeedUnit = "cm/s"
+                                  f.FluteSpeed_Text.Text = "x"
+                                  GetType(CondSet).GetMethod("FluteSpeed_Text_Leave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f.FluteSpeed_Text, EventArgs.Empty})
+                                  M_main.CFGFileData.Config.SpeedUnit = "mm/s"
+                                  shown = f.FluteSpeed_Text.Text
+                                  stored = f.grdCondSet(f.grdCondSet_FluteSpeed_Column.Index, row).Value
+                                  f.OK_Button.PerformClick()
+                              End Sub, Function(f) f.CutConditionComboBox.Text = "Felt"))
+        cs.Dispose()
+        Assert.Equal("5", shown)
+        Assert.Equal(50.0F, CSng(stored))
+    End Sub
+
+    <Fact>
     Public Sub SetupOkKeepsTheSettingsAndCancelLeavesThem()
         Dim ini = Path.Combine(docFolder, "CAMLINK.INI")
         M_main.INIReadFirst = True
