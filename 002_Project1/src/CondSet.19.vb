@@ -40,11 +40,9 @@ Partial Friend Class CondSet
                 If IsNumeric(Conditions_DataGrid.Item(Tool_Column.Index, changedRow).Value) = False Then
                     Dim toolIndex As Short
                     toolIndex = getToolDataIndexFromName(Conditions_DataGrid.Item(Tool_Column.Index, changedRow).Value)
-                    If toolIndex = -1 Then
-                        ' An unknown tool name returns here. The milling and V-cut tab flags and
-                        ' the tab draw mode below are then left as they were.
-                        Exit Sub
-                    End If
+                    ' An unknown tool name skips the cell settings below. The milling and V-cut
+                    ' tab flags and the tab draw mode are still recomputed.
+                    If toolIndex <> -1 Then
                     Conditions_DataGrid_SetEnable(Blade_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).BladeSet)
                     Conditions_DataGrid_SetEnable(Press_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).PressSet)
                     Conditions_DataGrid_SetEnable(ZPos_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).ZPosSet)
@@ -64,6 +62,7 @@ Partial Friend Class CondSet
                         Conditions_DataGrid.Columns(Press_Column.Index).HeaderCell.Value = My.Resources.str0323
                     Else
                         Conditions_DataGrid.Columns(Press_Column.Index).HeaderCell.Value = My.Resources.str0336
+                    End If
                     End If
                 End If
             End If
