@@ -263,6 +263,7 @@ Partial Class CondSet
 
 			If dGrid.CurrentCell.OwningColumn.Index = Cond_OutputConditionColumn.Index Then
 				Cond_LayerDataGridOutputConditionComboBox = e.Control
+				RemoveHandler Cond_LayerDataGridOutputConditionComboBox.SelectedIndexChanged, AddressOf Cond_OutputConditionComboBox_SelectedIndexChanged
 				Dim currentRow As Short = CShort(dGrid.CurrentCell.RowIndex)
 				Dim eachLayerName As String = Cond_LayerDataGrid.Item(Cond_LayerNameColumn.Index, currentRow).Value
 				' This layer row is kept out of editing by dropping the current cell before any
@@ -272,8 +273,8 @@ Partial Class CondSet
 					Cond_LayerDataGrid.CurrentCell = Nothing
 					Exit Sub
 				End If
-				' The handler is attached each time the editor appears. It removes itself only
-				' once a selection has been stored.
+				' The handler is attached each time the editor appears, after any earlier
+				' attachment has been removed. It also removes itself once a selection has been stored.
 				AddHandler Cond_LayerDataGridOutputConditionComboBox.SelectedIndexChanged, AddressOf Cond_OutputConditionComboBox_SelectedIndexChanged
 			End If
 		End If
