@@ -93,7 +93,7 @@ Partial Friend Class CondSet
 
             Cond_LayerDataGrid.CurrentCell = Cond_LayerDataGrid(Cond_OutputIconColumn.Index, index)
 
-            If layerName = "CAMLINK2_comment" And Cond_LayerDataGrid.CurrentCell.Value = My.Resources.str1465 Then
+            If layerName = "CAMLINK2_comment" And Cond_LayerDataGrid.Item(Cond_OutputConditionColumn.Index, index).Value = My.Resources.str1465 Then
                 If INIFileData.Other.CommentOutput Then
                     Cond_LayerDataGrid.CurrentCell.Value = outputIconImage
                 Else
@@ -198,6 +198,7 @@ Partial Friend Class CondSet
         Else
             Cond_LayerDataGrid.Item(Cond_OutputConditionColumn.Index, rowIndex).ReadOnly = False
         End If
+        Return True
     End Function
 
 
