@@ -179,6 +179,7 @@ Partial Friend Class CondSet
 					EditGrid.Enabled = False
 					If fGridCutterErr = True Then
 						fGridCutterErr = False
+						Err.Number = 1
 					Else
 						SelectCutter.Close()
 						SelectCutter.ShowDialog()
