@@ -133,6 +133,10 @@ Label1:
             EobjSetProp.vZdownPos = 0
 
             EobjSetProp.vFoldW = 0
+            EobjSetProp.MinimumDiameter = 0
+            EobjSetProp.PlusCutTimes = 0
+            EobjSetProp.vPos = 0
+            EobjSetProp.vDir = 0
             ' Returning here leaves the option fields blank. It also leaves error trapping on and
             ' the combos and copy button in their previous state.
             Exit Sub
@@ -262,8 +266,8 @@ Label12:
                 End If
                 EditGrid.CurrentCell = EditGrid.Item(3, i)
                 EditGrid.Item(3, i).Value = GetCutterName(TempCondition(i).CutNo)
-                EditGrid.Item(9, i).Value = CStr(TempCondition(i).VUncut)
-                EditGrid.Item(10, i).Value = CStr(TempCondition(i).VOffset)
+                EditGrid.Item(10, i).Value = CStr(TempCondition(i).VUncut)
+                EditGrid.Item(11, i).Value = CStr(TempCondition(i).VOffset)
             Next i
             DispProcess = False
         End If
@@ -430,13 +434,13 @@ Label12:
             MillingJointPause_Check.Checked = CBool(grdCondSet.Item(41, Row).Value)
         End If
 
-        WorkThickness_Text.Text = VB6.Format((grdCondSet.Item(42, Row).Value), "###0.0")
+        WorkThickness_Text.Text = VB6.Format((grdCondSet.Item(44, Row).Value), "###0.0")
 
         'V-gIr
-        VCutFoldW_Text.Text = VB6.Format((grdCondSet.Item(44, Row).Value), "###0.0")
+        VCutFoldW_Text.Text = VB6.Format((grdCondSet.Item(46, Row).Value), "###0.0")
         ' A value of 1 selects the right position. Anything else, blank included, selects the
         ' left.
-        Select Case Val(grdCondSet.Item(45, Row).Value)
+        Select Case Val(grdCondSet.Item(47, Row).Value)
             Case 1
                 VCutPosL_Option.Checked = False
                 VCutPosR_Option.Checked = True
@@ -446,7 +450,7 @@ Label12:
         End Select
 
         'CiRCLE V-TRIPLE
-        VCutTripleCheck.Checked = CBool((grdCondSet.Item(46, Row).Value))
+        VCutTripleCheck.Checked = CBool((grdCondSet.Item(48, Row).Value))
 
         ' From here on, errors are no longer caught by the handler.
         On Error GoTo 0
