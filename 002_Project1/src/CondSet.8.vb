@@ -167,7 +167,7 @@ Partial Friend Class CondSet
                 End If
 
                 '工具指定チェック
-                If (PlotModule.EiTool(Val(MinDiameterToolNum_Text.Text) - 1) = 3 Or PlotModule.EiTool(Val(MinDiameterToolNum_Text.Text) - 1) = 4) And MinDiameterOutputCut_Label.Checked = True Then
+                If MinDiameterOutputCut_Label.Checked = True AndAlso (PlotModule.EiTool(Val(MinDiameterToolNum_Text.Text) - 1) = 3 OrElse PlotModule.EiTool(Val(MinDiameterToolNum_Text.Text) - 1) = 4) Then
                     PlotModule.CallMsg(10) '書込む工具番号
                     MinDiameterToolNum_Text.Focus()
                     Exit Function
