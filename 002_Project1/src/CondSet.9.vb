@@ -94,10 +94,11 @@ SAVE_DB_ERR:
             'カット原点オフセットの入力チェック
             EditGrid.CurrentCell = EditGrid.Item(11, Gyo) '行移動
             If CheckVOffset(EditGrid.Item(11, Gyo).Value) = False Then GoTo GYO_CHECK_ERR
-            ' The comparison reads the column of the current cell, which is column 11 after the
-            ' VOffset check above. A nonzero value smaller than the one in the same column one row
+            ' The comparison reads the column of the current cell, which is moved to column 5, the
+            ' depth, first. A nonzero value smaller than the one in the same column one row
             ' up fails with message 4, and 0 always passes. Row index 0 has no row above and is
             ' skipped.
+            EditGrid.CurrentCell = EditGrid.Item(5, Gyo) '行移動
             If fCutDownSet = True Then
                 If EditGrid.CurrentCell.RowIndex + 1 > 1 Then
                     '押込量の入力チェック
@@ -537,7 +538,7 @@ CHECK_VOFFSET_ERR:
         Dim tdata1, tdata2 As Double
         '空白のセルがあったら最後にする
         If Val(e.CellValue1) = 0 Then
-            e.SortResult = -1
+            e.SortResult = IIf(Val(e.CellValue2) = 0, 0, -1)
             e.Handled = True
         ElseIf Val(e.CellValue2) = 0 Then
             e.SortResult = 1
