@@ -80,7 +80,7 @@ Partial Friend Class CondSet
 		Else
 			Dim SetValue_F As Single
 			
-			SetValue_F = Val(s)
+			SetValue_F = CSng(s)
 			'小数点位置を固定
 			SetValue_F = SetValue_F * paramdec
 			' paramdec is a scale factor, not a digit count. With paramdec = 100, 12.345 becomes
@@ -148,14 +148,14 @@ Partial Friend Class CondSet
 		End If
 		
 		If IsNumeric(s) = False Then
-			Me.ArcCutSpeed_Text.Text = oldtextboxtext
+			Me.ArcCutSpeed_Text.Text = ChangeSpeedUnit_mmToPlotterUnit(Val(oldtextboxtext))
 		Else
 			Dim SetValue_F As Single
 			
 			' The scale is read only on the numeric path, since only truncation uses it.
 			paramdec = NowCondSetParam.ArcCutSpeed.DecimalPoint
 			
-			SetValue_F = Val(s)
+			SetValue_F = CSng(s)
 			'小数点位置を固定
 			SetValue_F = SetValue_F * paramdec
 			SetValue_F = Math.Floor(SetValue_F)
@@ -165,11 +165,11 @@ Partial Friend Class CondSet
 			s = SetValue_F.ToString
 			Me.ArcCutSpeed_Text.Text = s
 			'min/max範囲チェック
-			If checkParam(Val(s), param_max, param_min, outofrangeflag) = False Then
+			If checkParam(Val(ChangeSpeedUnit_PlotterUnitTomm(Val(s))), param_max, param_min, outofrangeflag) = False Then
 				If outofrangeflag = True Then
-					Me.ArcCutSpeed_Text.Text = param_max
+					Me.ArcCutSpeed_Text.Text = ChangeSpeedUnit_mmToPlotterUnit(param_max)
 				Else
-					Me.ArcCutSpeed_Text.Text = param_min
+					Me.ArcCutSpeed_Text.Text = ChangeSpeedUnit_mmToPlotterUnit(param_min)
 				End If
 			End If
 			' s still holds the truncated value from before the first clamp, not the clamped text.
@@ -240,7 +240,7 @@ Partial Friend Class CondSet
 			' as 5.6; -0.05 becomes -0.1.
 			paramdec = 10
 			
-			SetValue_F = Val(s)
+			SetValue_F = CSng(s)
 			'小数点位置を固定
 			SetValue_F = SetValue_F * paramdec
 			SetValue_F = Math.Floor(SetValue_F)
@@ -306,7 +306,7 @@ Partial Friend Class CondSet
 			
 			paramdec = 10
 			
-			SetValue_F = Val(s)
+			SetValue_F = CSng(s)
 			'小数点位置を固定
 			SetValue_F = SetValue_F * paramdec
 			SetValue_F = Math.Floor(SetValue_F)
@@ -372,7 +372,7 @@ Partial Friend Class CondSet
 			
 			paramdec = 10
 			
-			SetValue_F = Val(s)
+			SetValue_F = CSng(s)
 			'小数点位置を固定
 			SetValue_F = SetValue_F * paramdec
 			SetValue_F = Math.Floor(SetValue_F)
@@ -438,7 +438,7 @@ Partial Friend Class CondSet
 			
 			paramdec = 10
 			
-			SetValue_F = Val(s)
+			SetValue_F = CSng(s)
 			'小数点位置を固定
 			SetValue_F = SetValue_F * paramdec
 			SetValue_F = Math.Floor(SetValue_F)
@@ -504,7 +504,7 @@ Partial Friend Class CondSet
 			
 			paramdec = 10
 			
-			SetValue_F = Val(s)
+			SetValue_F = CSng(s)
 			'小数点位置を固定
 			SetValue_F = SetValue_F * paramdec
 			SetValue_F = Math.Floor(SetValue_F)
@@ -570,7 +570,7 @@ Partial Friend Class CondSet
 			
 			paramdec = 10
 			
-			SetValue_F = Val(s)
+			SetValue_F = CSng(s)
 			'小数点位置を固定
 			SetValue_F = SetValue_F * paramdec
 			SetValue_F = Math.Floor(SetValue_F)
@@ -635,7 +635,7 @@ Partial Friend Class CondSet
 			
 			paramdec = 10
 			
-			SetValue_F = Val(s)
+			SetValue_F = CSng(s)
 			'小数点位置を固定
 			SetValue_F = SetValue_F * paramdec
 			SetValue_F = Math.Floor(SetValue_F)
@@ -701,7 +701,7 @@ Partial Friend Class CondSet
 			
 			paramdec = 10
 			
-			SetValue_F = Val(s)
+			SetValue_F = CSng(s)
 			'小数点位置を固定
 			SetValue_F = SetValue_F * paramdec
 			SetValue_F = Math.Floor(SetValue_F)
@@ -767,7 +767,7 @@ Partial Friend Class CondSet
 			
 			paramdec = 10
 			
-			SetValue_F = Val(s)
+			SetValue_F = CSng(s)
 			'小数点位置を固定
 			SetValue_F = SetValue_F * paramdec
 			SetValue_F = Math.Floor(SetValue_F)
@@ -833,7 +833,7 @@ Partial Friend Class CondSet
 			
 			paramdec = 10
 			
-			SetValue_F = Val(s)
+			SetValue_F = CSng(s)
 			'小数点位置を固定
 			SetValue_F = SetValue_F * paramdec
 			SetValue_F = Math.Floor(SetValue_F)
@@ -899,7 +899,7 @@ Partial Friend Class CondSet
 			
 			paramdec = 10
 			
-			SetValue_F = Val(s)
+			SetValue_F = CSng(s)
 			'小数点位置を固定
 			SetValue_F = SetValue_F * paramdec
 			SetValue_F = Math.Floor(SetValue_F)
@@ -964,7 +964,7 @@ Partial Friend Class CondSet
 			
 			paramdec = 10
 			
-			SetValue_F = Val(s)
+			SetValue_F = CSng(s)
 			'小数点位置を固定
 			SetValue_F = SetValue_F * paramdec
 			SetValue_F = Math.Floor(SetValue_F)
