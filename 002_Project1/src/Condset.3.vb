@@ -66,6 +66,7 @@ Partial Friend Class CondSet
 
             flag = False
 
+            ReDim allselectatusa(ATUCombo.Items.Count - 1)
             For cntr = 0 To ATUCombo.Items.Count - 1
                 allselectatusa(cntr) = ATUCombo.Items.Item(cntr)
             Next
