@@ -101,9 +101,9 @@ Friend Partial Class CopyCond
         For I = 0 To AtuCount - 1
 
 
-            ' AtuCopy items were made with CStr of these same values, so the text converts back
-            ' and matches. If nothing matches, EiCopyTickID keeps its previous value.
-            If AtuCopy.Text = AtuNameList(I) Then
+            ' AtuCopy items were made with CStr of these same values, so the text matches CStr
+            ' of the value. If nothing matches, EiCopyTickID keeps its previous value.
+            If AtuCopy.Text = CStr(AtuNameList(I)) Then
 
                 EiCopyTickID = AtuCodeList(I)
 
@@ -259,6 +259,9 @@ Friend Partial Class CopyCond
             End If
         Next tNo
 
+        AtuCopy.SelectedIndex = -1
+        OkBtn.Enabled = False
+
         ' Focus moves to the thickness list only if at least one free thickness was offered.
         If SetData <> 0 Then AtuCopy.Focus()
         ' ------- A001 -----------------
@@ -270,7 +273,7 @@ Friend Partial Class CopyCond
         Dim Idx As Integer
         Dim AtuCode As Integer
 
-        Dim tbCondSet(18) As Short
+        Dim tbCondSet(21) As Short
         Dim tbSpeed(20) As Single
         Dim tbMtal(4) As Boolean
         Dim SetRow As Short
@@ -414,7 +417,7 @@ Friend Partial Class CopyCond
         CondSet.grdCondSet.Item(0, SetRow).Value = CStr(tbCondSet(0))    ' 材質
         CondSet.grdCondSet.Item(1, SetRow).Value = CStr(tbCondSet(1))    ' 厚さ
         CondSet.grdCondSet.Item(2, SetRow).Value = CStr(tbCondSet(2))    ' 条件番号
-        CondSet.grdCondSet.Item(3, SetRow).Value = CStr(tbSpeed(2))   ' 切削速度
+        CondSet.grdCondSet.Item(3, SetRow).Value = CStr(tbSpeed(0))   ' 切削速度
         CondSet.grdCondSet.Item(4, SetRow).Value = CStr(tbSpeed(1))   ' 内外周速度
         CondSet.grdCondSet.Item(5, SetRow).Value = CStr(tbCondSet(3))   ' 内外周比率
 
@@ -460,10 +463,10 @@ Friend Partial Class CopyCond
 
         CondSet.grdCondSet.Item(40, SetRow).Value = CStr(tbSpeed(19))  '回転度数
 
-        CondSet.grdCondSet.Item(41, SetRow).Value = CStr(tbCondSet(27))  '回転方向
+        CondSet.grdCondSet.Item(41, SetRow).Value = CStr(tbCondSet(17))  '回転方向
 
 
-        CondSet.grdCondSet.CurrentCell = CondSet.grdCondSet(CondSet.grdCondSet.Columns.Count, SetRow)
+        CondSet.grdCondSet.CurrentCell = CondSet.grdCondSet(CondSet.grdCondSet.Columns.Count - 1, SetRow)
 
 
         ' ---- A001 -----------
@@ -522,21 +525,21 @@ Friend Partial Class CopyCond
             tbDown(Y) = Val(CondSet.grdJoken.CurrentCell.Value)    'DOWN量
 
             CondSet.grdJoken.CurrentCell = CondSet.grdJoken(7, i)
-            tbDown(Y) = CShort(CondSet.grdJoken.CurrentCell.Value)
+            tbCutDir(Y) = CShort(CondSet.grdJoken.CurrentCell.Value)
 
 
             CondSet.grdJoken.CurrentCell = CondSet.grdJoken(8, i)
-            tbDown(Y) = Val(CondSet.grdJoken.CurrentCell.Value)    'UPパルス幅
+            tbRpm(Y) = Val(CondSet.grdJoken.CurrentCell.Value)    'UPパルス幅
 
             CondSet.grdJoken.CurrentCell = CondSet.grdJoken(9, i)
-            tbDown(Y) = CShort(CondSet.grdJoken.CurrentCell.Value)
+            tbZSpped(Y) = CShort(CondSet.grdJoken.CurrentCell.Value)
 
 
             CondSet.grdJoken.CurrentCell = CondSet.grdJoken(10, i)
-            tbDown(Y) = CShort(CondSet.grdJoken.CurrentCell.Value)
+            tbVuncut(Y) = CShort(CondSet.grdJoken.CurrentCell.Value)
 
             CondSet.grdJoken.CurrentCell = CondSet.grdJoken(11, i)
-            tbDown(Y) = CShort(CondSet.grdJoken.CurrentCell.Value)
+            tbVOffset(Y) = CShort(CondSet.grdJoken.CurrentCell.Value)
 
             Y = Y + 1
 
