@@ -7,6 +7,7 @@ Friend Class CutArea
 	Inherits System.Windows.Forms.Form
 	Dim fPenDown As Boolean
 	Dim MoveFlag As Boolean
+	Dim fMoveFailed As Boolean
 
 	Private Sub AllAreaCmd_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles AllAreaCmd.Click
 		' Every head action starts with FirstCheck; on False the dialog closes instead.
@@ -65,7 +66,7 @@ Friend Class CutArea
 		If MoveFlag = True Then
 			If Not PlotCtrl(CFGFileData.Command.ENDCommand) Then
                 EobjSetProp.PlotFlag = False : _
-                Me.Close()
+                Me.Close() : Exit Sub
 			End If
 			If EfPlotterInitComp Then Call PlotAfter()
 		End If
@@ -163,8 +164,9 @@ Friend Class CutArea
         Dim lRet As Boolean
         Dim bChange As Boolean
         lRet = False
-        ' StartBlowerON is cleared so PlotPrep runs with it off; bChange puts it back once
-        ' preparation succeeds.
+        fMoveFailed = False
+        ' StartBlowerON is cleared so PlotPrep runs with it off; bChange puts it back whether or
+        ' not preparation succeeds.
         If INIFileData.OutputSetting.StartBlowerON Then
             bChange = True
             INIFileData.OutputSetting.StartBlowerON = False
@@ -174,6 +176,7 @@ Friend Class CutArea
 
         If Not EfPlotterInitComp Then
             If Not PlotPrep() Then
+                If bChange Then INIFileData.OutputSetting.StartBlowerON = True
                 EobjSetProp.PlotFlag = False : _
                 Me.Close() : GoTo FirstCheck
             End If
@@ -208,10 +211,12 @@ FirstCheck:
 	''' Moves first and lowers the pen only afterwards, so the pen comes down at the target point.
 	''' </summary>
 	Private Sub PenMove(ByRef movex As Single, ByRef movey As Single)
+		If fMoveFailed Then Exit Sub
 		Call MakeMoveRectStr(movex, movey, 1)
 		If Not PlotCtrl(EsComBuf) Then
+            fMoveFailed = True
             EobjSetProp.PlotFlag = False : _
-            Me.Close()
+            Me.Close() : Exit Sub
 		End If
 		If fPenDown Then
 			If Not PlotCtrl(CFGFileData.Command.PENDOWN) Then
