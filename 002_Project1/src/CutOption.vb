@@ -331,6 +331,11 @@ Friend Class CutOption
         ' CutTimes has MaxLength 2, so at most two characters reach CByte. A negative entry
         ' overflows Byte and ends in the generic error message.
         EobjSetProp.PlusCutTimes = CByte(CutTimes.Text)
+        If Errflag = True Then
+            CutTimes.Focus()
+            CutTimes.SelectAll()
+            Exit Sub
+        End If
         Etmemory(Eizumenid).PlusCutTimes = EobjSetProp.PlusCutTimes
 
         EobjSetProp.MinimumDiameter = CSng(Val(MinDiameter.Text) * 10 / 10)    'R1の時の直径
@@ -445,7 +450,7 @@ CutOptionCommand2Error:
                 Option8.Checked = True
                 EndPositionValue = 5
             Case Else
-                Option5.Checked = True
+                Option7.Checked = True
                 EndPositionValue = 4
                 EobjSetProp.Endx = 100
                 EobjSetProp.Endy = 100
