@@ -143,9 +143,11 @@ Public Class CutPreviewDialog
         PlayButton_PictureBox.Image = My.Resources.CutPreviewDlg_kCPStartIcon
 
         '　VCutサンプル線を描画します
-        PaintVCutSamplePicture(1)
-        PaintVCutSamplePicture(2)
-        PaintVCutSamplePicture(3)
+        If VCutLine_CheckBox.Checked = True Then
+            PaintVCutSamplePicture(1)
+            PaintVCutSamplePicture(2)
+            PaintVCutSamplePicture(3)
+        End If
 
         'CUTプレビューのデータを読み込みます
         '///プレビューピクチャーのサイズを設定します
@@ -641,7 +643,11 @@ Public Class CutPreviewDialog
         setFont.Dispose()
         g.Dispose()
 
+        Dim oldPicture As Image = Preview_PictureBox.Image
         Preview_PictureBox.Image = previewPicture
+        If oldPicture IsNot Nothing Then
+            oldPicture.Dispose()
+        End If
     End Sub
     ''//////////////////////////////////////////////////////////////////////////////////////////
     ''　機能：サンプルVCut線を作成する
