@@ -82,6 +82,7 @@ Friend Class DBPRINT
 		If Not Short.TryParse(RangeStart.Text, iStartPage) Then Return
 		If Not Short.TryParse(RangeEnd.Text, iEndPage) Then Return
 L0: 
+		On Error GoTo 0
 		'内容：条件設定一覧
 		Dim sOutput As String
         sOutput = My.Resources.str0437
@@ -174,6 +175,7 @@ L0:
 		' from its content. The template must leave the table, body and html open, because the
 		' closing tags are written at the end. File number 1 stays in use until FileClose(1).
 		FileOpen(1, sFile2, OpenMode.Append)
+		Try
 		
 		'条件設定一覧
 		RowCountZAI = CondSet.grdZAI.Rows.Count
@@ -359,7 +361,9 @@ L0:
 		
 		aPrintdata = Endflame
 		PrintLine(1, aPrintdata)
+		Finally
 		FileClose(1)
+		End Try
 		' Show command 1 opens the page in a normal window. The call returns without waiting for
 		' the viewer.
 		ShellExecute(IntPtr.Zero, "open", sFile2, 0, My.Application.Info.DirectoryPath, 1)
@@ -399,6 +403,7 @@ L0:
 		'コピー
 		FileCopy(sFile, sFile2)
 		FileOpen(1, sFile2, OpenMode.Append)
+		Try
 		
 		'条件設定一覧
 		RowCountZAI = CondSet.grdCondSet.Rows.Count
@@ -501,7 +506,9 @@ L0:
 		
 		aPrintdata = "</table>" & vbCrLf & "</body>" & vbCrLf & "</html>"
 		PrintLine(1, aPrintdata)
+		Finally
 		FileClose(1)
+		End Try
 		ShellExecute(IntPtr.Zero, "open", sFile2, 0, My.Application.Info.DirectoryPath, 1)
 	End Sub
 End Class
