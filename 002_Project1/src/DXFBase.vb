@@ -328,6 +328,7 @@ ReadError:
         ' path.
         Do
             ReDim DXFreadL(0)
+            DXFReadLayerList.Clear()
             FileNum = FreeFile()
             FileOpen(FileNum, fname, OpenMode.Input)
             'ファイル形式の判定
@@ -492,6 +493,7 @@ dxfreaderror:
         ReDim Elename(0)
         Elename(0).Elebuff = New DataElement(0) {}
         If IsNothing(Elename(0).Elebuff(0).Reserve) Then Elename(0).Elebuff(0).Initialize()
+        DXFReadLayerList.Clear()
 
         BlockShapeID = 0
         Mmove.Buffcount = 0
