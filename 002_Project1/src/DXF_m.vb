@@ -146,12 +146,12 @@ MLOOP1:
         buf = ""
     Loop
     DotDxfRead = True
-' Any error also lands here, so whatever was written up to that point is copied over the source
-' file.
+' Any error also lands here, and the source file is replaced only when the whole copy
+' succeeded.
 Readok:
     FileClose(FileNum)
     FileClose(objFile2)
-    FileCopy(w_pAth, FileName)
+    If DotDxfRead Then FileCopy(w_pAth, FileName)
     Kill(w_pAth)
     '
 End Function
@@ -209,7 +209,7 @@ MLOOP1:
 Readok:
     FileClose(FileNum)
     FileClose(objFile2)
-    FileCopy(w_pAth, FileName)
+    If AshuDxfRead Then FileCopy(w_pAth, FileName)
     Kill(w_pAth)
     '
 End Function

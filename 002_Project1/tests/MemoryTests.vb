@@ -233,4 +233,15 @@ Public Class MemoryTests
         Next
         Assert.Equal("AAAABBCCC", String.Concat(names))
     End Sub
+
+    <Fact>
+    Public Sub AshuDxfRead_LeavesTheFileAsItWasWhenALineCannotBeRead()
+        ' The third line should be a group code; the copy stops there and must not replace the file.
+        Dim f = Path.GetTempFileName()
+        Dim text = String.Join(vbCrLf, {"   0", "SECTION", "   x", "ENTITIES", "   0", "ENDSEC", "   0", "EOF"}) & vbCrLf
+        File.WriteAllText(f, text)
+        Assert.False(DXF_m.AshuDxfRead(f))
+        Assert.Equal(text, File.ReadAllText(f))
+        File.Delete(f)
+    End Sub
 End Class
