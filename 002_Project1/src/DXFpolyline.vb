@@ -353,7 +353,7 @@ Friend Class DXFpolyline
                         End If
                     End If
                 Loop
-                If Polyflag = 1 Then
+                If (Polyflag And 1) = 1 Then
                     px2 = startx
                     py2 = starty
                     ' This reads one line past the last vertex. If it is not group 42, overflg is

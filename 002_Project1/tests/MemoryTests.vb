@@ -235,6 +235,17 @@ Public Class MemoryTests
     End Sub
 
     <Fact>
+    Public Sub ClosedLwPolylineWithLinetypeGenerationFlag_IsReadClosed()
+        ' Flag 129 is closed (1) plus linetype generation (128): four sides, the last back to the start.
+        Dim f = Path.GetTempFileName()
+        File.WriteAllText(f, String.Join(vbCrLf, ("0 SECTION 2 ENTITIES 0 LWPOLYLINE 8 A 90 4 70 129 " &
+            "10 10 20 10 10 40 20 10 10 40 20 30 10 10 20 30 0 ENDSEC 0 EOF").Split(" "c)) & vbCrLf)
+        Assert.True((New DXFBase).dxfreadOld(f))
+        File.Delete(f)
+        Assert.Equal(4, DXF_m.iReadcount)
+    End Sub
+
+    <Fact>
     Public Sub AshuDxfRead_LeavesTheFileAsItWasWhenALineCannotBeRead()
         ' The third line should be a group code; the copy stops there and must not replace the file.
         Dim f = Path.GetTempFileName()
