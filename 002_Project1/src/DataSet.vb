@@ -59,11 +59,13 @@ Friend Class DataSet
             End If
         End If
 
-        ' This runs in every mode, including rotation. Text2 is hidden there but still holds "0"
-        ' from Load, so Single.Parse succeeds.
-        INIFileData.Other.OffsetSaveFlag = OFFSETCheck.CheckState
-        INIFileData.Other.OffsetSaveX = Single.Parse(Text1.Text)
-        INIFileData.Other.OffsetSaveY = Single.Parse(Text2.Text)
+        ' This runs only where Load showed the offset-save option and loaded it from settings
+        ' (outside mode "K"; the edit above has already cleared EditMode).
+        If OFFSETCheck.Visible Then
+            INIFileData.Other.OffsetSaveFlag = OFFSETCheck.CheckState
+            INIFileData.Other.OffsetSaveX = Single.Parse(Text1.Text)
+            INIFileData.Other.OffsetSaveY = Single.Parse(Text2.Text)
+        End If
 
         If LayerDialogOpen_DXFView Then 'ﾚｲﾔﾀﾞｲｱﾛｸﾞからDXFViewDialog表示要求の場合
             LayerDialogOpen_DXFView_PosSet = True

@@ -143,4 +143,22 @@ Public Class MenuEditTests
         main.past_edit_menu.PerformClick()
         Assert.Equal(5, Lines().Count)
     End Sub
+
+    <Fact>
+    Public Sub RotateByTypedAngle_KeepsTheSavedOffset()
+        M_main.INIFileData.Other.OffsetSaveFlag = True
+        M_main.INIFileData.Other.OffsetSaveX = 7
+        M_main.INIFileData.Other.OffsetSaveY = 8
+        main.rotate_move_edit_menu.PerformClick()
+        Click(0, 0)                 ' base point; the angle is then typed in the coordinate dialog
+        SettingsTests.RunDialog(Sub() Edit_m.E_DataEdit.ParamSet(),
+            SettingsTests.OnTop(Of DataSet)(Sub(d)
+                                                d.Text1.Text = "90"
+                                                d.Command1.PerformClick()
+                                            End Sub))
+        Near(50, Lines().Max(Function(l) l(3)))   ' (30,0)-(50,0) turned to (0,30)-(0,50)
+        Assert.True(M_main.INIFileData.Other.OffsetSaveFlag)
+        Assert.Equal(7.0F, M_main.INIFileData.Other.OffsetSaveX)
+        Assert.Equal(8.0F, M_main.INIFileData.Other.OffsetSaveY)
+    End Sub
 End Class
