@@ -174,7 +174,10 @@ Friend Class Draw1
         ' the text unchanged.
         EDrawObjGraphic.ScaleTransform(((lpLogFont.lfWidth * 2) / lpLogFont.lfHeight), 1)
 
-		EDrawObjGraphic.DrawString(M_main.DxfText(iNo).McamText, pTextFont, New System.Drawing.SolidBrush(ptmpTextColor), 0, 0, TextFormat)
+		Dim pTextBrush As New System.Drawing.SolidBrush(ptmpTextColor)
+		EDrawObjGraphic.DrawString(M_main.DxfText(iNo).McamText, pTextFont, pTextBrush, 0, 0, TextFormat)
+		pTextBrush.Dispose()
+		TextFormat.Dispose()
 
         pTextFont.Dispose()
         ' Restores the transform saved at entry so that later elements are unaffected.
@@ -336,7 +339,8 @@ Friend Class Draw1
         ' Mirrors X about Shoseix, x' = Shoseix - x. With Shoseix 100, a point at 30 moves to 70.
         ' Y is unchanged.
         sx = sx * (-1) + Shoseix
-        X = X * (-1) + Shoseix
+        If (itype <> 4) And (itype <> 7) Then X = X * (-1) + Shoseix
+        If itype = 2 Then Iangle = -Iangle
         D_select()
         E_FirstAdress = Databuff1.Lpafter
     End Sub
@@ -616,7 +620,7 @@ L0:
 			dX = sx - X : dY = sy - Y : If dX = 0 Then
 
 				If (sx < 0 Or sx > DrawScaleWidth + 1) Then
-					Exit Sub
+					GoTo L0
 				End If
 				If sy < 0 Then
 					sy = -1
@@ -630,7 +634,7 @@ L0:
 				End If
 			ElseIf dY = 0 Then
 				If (sy < 0 Or sy > DrawScaleHeight + 1) Then
-					Exit Sub
+					GoTo L0
 				End If
 				If sx < 0 Then
 					sx = -1
@@ -649,22 +653,22 @@ L0:
 				dK = dY / dX
 				dc = sy - dK * sx
 				If sx < 0 Then
-					If X < 0 Then Exit Sub
+					If X < 0 Then GoTo L0
 					If sx < sy Then
 						sx = -1
 						sy = CSng(dK * sx + dc)
 					Else
-						If Y < 0 Then Exit Sub
+						If Y < 0 Then GoTo L0
 						sy = -1
 						sx = CSng((sy - dc) / dK)
 					End If
 				ElseIf sx > DrawScaleWidth Then
-					If X > DrawScaleWidth Then Exit Sub
+					If X > DrawScaleWidth Then GoTo L0
 					If sx - DrawScaleWidth > sy - DrawScaleHeight Then
 						sx = DrawScaleWidth + 1
 						sy = CSng(dK * sx + dc)
 					Else
-						If Y > DrawScaleWidth Then Exit Sub
+						If Y > DrawScaleWidth Then GoTo L0
 						sy = DrawScaleHeight + 1
 						sx = CSng((sy - dc) / dK)
 					End If
@@ -689,11 +693,11 @@ L0:
 				End If
 
 				If sy < 0 Then
-					If Y < 0 Then Exit Sub
+					If Y < 0 Then GoTo L0
 					sy = -1
 					sx = CSng((sy - dc) / dK)
 				ElseIf sy > DrawScaleHeight Then
-					If Y > DrawScaleHeight Then Exit Sub
+					If Y > DrawScaleHeight Then GoTo L0
 					sy = DrawScaleHeight + 1
 					sx = CSng((sy - dc) / dK)
 				End If
@@ -771,6 +775,7 @@ L0:
                 EDrawObjGraphic.DrawLine(pPenObj, CSng(ToPixelsX(BstartX, ScaleMode.Millimeters)), CSng(ToPixelsY(BStartY, ScaleMode.Millimeters)), CSng(ToPixelsX(BEndx, ScaleMode.Millimeters)), CSng(ToPixelsY(BendY, ScaleMode.Millimeters)))
             Next
 
+            pPenObj.Dispose()
         Else
             ReDim ST(Point)
             ReDim SPy(Point)
