@@ -1140,7 +1140,7 @@ Friend Class DxfSection
         Databuff1.X2 = CSng(splinePoints(0).X)
         Databuff1.Y2 = CSng(splinePoints(0).Y)
         Databuff1.uiType = 6
-        Databuff1.angle = splinePointCounter
+        Databuff1.angle = splinePointCounter - 1
         Databuff1.TextIndex = 0
         Movememory()
 
@@ -1162,7 +1162,7 @@ Friend Class DxfSection
         Databuff1.Y2 = CSng(splinePoints(splinePointCounter - 1).Y)
         Databuff1.uiType = 6
         Databuff1.TextIndex = 0
-        Databuff1.angle = splinePointCounter
+        Databuff1.angle = splinePointCounter - 1
 
         Movememory()
 
@@ -1649,7 +1649,7 @@ Friend Class DxfSection
 
                 For textpoint = 1 To count
                     textpoint2 = InStr(textpoint, NowText, " ", CompareMethod.Text)
-                    If textpoint2 Then
+                    If textpoint2 = textpoint Then
                         Paa = Paa + 1
                     End If
                 Next textpoint
@@ -1690,7 +1690,7 @@ Friend Class DxfSection
 
                     End Select
 
-                    DxfText(TextCount).McamText = str1 & Right(DxfText(TextCount).McamText, count - 3)
+                    DxfText(TextCount).McamText = str1 & Right(DxfText(TextCount).McamText, Math.Max(count - 3, 0))
                 End If
 
                 Databuff1.angle = textwidth
@@ -1825,7 +1825,7 @@ Friend Class DxfSection
 
                     End Select
 
-                    DxfText(TextCount).McamText = str1 & Right(DxfText(TextCount).McamText, count - 3)
+                    DxfText(TextCount).McamText = str1 & Right(DxfText(TextCount).McamText, Math.Max(count - 3, 0))
                 End If
                 Databuff1.angle = _textwidth
                 Databuff1.TextIndex = CShort(TextCount)

@@ -255,4 +255,20 @@ Public Class MemoryTests
         Assert.Equal(text, File.ReadAllText(f))
         File.Delete(f)
     End Sub
+
+    <Fact>
+    Public Sub R12TextOfAPercentSign_IsReadWithTheDrawing()
+        Dim f = Path.GetTempFileName()
+        File.WriteAllText(f, String.Join(vbCrLf, ("0 SECTION 2 HEADER 9 $ACADVER 1 AC1009 0 ENDSEC 0 SECTION 2 ENTITIES " &
+            "0 TEXT 8 A 10 10 20 20 30 0 40 5 1 % 0 LINE 8 A 10 10 20 10 30 0 11 40 21 10 31 0 0 ENDSEC 0 EOF").Split(" "c)) & vbCrLf)
+        DXF_m.NextData = True       ' a failed read then returns False without its message box
+        Try
+            Assert.True((New DXFBase).dxfreadOld(f))
+        Finally
+            DXF_m.NextData = False
+            File.Delete(f)
+        End Try
+        Assert.Equal(2, DXF_m.iReadcount)
+        Assert.Contains(M_main.DxfText, Function(t) t.McamText = "%")
+    End Sub
 End Class
