@@ -78,7 +78,7 @@ Module EditCutPreviewData
 
         ''' 초기화 및 플로터 파일 매그네스 변환 진행
         MgExCLInitializeCutPreviewData()
-        ImportPlotToMIFCutPreview(strReadFilePath)
+        If Not ImportPlotToMIFCutPreview(strReadFilePath) Then Exit Function
         MgExCLConvertToBezierArt()
 
         ''' plt 파일에 matrix가 포함된 경우 전달된 값을 사용하므로 바로 사용
