@@ -123,9 +123,11 @@ Friend Class EditData
         TextCurX = (Kx - jele3(Eizumenid).Kitenx) * SsRitu
         TextCurY = ((VB6.FromPixelsY(EDrawObj.ClientRectangle.Height, VB6.ScaleMode.Millimeters) - Ky) - jele3(Eizumenid).Kiteny) * SsRitu
         ' TextData must have Gyoukount + 1 entries.
+        Dim Brush1 As New SolidBrush(EDrawObj.ForeColor)
         For i = 0 To EDrawObj.Gyoukount
-            EDrawObjGraphic.DrawString(TextData(i), Font1, New SolidBrush(EDrawObj.ForeColor), 0, VB6.ToPixelsY((lpLogFont.lfHeight * 0.3527777F) * i, VB6.ScaleMode.Millimeters))
+            EDrawObjGraphic.DrawString(TextData(i), Font1, Brush1, 0, VB6.ToPixelsY((lpLogFont.lfHeight * 0.3527777F) * i, VB6.ScaleMode.Millimeters))
         Next
+        Brush1.Dispose()
         Font1.Dispose()
         EDrawObjGraphic.ResetTransform()
         EDrawObj.ForeColor = Oldcolor
@@ -192,6 +194,16 @@ Friend Class EditData
                     End If
                     ' SeekData_Memory fills M_Hdc/G_Hdc from the one-group selection that
                     ' InOutData receives.
+                    If Not M_Hdc.Equals(IntPtr.Zero) Then
+                        GlobalUnlock(M_Hdc)
+                        GlobalFree(M_Hdc)
+                        M_Hdc = IntPtr.Zero
+                    End If
+                    If Not G_Hdc.Equals(IntPtr.Zero) Then
+                        GlobalUnlock(G_Hdc)
+                        GlobalFree(G_Hdc)
+                        G_Hdc = IntPtr.Zero
+                    End If
                     If Not SeekData_Memory() Then Exit Sub
                     InOutData(Etmemory(Eizumenid), M_Hdc, G_Hdc, SeekCount, SeekCountGroup)
                     i = i + 1
@@ -960,10 +972,11 @@ ErrorLine:
         EDrawObjGraphic.RotateTransform((-lpLogFont.lfEscapement) / 10)
         EDrawObjGraphic.ScaleTransform(CType((lpLogFont.lfWidth * 2 / lpLogFont.lfHeight), Single), 1)
         EDrawObj.ForeColor = ColorTranslator.FromOle(&HFFFFFF)
+        Dim Brush1 As New SolidBrush(EDrawObj.ForeColor)
 
         ' Erases the previous preview by drawing all current lines in white.
         For i = 0 To EDrawObj.Gyoukount
-            EDrawObjGraphic.DrawString(TextData(i), Font1, New SolidBrush(EDrawObj.ForeColor), 0, VB6.ToPixelsY(Kx * 0.3527777F * i, VB6.ScaleMode.Millimeters))
+            EDrawObjGraphic.DrawString(TextData(i), Font1, Brush1, 0, VB6.ToPixelsY(Kx * 0.3527777F * i, VB6.ScaleMode.Millimeters))
         Next
 
 
@@ -974,10 +987,12 @@ ErrorLine:
 
         ' Redraws every line, including the one being typed, in the comment layer colour.
         EDrawObj.ForeColor = ColorTranslator.FromOle(INIFileData.Other.CommentLayerColor)
+        Brush1.Color = EDrawObj.ForeColor
         For i = 0 To EDrawObj.Gyoukount
-            EDrawObjGraphic.DrawString(TextData(i), Font1, New SolidBrush(EDrawObj.ForeColor), 0, VB6.ToPixelsY(Kx * 0.3527777F * i, VB6.ScaleMode.Millimeters))
+            EDrawObjGraphic.DrawString(TextData(i), Font1, Brush1, 0, VB6.ToPixelsY(Kx * 0.3527777F * i, VB6.ScaleMode.Millimeters))
         Next
 
+        Brush1.Dispose()
         Font1.Dispose()
         EDrawObjGraphic.ResetTransform()
         Exit Sub
@@ -2007,14 +2022,13 @@ ErrorLine:
     End Sub
 
     ''' <summary>
-    ''' The Single difference becomes a Short. Differences under 0.5 become 0 and count as equal. A
-    ''' difference beyond the Short range raises an overflow.
+    ''' Orders by startX, then by endX when startX values are equal.
     ''' </summary>
     Public Function CompareStartX(ByVal x1 As EleXpositionAddress, ByVal x2 As EleXpositionAddress) As Short
-        If x1.startX - x2.startX = 0 Then
-            Return x1.endX - x2.endX
+        If x1.startX = x2.startX Then
+            Return x1.endX.CompareTo(x2.endX)
         Else
-            Return x1.startX - x2.startX
+            Return x1.startX.CompareTo(x2.startX)
         End If
     End Function
 
