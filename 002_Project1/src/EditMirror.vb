@@ -64,6 +64,8 @@ Friend Class EditMirror
         ' Each element of a selected shape is flipped across that shape's bounds, written back and
         ' drawn again.
         For i = 1 To UBound(SeekCatchdata)
+            E_Groupdata.OfsetX = 0
+            E_Groupdata.OfsetY = 0
             GetMim2(E_Mindata, SeekCatchdata(i))
             mc = E_Mindata.uiCount
             lp = E_Mindata.Lpstart
