@@ -615,7 +615,7 @@ ResetSelect:
         Y_Grid = jele3(Eizumenid).G_SpanY / SsRitu
         ' Spacing under 5 screen millimetres draws nothing. This check comes after the Refresh
         ' above.
-        If X_Grid < 5 Or Y_Grid < 5 Then Exit Sub
+        If X_Grid < 5 Or Y_Grid < 5 Then GoTo GridError
         '余白を計算
         I_X1 = jele3(Eizumenid).Kitenx - Int(jele3(Eizumenid).Kitenx / X_Grid) * X_Grid
         I_Y1 = jele3(Eizumenid).Kiteny - Int(jele3(Eizumenid).Kiteny / Y_Grid) * Y_Grid
@@ -649,6 +649,7 @@ ResetSelect:
         UNewfig(Eizumenid).LineBox.Refresh()
 ' Any drawing error ends the routine without a message.
 GridError:
+        GridBlack.Dispose()
     End Sub
 
     ''' <summary>
@@ -2375,7 +2376,8 @@ pastDataError:
         Dim X_Max1 As Double        '１．カーソル原点座標Ｘ＝ｓｒｃＹ＝Ｙ
         Dim Y_Max1 As Double
         Dim Y_Max2 As Double
-        Dim cenG As System.Drawing.Graphics
+        Dim cenG As System.Drawing.Graphics = Nothing
+        Dim boxPen As System.Drawing.Pen = Nothing
         '処理
         '------------------------------------------------------------------------
         On Error GoTo BoxError
@@ -2408,13 +2410,14 @@ pastDataError:
             End If
             I_Min_X = jele3(Eizumenid).Kitenx
             K_Y1 = Y_Max2 - jele3(Eizumenid).Kiteny
+            boxPen = New System.Drawing.Pen(ColorTranslator.FromOle(CrlKin))
 
             ' WK_Flag 1 draws a circle whose diameter is the frame width. The frame height is not
             ' used.
             If jele3(Eizumenid).WK_Flag = 1 Then
                 'WK_Flag=１は用紙サイズ枠
                 '１．円として描画
-                cenG.DrawEllipse(New System.Drawing.Pen(ColorTranslator.FromOle(CrlKin)), CType(VB6Compatibility.ToPixelsX(I_Min_X, VB6Compatibility.ScaleMode.Millimeters), Single), CType(VB6Compatibility.ToPixelsY(K_Y1 - I_Wide, VB6Compatibility.ScaleMode.Millimeters), Single), CType(VB6Compatibility.ToPixelsX(I_Wide, VB6Compatibility.ScaleMode.Millimeters), Single), CType(VB6Compatibility.ToPixelsY(I_Wide, VB6Compatibility.ScaleMode.Millimeters), Single))
+                cenG.DrawEllipse(boxPen, CType(VB6Compatibility.ToPixelsX(I_Min_X, VB6Compatibility.ScaleMode.Millimeters), Single), CType(VB6Compatibility.ToPixelsY(K_Y1 - I_Wide, VB6Compatibility.ScaleMode.Millimeters), Single), CType(VB6Compatibility.ToPixelsX(I_Wide, VB6Compatibility.ScaleMode.Millimeters), Single), CType(VB6Compatibility.ToPixelsY(I_Wide, VB6Compatibility.ScaleMode.Millimeters), Single))
 
 
             Else
@@ -2464,13 +2467,16 @@ pastDataError:
                     WKWidey = I_High
 
                 End If
-                cenG.DrawRectangle(New System.Drawing.Pen(ColorTranslator.FromOle(CrlKin)), CType(VB6Compatibility.ToPixelsX(WKMinx, VB6Compatibility.ScaleMode.Millimeters), Single), CType(VB6Compatibility.ToPixelsY(WKMiniy - WKWidey, VB6Compatibility.ScaleMode.Millimeters), Single), CType(VB6Compatibility.ToPixelsX(WKWideX, VB6Compatibility.ScaleMode.Millimeters), Single), CType(VB6Compatibility.ToPixelsY(WKWidey, VB6Compatibility.ScaleMode.Millimeters), Single))
+                cenG.DrawRectangle(boxPen, CType(VB6Compatibility.ToPixelsX(WKMinx, VB6Compatibility.ScaleMode.Millimeters), Single), CType(VB6Compatibility.ToPixelsY(WKMiniy - WKWidey, VB6Compatibility.ScaleMode.Millimeters), Single), CType(VB6Compatibility.ToPixelsX(WKWideX, VB6Compatibility.ScaleMode.Millimeters), Single), CType(VB6Compatibility.ToPixelsY(WKWidey, VB6Compatibility.ScaleMode.Millimeters), Single))
 
             End If
-            ' Errors before this line skip the Dispose.
+            ' Errors before this line leave the release to the lines after BoxError.
             cenG.Dispose()
+            cenG = Nothing
         End With
 BoxError:
+        If boxPen IsNot Nothing Then boxPen.Dispose()
+        If cenG IsNot Nothing Then cenG.Dispose()
     End Sub
 
     ''' <summary>
