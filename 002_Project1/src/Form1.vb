@@ -184,13 +184,15 @@ Friend Class Form1
             Dim RituGraphic As Graphics
             RituGraphic = Graphics.FromImage(EDrawObj.RituBox.Image)
             ' The indicator shows "G" when Grid_Ctl is on and "F" when it is off.
-            If (jele3(eizumenid).Grid_Ctl = True) Then
-                RituGraphic.Clear(EDrawObj.RituBox.BackColor)
-                RituGraphic.DrawString("G", EDrawObj.RituBox.Font, New SolidBrush(EDrawObj.RituBox.ForeColor), 0, 0)
-            Else
-                RituGraphic.Clear(EDrawObj.RituBox.BackColor)
-                RituGraphic.DrawString("F", EDrawObj.RituBox.Font, New SolidBrush(EDrawObj.RituBox.ForeColor), 0, 0)
-            End If
+            Using RituBrush As New SolidBrush(EDrawObj.RituBox.ForeColor)
+                If (jele3(eizumenid).Grid_Ctl = True) Then
+                    RituGraphic.Clear(EDrawObj.RituBox.BackColor)
+                    RituGraphic.DrawString("G", EDrawObj.RituBox.Font, RituBrush, 0, 0)
+                Else
+                    RituGraphic.Clear(EDrawObj.RituBox.BackColor)
+                    RituGraphic.DrawString("F", EDrawObj.RituBox.Font, RituBrush, 0, 0)
+                End If
+            End Using
             If (jele3(eizumenid).TomboInfoStruct.Tomboflag = True) Then
                 MDIForm1.Toolbar1.Items.Item("Tombo").ToolTipText = My.Resources.str1244
                 MDIForm1.tombo_recognition_menu.Text = My.Resources.str1244
