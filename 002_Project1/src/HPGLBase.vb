@@ -50,6 +50,7 @@ Class HPGLBase
         Do Until EOF(FileNum)
             tbuff = ""
             tbuff = InputString(FileNum, 256)
+            If EOF(FileNum) Then tbuff = tbuff & ";"
             ' Prepending the carried text lets a command split across two 256-character reads be
             ' parsed whole.
             savebuff = Nokori & tbuff

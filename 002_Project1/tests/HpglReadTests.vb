@@ -28,4 +28,27 @@ Public Class HpglReadTests
             debug_m.GlobalFree(debug_m.Etmemory(0).Som)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub LastCommandWithoutSemicolon_IsStillRead()
+        ReDim debug_m.Etmemory(0)
+        ReDim M_main.jele3(0)
+        debug_m.Eizumenid = 0
+        M_main.First_M_set(debug_m.GlobalAlloc(debug_m.GMEM_ZEROINIT, &H100000), &H100000)
+        DXF_m.iReadcount = 0
+        M_main.HPGLJIKKOU = True
+        DXF_m.NextData = True
+        Dim f = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(f, "IN;SP1;PU0,0;PD2000,0;PD2000,1200")
+        Try
+            Assert.True((New HPGLBase).hpglread(f))
+            ' The final PD, with no ";" after it, still ends the second line.
+            Assert.Equal(2, DXF_m.iReadcount)
+        Finally
+            DXF_m.NextData = False
+            M_main.HPGLJIKKOU = False
+            IO.File.Delete(f)
+            debug_m.GlobalFree(debug_m.Etmemory(0).Som)
+        End Try
+    End Sub
 End Class
