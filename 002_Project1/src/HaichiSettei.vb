@@ -416,7 +416,7 @@ syuryo:
 		For sum = 2 To MaxEleCount
 			' Each further row narrows the limit using its own OfsetX relative to row 1, so the
 			' smallest count over all rows wins.
-			HaikkkoCount = CInt((sWarkX + Spanx) / (buffXref + T_HaichiJouken(sum).OfsetX - T_HaichiJouken(1).OfsetX) - 0.499) '配列可能数（開始要素ｵﾌｾｯﾄ）
+			HaikkkoCount = CInt((sWarkX + Spanx - T_HaichiJouken(1).OfsetX) / (buffXref + T_HaichiJouken(sum).OfsetX - T_HaichiJouken(1).OfsetX + Spanx) - 0.499) '配列可能数（開始要素ｵﾌｾｯﾄ）
 			If CShort(buffXref + T_HaichiJouken(sum).OfsetX + ((buffXref + T_HaichiJouken(sum).OfsetX - T_HaichiJouken(1).OfsetX + Spanx) * (HaikkkoCount - 1))) > sWarkX Then
 				HaikkkoCount = HaikkkoCount - 1
 			End If
@@ -1335,7 +1335,7 @@ L17:
 		Else
 			If Not Short.TryParse(Tsuuryou.Text, Suuryou) Then
 				Tsuuryou.Text = CStr(0)
-				T_HaichiJouken(iLine_index).Kosuu = 0
+				Suuryou = 0
 				Exit Sub
 			End If
 		End If
