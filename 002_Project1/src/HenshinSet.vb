@@ -334,10 +334,11 @@ Friend Class HenshinSet
 		
 Trap_ERR: 
 		
-		' Only a type mismatch (error 13, text that CSng cannot read) is resumed. tmp keeps its
-		' earlier value and the iErr check right after reports it. Any other error, such as CShort
-		' overflow for an entry above 327.67, returns False with no message.
-		If Err.Number = 13 Then
+		' A type mismatch (error 13, text that CSng cannot read) or an overflow (error 6) is
+		' resumed, and tmp keeps its earlier value. After a CSng error the iErr check right after
+		' reports it. After a CShort overflow for an entry above 327.67, tmp stays above the limit
+		' and the range check reports it. Any other error returns False with no message.
+		If Err.Number = 13 Or Err.Number = 6 Then
 			iErr = True
 			Resume Next
 		End If
