@@ -127,7 +127,7 @@ Module LayerDataEdit
                     readLayerID = readLayerID + 1
                 End If
             Next
-            If WorkingLayerIndex = -1 Then
+            If WorkingLayerIndex = -1 AndAlso layerTableData.Item(Eizumenid).Count > 0 Then
                 eachLayerData = layerTableData.Item(Eizumenid).Item(0)
                 eachLayerData.working = True
                 layerTableData.Item(Eizumenid).Item(0) = eachLayerData
@@ -195,12 +195,20 @@ Module LayerDataEdit
         'レイヤ画層不明の処理
         If INIFileData.DXF.DXFReadType = 1 Then
             Dim layeNumber As Short = layerMaxNumber + 1
+            Dim nameLayerData As New List(Of LayerTable)
+            Dim nameEntry As LayerTable
+            If WorkingLayer = False Then
+                Call CopyLayerListData(layerTableData.Item(Eizumenid), nameLayerData)
+            End If
             For ii = 0 To DXFreadL.Length - 1
                 If DXFreadL(ii).DataSetIndex = 0 Then
                     If WorkingLayer = True Then
                         DXFreadL(ii).Name = GetStrResID(810) + layeNumber.ToString
                     Else
-                        DXFreadL(ii).Name = getNewLayerName(layerTableData.Item(Eizumenid))
+                        DXFreadL(ii).Name = getNewLayerName(nameLayerData)
+                        nameEntry.Initialize()
+                        nameEntry.layerName = DXFreadL(ii).Name
+                        nameLayerData.Add(nameEntry)
                     End If
                     layeNumber = layeNumber + 1
                 End If

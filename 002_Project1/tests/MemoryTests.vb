@@ -271,4 +271,23 @@ Public Class MemoryTests
         Assert.Equal(2, DXF_m.iReadcount)
         Assert.Contains(M_main.DxfText, Function(t) t.McamText = "%")
     End Sub
+
+    <Fact>
+    Public Sub ColourRead_IntoADrawingWithALayer_GivesEachNewLayerItsOwnName()
+        ' Read layers 0 and 1 are both used; the drawing already has layer "A".
+        Dim layer As debug_m.LayerTable
+        layer.Initialize()
+        layer.layerName = "A"
+        debug_m.layerTableData.Clear()
+        debug_m.layerTableData.Add(New List(Of debug_m.LayerTable) From {layer})
+        M_main.DXFreadL = New M_main.DXFLayer(1) {}
+        debug_m.ReadEleData = {Nothing, New debug_m.DataElement With {.uiLayerID = 0}, New debug_m.DataElement With {.uiLayerID = 1}}
+        M_main.INIFileData.DXF.DXFReadType = 1
+        Try
+            Assert.True(LayerDataEdit.SetReadLayerDataSetIndex())
+        Finally
+            M_main.INIFileData.DXF.DXFReadType = 0
+        End Try
+        Assert.NotEqual(M_main.DXFreadL(0).Name, M_main.DXFreadL(1).Name)
+    End Sub
 End Class
