@@ -233,6 +233,8 @@ Public Class LayerDialog
                 LayerDataGridOutputConditionComboBox = DirectCast(e.Control, DataGridViewComboBoxEditingControl)
                 ' The combo column raises no SelectedIndexChanged itself, so handlers are attached
                 ' to the editing control the grid shows.
+                RemoveHandler LayerDataGridOutputConditionComboBox.SelectedIndexChanged, New EventHandler(AddressOf OutputConditionComboBox_SelectedIndexChanged)
+                RemoveHandler LayerDataGridOutputConditionComboBox.Click, New EventHandler(AddressOf OutputConditionComboBox_Click)
                 AddHandler LayerDataGridOutputConditionComboBox.SelectedIndexChanged, New EventHandler(AddressOf OutputConditionComboBox_SelectedIndexChanged)
                 AddHandler LayerDataGridOutputConditionComboBox.Click, New EventHandler(AddressOf OutputConditionComboBox_Click)
             End If
@@ -591,6 +593,16 @@ Public Class LayerDialog
             swapIndex = layerIndex + 1
         Else
             swapIndex = layerIndex - 1
+        End If
+        ' The comment layer is passed over for the nearest other row when one exists.
+        If nowLayerTableData(swapIndex).layerID = LayerDataEdit.GetLayerIDfromName("CAMLINK2_comment") Then
+            If layerIndex = 0 And nowLayerTableData.Count > 2 Then
+                swapIndex = layerIndex + 2
+            ElseIf layerIndex > 0 And layerIndex < nowLayerTableData.Count - 1 Then
+                swapIndex = layerIndex + 1
+            ElseIf layerIndex > 1 Then
+                swapIndex = layerIndex - 2
+            End If
         End If
 
         Dim swapLayerData As LayerTable
