@@ -5,8 +5,8 @@ Partial Friend Class MDIForm1
 	Inherits System.Windows.Forms.Form
 	
 	''' <summary>
-	''' Loads an HPGL file into the current drawing. Any run-time error jumps to hndError and the
-	''' handler returns without a message.
+	''' Loads an HPGL file into the current drawing. Any run-time error jumps to hndError, where the
+	''' view is reset, editing is turned back on and the error is shown.
 	''' </summary>
 	Sub read_hpgl_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles read_hpgl_menu.Click
 		
@@ -65,8 +65,13 @@ Partial Friend Class MDIForm1
 		' paths resolve there.
 		ChDrive(My.Application.Info.DirectoryPath)
 		ChDir(My.Application.Info.DirectoryPath)
+		Exit Sub
 		
 hndError:
+		Me.Cursor = System.Windows.Forms.Cursors.Default
+		MsgBox(Err.Description, MsgBoxStyle.Exclamation)
+		Shokika1()
+		Call ZumenLoadEditOn
 	End Sub
 	
 	Sub read_mimakifile_menu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles read_mimakifile_menu.Click
