@@ -33,7 +33,7 @@ Partial Friend Class MDIForm1
             Call UndoSet(2) 'add 2003/09/22 取り消し用領域のセット
             With EDrawObj
                 .WK_KitenX = (0) 'add 2004/06/24 to mov_global()
-                .WK_KitenX = (0) 'add 2004/06/24 to mov_global()
+                .WK_KitenY = (0) 'add 2004/06/24 to mov_global()
                 .Old_Work_Type = (jele3(Eizumenid).WK_Flag)
             End With
             Call WK_Box((True)) '作業域表示(破線)
@@ -463,13 +463,13 @@ Partial Friend Class MDIForm1
         sa = SsRitu / zoom
 
         ' *** 2016/11/09
-        If jele3(0).WK_HL = 0 Or jele3(0).WK_VR = 0 Then
+        If jele3(0).WK_HL = 0 And jele3(0).WK_VR = 0 Then
         Else
             jele3(0).WK_HL = jele3(0).WK_HL / sa
             jele3(0).WK_VR = jele3(0).WK_VR / sa
         End If
         ' --- 2018/05/22
-        If EDrawObj.ECatchHoseiX <> 0 And EDrawObj.ECatchHoseiY <> 0 Then
+        If EDrawObj.ECatchHoseiX <> 0 Or EDrawObj.ECatchHoseiY <> 0 Then
             EDrawObj.ECatchHoseiX = EDrawObj.ECatchHoseiX / sa
             EDrawObj.ECatchHoseiY = EDrawObj.ECatchHoseiY / sa
         End If
