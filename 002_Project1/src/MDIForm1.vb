@@ -97,7 +97,7 @@ Partial Friend Class MDIForm1
     ''' search match any window class and compare only the title.
     ''' </summary>
     Private Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As IntPtr, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpWindowName As String) As IntPtr
-    Private Declare Function SetFocusA Lib "user32" Alias "SetFocusA" (ByVal hwnd As IntPtr) As IntPtr
+    Private Declare Function SetFocusA Lib "user32" Alias "SetFocus" (ByVal hwnd As IntPtr) As IntPtr
     ''' <summary>
     ''' A return value greater than 32 means success. Values of 32 or less are error codes, so test
     ''' the range rather than comparing with zero.

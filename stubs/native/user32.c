@@ -3,7 +3,7 @@
  * (_NET_WM_NAME or WM_NAME) is the one asked for, and returns its X window id, else 0 (also when
  * there is no display). libX11 is loaded at run time, so no X headers are needed to build.
  * SendMessageA keeps the WM_SETFONT / WM_GETFONT font of each window; other messages return 0.
- * SetFocusA raises the given X window and gives it the input focus (bringing another program's
+ * SetFocus raises the given X window and gives it the input focus (bringing another program's
  * window forward); it returns the window, or 0 without a display. */
 #include <dlfcn.h>
 #include <stdint.h>
@@ -89,7 +89,7 @@ intptr_t FindWindowA(const char *cls, const char *title)
     return (intptr_t)w;
 }
 
-intptr_t SetFocusA(intptr_t hwnd)
+intptr_t SetFocus(intptr_t hwnd)
 {
     void *d;
     if (!hwnd || !x_load() || !(d = X.OpenDisplay(NULL))) return 0;
