@@ -619,10 +619,9 @@ Partial Module M_main
 		End If
 
 		If FileWriteOK = False Then
-			' The third MsgBox argument is the title, so the list of failed keys, each ending in
-			' ", ", shows in the title bar while the body holds the file name and the resource
-			' text.
-			MsgBox(INIFILENAME & My.Resources.str1225, MsgBoxStyle.Critical, errMsg)
+			' The list of failed keys, each ending in ", ", shows in the body below the file name
+			' and the resource text.
+			MsgBox(INIFILENAME & My.Resources.str1225 & vbCrLf & errMsg, MsgBoxStyle.Critical)
 		End If
 
 	End Sub
