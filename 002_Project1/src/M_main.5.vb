@@ -536,18 +536,20 @@ ErrorHandler:
         EDrawObj.RituBox.Image = New Bitmap(TmpWidth, TmpHeight)
 
         StbufImage = System.Drawing.Graphics.FromImage(EDrawObj.RituBox.Image)
+        Dim TextBrush As New SolidBrush(EDrawObj.RituBox.ForeColor)
 
         ' RituBox shows "G" when the grid is on and "F" when it is off.
         If jele3(Eizumenid).Grid_Ctl = True Then
 
             StbufImage.Clear(EDrawObj.RituBox.BackColor)
-            StbufImage.DrawString("G", EDrawObj.RituBox.Font, New SolidBrush(EDrawObj.RituBox.ForeColor), 0, 0)
+            StbufImage.DrawString("G", EDrawObj.RituBox.Font, TextBrush, 0, 0)
         Else
             StbufImage.Clear(EDrawObj.RituBox.BackColor)
-            StbufImage.DrawString("F", EDrawObj.RituBox.Font, New SolidBrush(EDrawObj.RituBox.ForeColor), 0, 0)
+            StbufImage.DrawString("F", EDrawObj.RituBox.Font, TextBrush, 0, 0)
         End If
 
         StbufImage.Dispose()
+        TextBrush.Dispose()
         '補正フラグボタン設定  ボタンのセットです
         BottanSet()
     End Sub
