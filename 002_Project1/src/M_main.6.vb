@@ -201,11 +201,13 @@ err_all:
                         y = CInt((i * tmpTempRuler - (jele3(Eizumenid).Kiteny - kijunoffset) * SsRitu) * (10 ^ hirakeri))
 
                         Dim c As Color = .rulerV.ForeColor
+                        Dim p As New Pen(c)
+                        Dim b As New SolidBrush(c)
                         ' Pixel Y grows downward, so positions are measured up from the bottom
                         ' edge with negated millimetre offsets. Half-step ticks start further
                         ' right and are shorter.
-                        g.DrawLine(New Pen(c), CSng(.rulerV.ClientRectangle.Width / 1.5), .rulerV.ClientRectangle.Height + CSng(VB6Compatibility.ToPixelsY((-i) * kijunV - kijunoffset, VB6Compatibility.ScaleMode.Millimeters)), CSng(.rulerV.ClientRectangle.Width), .rulerV.ClientRectangle.Height + CSng(VB6Compatibility.ToPixelsY((-i) * kijunV - kijunoffset, VB6Compatibility.ScaleMode.Millimeters)))
-                        g.DrawLine(New Pen(c), CSng(.rulerV.ClientRectangle.Width / 1.3), .rulerV.ClientRectangle.Height + CSng(VB6Compatibility.ToPixelsY((-i) * kijunV - kijunoffset + SpanVal, VB6Compatibility.ScaleMode.Millimeters)), CSng(.rulerV.ClientRectangle.Width), .rulerV.ClientRectangle.Height + CSng(VB6Compatibility.ToPixelsY((-i) * kijunV - kijunoffset + SpanVal, VB6Compatibility.ScaleMode.Millimeters)))
+                        g.DrawLine(p, CSng(.rulerV.ClientRectangle.Width / 1.5), .rulerV.ClientRectangle.Height + CSng(VB6Compatibility.ToPixelsY((-i) * kijunV - kijunoffset, VB6Compatibility.ScaleMode.Millimeters)), CSng(.rulerV.ClientRectangle.Width), .rulerV.ClientRectangle.Height + CSng(VB6Compatibility.ToPixelsY((-i) * kijunV - kijunoffset, VB6Compatibility.ScaleMode.Millimeters)))
+                        g.DrawLine(p, CSng(.rulerV.ClientRectangle.Width / 1.3), .rulerV.ClientRectangle.Height + CSng(VB6Compatibility.ToPixelsY((-i) * kijunV - kijunoffset + SpanVal, VB6Compatibility.ScaleMode.Millimeters)), CSng(.rulerV.ClientRectangle.Width), .rulerV.ClientRectangle.Height + CSng(VB6Compatibility.ToPixelsY((-i) * kijunV - kijunoffset + SpanVal, VB6Compatibility.ScaleMode.Millimeters)))
 
                         Dim s As System.Drawing.Drawing2D.GraphicsState
                         ' The saved state is restored after each label, so the next tick lines are
@@ -219,9 +221,11 @@ err_all:
                         g.RotateTransform(-90)
                         '次の行の座標(0, 0)は上の行で回転された
                         '座標であることに注意してください
-                        g.DrawString(CStr(y * (10 ^ (-hirakeri))), .rulerH.Font, New SolidBrush(c), 0, 0)
+                        g.DrawString(CStr(y * (10 ^ (-hirakeri))), .rulerH.Font, b, 0, 0)
 
                         g.Restore(s)
+                        p.Dispose()
+                        b.Dispose()
 
 
                     End With
@@ -331,9 +335,13 @@ err_all:
                         x = CInt((i * tmpTempRuler - (jele3(Eizumenid).Kitenx - kijunoffset) * SsRitu) * (10 ^ hirakeri))
 
                         Dim c As Color = .rulerH.ForeColor
-                        g.DrawLine(New Pen(c), CSng(VB6Compatibility.ToPixelsX(i * kijunH + kijunoffset, VB6Compatibility.ScaleMode.Millimeters)), CSng(.rulerH.ClientRectangle.Height / 3), CSng(VB6Compatibility.ToPixelsX(i * kijunH + kijunoffset, VB6Compatibility.ScaleMode.Millimeters)), CSng(0))
-                        g.DrawLine(New Pen(c), CSng(VB6Compatibility.ToPixelsX(i * kijunH + kijunoffset + SpanVal, VB6Compatibility.ScaleMode.Millimeters)), CSng(.rulerH.ClientRectangle.Height / 3.9), CSng(VB6Compatibility.ToPixelsX(i * kijunH + kijunoffset + SpanVal, VB6Compatibility.ScaleMode.Millimeters)), CSng(0))
-                        g.DrawString(CStr(x * (10 ^ (-hirakeri))), .rulerH.Font, New SolidBrush(c), CSng(VB6Compatibility.ToPixelsX(tmpTempRuler * i / SsRitu + kijunoffset, VB6Compatibility.ScaleMode.Millimeters)), CSng(VB6Compatibility.ToPixelsY(1, VB6Compatibility.ScaleMode.Millimeters)))
+                        Dim p As New Pen(c)
+                        Dim b As New SolidBrush(c)
+                        g.DrawLine(p, CSng(VB6Compatibility.ToPixelsX(i * kijunH + kijunoffset, VB6Compatibility.ScaleMode.Millimeters)), CSng(.rulerH.ClientRectangle.Height / 3), CSng(VB6Compatibility.ToPixelsX(i * kijunH + kijunoffset, VB6Compatibility.ScaleMode.Millimeters)), CSng(0))
+                        g.DrawLine(p, CSng(VB6Compatibility.ToPixelsX(i * kijunH + kijunoffset + SpanVal, VB6Compatibility.ScaleMode.Millimeters)), CSng(.rulerH.ClientRectangle.Height / 3.9), CSng(VB6Compatibility.ToPixelsX(i * kijunH + kijunoffset + SpanVal, VB6Compatibility.ScaleMode.Millimeters)), CSng(0))
+                        g.DrawString(CStr(x * (10 ^ (-hirakeri))), .rulerH.Font, b, CSng(VB6Compatibility.ToPixelsX(tmpTempRuler * i / SsRitu + kijunoffset, VB6Compatibility.ScaleMode.Millimeters)), CSng(VB6Compatibility.ToPixelsY(1, VB6Compatibility.ScaleMode.Millimeters)))
+                        p.Dispose()
+                        b.Dispose()
 
                     End With
                 Next
@@ -518,6 +526,7 @@ err_all:
         SetObjectGraphics(EDrawObj)
         With EDrawObj.CreateGraphics()
             .Clear(System.Drawing.Color.White)
+            .Dispose()
         End With
 
         Select Case Flag
