@@ -54,9 +54,13 @@ Partial Module M_main
 
             FreeTomboflag = src.FreeTomboflag
             FreeTomboCount = src.FreeTomboCount
-            ' FreeTomboSet gets a new array of 1001 elements, indices 0 to 1000, rather than src's
-            ' array.
-            ReDim FreeTomboSet(1000)
+            ' FreeTomboSet gets a copy of src's array, or a new array of 1001 elements, indices 0 to
+            ' 1000, when src has none.
+            If src.FreeTomboSet Is Nothing Then
+                ReDim FreeTomboSet(1000)
+            Else
+                FreeTomboSet = CType(src.FreeTomboSet.Clone(), DPoint())
+            End If
 
             TomboType = src.TomboType
 
@@ -623,7 +627,9 @@ Partial Module M_main
         ' 描画用のGraphicsオブジェクトの生成
         Call SetObjectGraphics(EDrawObj)
         ' 白くクリア
-        EDrawObj.CreateGraphics.Clear(Color.White)
+        Using g As Graphics = EDrawObj.CreateGraphics
+            g.Clear(Color.White)
+        End Using
 
         Select Case Flag
             Case 1 '移動のundo
@@ -720,7 +726,9 @@ Partial Module M_main
         ' 描画用のGraphicsオブジェクトの生成
         Call SetObjectGraphics(EDrawObj)
         ' 白くクリア
-        EDrawObj.CreateGraphics.Clear(Color.White)
+        Using g As Graphics = EDrawObj.CreateGraphics
+            g.Clear(Color.White)
+        End Using
         Select Case Flag
             Case 1 '移動のredo
                 If Sf = RedoBuf.FigId Then
