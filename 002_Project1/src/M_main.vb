@@ -35,16 +35,16 @@ Partial Module M_main
     Public Const KEY_EVENT As Integer = &H1
     Public Const KEY_NOTIFY As Integer = &H10
     Public Const KEY_SET_VALUE As Integer = &H2
-    Public Const KEY_READ As Boolean = (STANDARD_RIGHTS_READ Or KEY_QUERY_VALUE _
+    Public Const KEY_READ As Integer = (STANDARD_RIGHTS_READ Or KEY_QUERY_VALUE _
                               Or KEY_ENUMERATE_SUB_KEYS Or KEY_NOTIFY) And (Not SYNCHRONIZE)
-    Public Const KEY_WRITE As Boolean = (STANDARD_RIGHTS_WRITE Or KEY_SET_VALUE _
+    Public Const KEY_WRITE As Integer = (STANDARD_RIGHTS_WRITE Or KEY_SET_VALUE _
                               Or KEY_CREATE_SUB_KEY) And (Not SYNCHRONIZE)
     Public Const REG_OPTION_NON_VOLATILE As Short = 0  ' Key is preserved when system is rebooted
     ''' <summary>
     ''' RegCreateKeyEx writes this to lpdwDisposition when the key did not exist before the call.
     ''' </summary>
     Public Const REG_CREATED_NEW_KEY As Integer = &H1& ' New Registry Key created
-    Public Const KEY_ALL_ACCESS As Boolean = ((STANDARD_RIGHTS_ALL Or KEY_QUERY_VALUE _
+    Public Const KEY_ALL_ACCESS As Integer = ((STANDARD_RIGHTS_ALL Or KEY_QUERY_VALUE _
                               Or KEY_SET_VALUE Or _
                               KEY_CREATE_SUB_KEY Or KEY_ENUMERATE_SUB_KEYS Or KEY_NOTIFY Or _
                               KEY_CREATE_LINK) And (Not SYNCHRONIZE))
