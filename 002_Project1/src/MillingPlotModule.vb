@@ -593,6 +593,7 @@ Module MillingPlotModule
                     ElDataAdr = EtDrawDataHeader.Lpstart
 
                     If Not PlotElementToMilling() Then
+                        FileClose(ElMgPltFile)
                         Exit Function
                     End If
                 End If
@@ -683,6 +684,7 @@ Module MillingPlotModule
                     ElDataAdr = EtDrawDataHeader.Lpstart
 
                     If Not PlotElementToMilling() Then
+                        FileClose(ElMgPltFile)
                         Exit Function
                     End If
                 End If
