@@ -86,12 +86,14 @@ Friend Class MoveWin
         If CMode Then
 
             '開始点が設定されていたら図形を描く
-            EDrawObjGraphic.DrawLine(New System.Drawing.Pen(ColorTranslator.FromOle(0)), _
-                (CInt(0.5 + VB6.TwipsToPixelsX(P1x))), _
-                (CInt(0.5 + VB6.TwipsToPixelsY(P1y))), _
-                (CInt(0.5 + VB6.TwipsToPixelsX(X))), _
-                (CInt(0.5 + CInt(EDrawObj.ClientRectangle.Height) - _
-                (CInt(0.5 + VB6.TwipsToPixelsY(Y))))))
+            Using dragPen As New System.Drawing.Pen(ColorTranslator.FromOle(0))
+                EDrawObjGraphic.DrawLine(dragPen, _
+                    (CInt(0.5 + VB6.TwipsToPixelsX(P1x))), _
+                    (CInt(0.5 + VB6.TwipsToPixelsY(P1y))), _
+                    (CInt(0.5 + VB6.TwipsToPixelsX(X))), _
+                    (CInt(0.5 + CInt(EDrawObj.ClientRectangle.Height) - _
+                    (CInt(0.5 + VB6.TwipsToPixelsY(Y))))))
+            End Using
 
         End If
 
@@ -150,7 +152,9 @@ Drag_Draw_Err:
         End If
 
         'Clear and redraw
-        EDrawObj.CreateGraphics.Clear(Color.White)
+        Using clearGraphics As System.Drawing.Graphics = EDrawObj.CreateGraphics
+            clearGraphics.Clear(Color.White)
+        End Using
         ' The window is cleared and redrawn before the drawing set is drawn at its new reference
         ' point.
         ReDrawSelect()
@@ -214,7 +218,9 @@ Edit_point1_Err:
     Public Sub Catch_Shokika()
 
         '作業ウィンドウクリア
-        EDrawObj.CreateGraphics.Clear(Color.White)
+        Using clearGraphics As System.Drawing.Graphics = EDrawObj.CreateGraphics
+            clearGraphics.Clear(Color.White)
+        End Using
         EDrawObj.Cursor = MDIForm1.tempMouseIcon
 
         '編集データに比較用データポインタを設定
