@@ -320,14 +320,14 @@ Public Class NetDxfSection
 
             ' Framing shared by the approximated curves: a type 6 header at the first point, then
             ' type 5 segments, then a type 6 footer at the last point. Header and footer carry the
-            ' point count in angle, which is one more than the number of segments.
+            ' number of segments in angle, one less than the point count.
             Databuff1.uiType = 6
             Databuff1.Uiflag = flag
             Databuff1.X1 = splinePoints.First.X
             Databuff1.Y1 = splinePoints.First.Y
             Databuff1.X2 = splinePoints.First.X
             Databuff1.Y2 = splinePoints.First.Y
-            Databuff1.angle = splinePoints.Count
+            Databuff1.angle = splinePoints.Count - 1
             Databuff1.TextIndex = 0
             Databuff1.TextValue = 0
             Databuff1.TextAlign_X = 0
@@ -362,7 +362,7 @@ Public Class NetDxfSection
             Databuff1.Y1 = splinePoints.Last.Y
             Databuff1.X2 = splinePoints.Last.X
             Databuff1.Y2 = splinePoints.Last.Y
-            Databuff1.angle = splinePoints.Count
+            Databuff1.angle = splinePoints.Count - 1
             Databuff1.TextIndex = 0
             Databuff1.TextValue = 0
             Databuff1.TextAlign_X = 0
@@ -666,7 +666,7 @@ Public Class NetDxfSection
                 Databuff1.Y1 = bezierPoints.First.Y
                 Databuff1.X2 = bezierPoints.First.X
                 Databuff1.Y2 = bezierPoints.First.Y
-                Databuff1.angle = bezierPoints.Count
+                Databuff1.angle = bezierPoints.Count - 1
                 Databuff1.TextIndex = 0
                 Databuff1.TextValue = 0
                 Databuff1.TextAlign_X = 0
@@ -701,7 +701,7 @@ Public Class NetDxfSection
                 Databuff1.Y1 = bezierPoints.Last.Y
                 Databuff1.X2 = bezierPoints.Last.X
                 Databuff1.Y2 = bezierPoints.Last.Y
-                Databuff1.angle = bezierPoints.Count
+                Databuff1.angle = bezierPoints.Count - 1
                 Databuff1.TextIndex = 0
                 Databuff1.TextValue = 0
                 Databuff1.TextAlign_X = 0
@@ -732,7 +732,7 @@ Public Class NetDxfSection
         Databuff1.Y1 = bezierPoints.First.Y
         Databuff1.X2 = bezierPoints.First.X
         Databuff1.Y2 = bezierPoints.First.Y
-        Databuff1.angle = bezierPoints.Count
+        Databuff1.angle = bezierPoints.Count - 1
         Databuff1.TextIndex = 0
         Databuff1.TextValue = 0
         Databuff1.TextAlign_X = 0
@@ -767,7 +767,7 @@ Public Class NetDxfSection
         Databuff1.Y1 = bezierPoints.Last.Y
         Databuff1.X2 = bezierPoints.Last.X
         Databuff1.Y2 = bezierPoints.Last.Y
-        Databuff1.angle = bezierPoints.Count
+        Databuff1.angle = bezierPoints.Count - 1
         Databuff1.TextIndex = 0
         Databuff1.TextValue = 0
         Databuff1.TextAlign_X = 0
@@ -802,6 +802,9 @@ Public Class NetDxfSection
             '文字データWRITE
             LayerAndColorRead(entity)
 
+            Databuff1.TextAlign = 0
+            Databuff1.TextAlign_X = 0
+            Databuff1.TextAlign_Y = 0
             Databuff1.X1 = entity.Position.X
             Databuff1.Y1 = entity.Position.Y
             Databuff1.X2 = entity.Height / 2
@@ -873,12 +876,13 @@ Public Class NetDxfSection
             insertSection.BaseSettings.Add(New NetDxfSection.BaseSetting(entity.Position.X, entity.Position.Y, entity.Scale.X, entity.Scale.Y, entity.Rotation)) '自身の拡大率、位置、角度をBaseSettingsに設定
             ' IsInsert makes LayerAndColorRead take the layer or colour from InsertEntity instead
             ' of from the child entity.
+            Dim wasInsert As Boolean = IsInsert
             IsInsert = True
             insertSection.BlockLayerName = entity.Layer.Name
             insertSection.InsertEntity = entity
             '自身のエンティティを渡し、insert先を読み込む
             goodFlg = insertSection.Dxf_E_Read(blocks, entity.Block.Name)
-            IsInsert = False
+            IsInsert = wasInsert
             Return goodFlg
         Catch ex As Exception
             Return False
@@ -892,6 +896,8 @@ Public Class NetDxfSection
             'insert読込は再起呼び出し
             Dim insertSection As New NetDxfSection
             insertSection.ExpandingBlocks.AddRange(ExpandingBlocks)
+            insertSection.BaseSettings.AddRange(BaseSettings)
+            insertSection.InsertEntity = InsertEntity
             IsDimention = True
             '自身のエンティティを渡し、insert先を読み込む
             goodFlg = insertSection.Dxf_E_Read(blocks, entity.Block.Name)
@@ -971,6 +977,7 @@ Public Class NetDxfSection
         End If
         While loopAngle < endAngle
             loopAngle += distance
+            If loopAngle >= endAngle Then Exit While
             nextPoint = GetSplinePointEllipse(entity.Center.X, entity.Center.Y, entity.MajorAxis, entity.MinorAxis, loopAngle Mod 360, entity.Rotation)
             If ChkPointDistance(points.Last, nextPoint, 0.001) Then
                 points.Add(nextPoint)
@@ -1101,7 +1108,7 @@ Public Class NetDxfSection
         Dim mtext As String = String.Empty
         Dim tmpMtext As String = String.Empty
         Dim mtextLength As Integer = 0
-        Dim startIndex As Integer = 0
+        Dim startIndex As Integer = -1
         If multi Then
             For i = 0 To value.Length - 1
                 mtext = value.Substring(i, 1)
@@ -1115,10 +1122,17 @@ Public Class NetDxfSection
                         tmpMtext += mtext
                         mtextLength += 1
                     Case ";"
-                        tmpMtext += mtext
-                        tmpMtext = tmpMtext.Substring(0, mtextLength - (mtextLength - startIndex))
-                        mtextLength -= (mtextLength - startIndex)
+                        If startIndex >= 0 Then
+                            tmpMtext += mtext
+                            tmpMtext = tmpMtext.Substring(0, mtextLength - (mtextLength - startIndex))
+                            mtextLength -= (mtextLength - startIndex)
+                            startIndex = -1
+                        Else
+                            tmpMtext += mtext
+                            mtextLength += 1
+                        End If
                     Case Else
+                        If startIndex >= 0 AndAlso mtextLength = startIndex + 1 AndAlso "POoLlKk".Contains(mtext) Then startIndex = -1
                         tmpMtext += mtext
                         mtextLength += 1
                 End Select

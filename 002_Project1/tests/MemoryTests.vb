@@ -273,6 +273,13 @@ Public Class MemoryTests
     End Sub
 
     <Fact>
+    Public Sub MText_KeepsItsPlainSemicolon()
+        ' The library reader's MTEXT content: a font code (cut whole) and a plain semicolon (kept).
+        Dim getText = GetType(NetDxfSection).GetMethod("GetText", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        Assert.Equal("A;B", getText.Invoke(New NetDxfSection, {"{\fArial;A;B}", True}))
+    End Sub
+
+    <Fact>
     Public Sub ColourRead_IntoADrawingWithALayer_GivesEachNewLayerItsOwnName()
         ' Read layers 0 and 1 are both used; the drawing already has layer "A".
         Dim layer As debug_m.LayerTable
@@ -289,5 +296,27 @@ Public Class MemoryTests
             M_main.INIFileData.DXF.DXFReadType = 0
         End Try
         Assert.NotEqual(M_main.DXFreadL(0).Name, M_main.DXFreadL(1).Name)
+    End Sub
+
+    <Fact>
+    Public Sub LibrarySpline_IsPickedAtItsEndPoint()
+        ' A cubic spline from (10,10) to (50,10) on layer 0, read by the library reader into line pieces.
+        Dim f = Path.GetTempFileName()
+        File.WriteAllText(f, String.Join(vbCrLf, ("0 SECTION 2 ENTITIES 0 SPLINE 8 0 71 3 40 0 40 0 40 0 40 0 40 1 40 1 40 1 40 1 " &
+            "10 10 20 10 30 0 10 20 20 30 30 0 10 40 20 30 30 0 10 50 20 10 30 0 0 ENDSEC 0 EOF").Split(" "c)) & vbCrLf)
+        Dim doc = netDxf.DxfDocument.Load(f)
+        File.Delete(f)
+        M_main.DXFreadL = {New M_main.DXFLayer With {.Name = "0"}}
+        DXF_m.Databuff1 = Nothing
+        Assert.True((New NetDxfSection).Dxf_E_Read(doc.Blocks.Items.ToList(), netDxf.Blocks.Block.ModelSpace.Name))
+        debug_m.layerTableData.Clear()
+        debug_m.layerTableData.Add(New List(Of debug_m.LayerTable) From {New debug_m.LayerTable With {.show = True}})
+        Dim m As debug_m.M_MinData
+        m.Initialize()
+        m.Lpstart = debug_m.Etmemory(0).Sof : m.uiCount = DXF_m.iReadcount
+        debug_m.E_Groupdata = Nothing
+        M_main.SsRitu = 1 : Draw_m.SelectGosa = 1
+        Draw_m.SelDownx = 50 : Draw_m.SelDowny = 10
+        Assert.NotEqual(IntPtr.Zero, Draw_m.SMimSelect(m))
     End Sub
 End Class
