@@ -255,12 +255,12 @@ Partial Class PlotFrm
                 idx = 0
                 For ptcnt = 0 To 5
                     If EiTool(ptcnt) = 9022 Then
-                        ' The test roller takes the slot after the matching EiTool position. For
-                        ' example, EiTool(2) = 9022 fills slot 3 with ToolNo 3. Kinds 2 is
+                        ' The test roller takes the slot of the matching EiTool position. For
+                        ' example, EiTool(2) = 9022 fills slot 2 with ToolNo 3. Kinds 2 is
                         ' enumKind.Roller.
-                        idx = ptcnt + 1
+                        idx = ptcnt
                         CutterName(idx) = My.Resources.str0569
-                        ToolNo(idx) = idx
+                        ToolNo(idx) = idx + 1
                         Kinds(idx) = 2
                         Exit For
                     End If
