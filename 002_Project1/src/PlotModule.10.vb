@@ -1030,9 +1030,9 @@ PlotCtrlToMilling_Error:
                 CondSet.grdCutConditionName.Item(i, r).Value = strBuf(i)
             Next
         Loop
-        FileClose(1)
 
 L0:
+        FileClose(1)
     End Sub
 
 #End Region
