@@ -11,9 +11,9 @@ Partial Module PlotModule
         FileOpen(1, CutConditionNameFileName, OpenMode.Output)
         PrintLine(1, CutConditionNameFileTitle)
 
-        ' Only open and header failures go to ErrorHandler, which exits silently; later errors
-        ' reach the caller.
-        On Error GoTo 0
+        ' Open and header failures go to ErrorHandler; later errors close the file first.
+        ' Both reach the caller.
+        On Error GoTo WriteErrorHandler
 
         Dim i, Max As Short
         Dim j As Short
@@ -40,8 +40,12 @@ Partial Module PlotModule
 
         '加工条件名データのファイルクローズ
         FileClose(1)
+        Exit Sub
 
+WriteErrorHandler:
+        FileClose(1)
 ErrorHandler:
+        Err.Raise(Err.Number, Err.Source, Err.Description)
     End Sub
     Private Function ToolNameCheck(ByVal toolName As String, ByVal toolSPNo As Short) As Boolean
         Dim j As Short
