@@ -499,6 +499,9 @@ Partial Module PlotModule
 
                             ret = OutPutElementData(mimHeader.Lpstart, mimHeader.uiCount, Repeat)
                             If ret = False Then
+                                If EfMillingModel And MillingCutCondisionOutput And jFileOpenFlag Then
+                                    FileClose(ElMgPltFile)
+                                End If
                                 Exit Function
                             Else
                                 Repeat = False
@@ -574,6 +577,10 @@ Partial Module PlotModule
                         End If
                         jFileOpenFlag = False
                         ret = PlotToMilling(False)
+                        If ret = False Then
+                            MsgBox(My.Resources.str1467)
+                            Exit Function
+                        End If
                         If nIndex2 <> groupData.uiCount - 1 Then
 
                             If FileOpenMgPltInFile() = False Then
@@ -806,10 +813,6 @@ Partial Module PlotModule
                                 Exit Function
                             Else
                                 lCutTotalCounter = lCutTotalCounter + 1
-                            End If
-
-                            If EfAllPen Then
-                                Exit For
                             End If
 
                             ElMimAdr_Next:
