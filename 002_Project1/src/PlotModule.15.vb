@@ -604,6 +604,7 @@ Partial Module PlotModule
                             ' With unit selection, the named unit itself must hold a tool of the
                             ' same SPID. With UnitKindGet 1, its unit kind must also allow that
                             ' tool.
+                            FreeUnitFlag = False
                             If nowTool(unitIndex) = -1 Then
                                 FreeUnitFlag = True
                             Else
@@ -753,7 +754,7 @@ Public Sub Set_CondSet_DetealSettingActive(ByRef setStr As STR_CUTCONDITION_Dete
         ' V-cut choice above. It is off only for tools with SPID 16, 17 or 27, and an empty name
         ' leaves SPID 0, so flute stays on.
         If CFGFileData.Tool.ToolNameSelect = True Then
-            If toolName <> "" Then
+            If getToolDataIndexFromName(toolName) <> -1 Then
                 selectToolSP = CFGFileData.Tool.ToolData(getToolDataIndexFromName(toolName)).SPID
             End If
             If selectToolSP <> 16 And selectToolSP <> 17 And selectToolSP <> 27 Then
