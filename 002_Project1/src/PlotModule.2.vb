@@ -32,7 +32,7 @@ Partial Module PlotModule
                 End If
             Case Else
                 MsgBox(My.Resources.str1179 & INIFileData.Communication.PortName, MsgBoxStyle.Critical, My.Resources.str1180)
-                PortClose = False
+                Return False
         End Select
 
         'ポートクローズ成功
@@ -524,8 +524,8 @@ Open_Error:
         For j = 0 To 50
             boComPort(j) = False
             ' VB.Str puts a leading space before positive numbers, and VB.Right strips it.
-            ' Example: j = 9 gives " 10", then "10", then "COM10".
-            sPortName = "COM" & VB.Right(VB.Str(j + 1), VB.Len(CStr(j + 1)))
+            ' Example: j = 9 gives " 10", then "10", then "\\.\COM10".
+            sPortName = "\\.\COM" & VB.Right(VB.Str(j + 1), VB.Len(CStr(j + 1)))
             lHcom = ComOpen(sPortName)
             If lHcom.Equals(System.IntPtr.Zero) Then
                 boComPort(j) = False
