@@ -62,7 +62,7 @@ Partial Module PlotModule
                         HenshinArc()
                 End Select
                 'コマンド文字列の作成
-                ConvValue(CFGFileData.Command.ARC)
+                ConvValueDivi(CFGFileData.Command.ARC)
                 DiviEndX = ErEndX
                 DiviEndY = ErEndY
                 Dim DiviX As Double
