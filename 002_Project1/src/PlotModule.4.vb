@@ -74,9 +74,9 @@ Partial Module PlotModule
                         Case "DRAW"
                             If CFGFileData.Tool.ToolNameSelect = False Then
                                 ' Writes the 1-based slot number of the first EiTool entry equal
-                                ' to 4. If no slot matches, nothing is written for the field.
+                                ' to 9001. If no slot matches, nothing is written for the field.
                                 For nTool = 0 To 5
-                                    If EiTool(nTool) = 4 Then
+                                    If EiTool(nTool) = 9001 Then
                                         EsComBuf = EsComBuf & nTool + 1
                                         Exit For
                                     End If
@@ -443,6 +443,7 @@ Partial Module PlotModule
         Dim dlgResult As System.Windows.Forms.DialogResult
 
         Dim ReturnStr(10) As String
+        Dim bFileOpen As Boolean = False
         Try
             If Etmemory(Eizumenid).Sog.Equals(IntPtr.Zero) = True Then GoTo PlotOutEnd
 
@@ -498,6 +499,7 @@ Partial Module PlotModule
                     ElPltFile = FreeFile()
                     ' OpenMode.Output replaces any existing file.
                     FileOpen(ElPltFile, MDIForm1.ComD1Save.FileName, OpenMode.Output)
+                    bFileOpen = True
                     EobjSetProp.SendProcess = "FileOut"
                 Else
                     EobjSetProp.SendProcess = "PlotOut"
@@ -507,6 +509,7 @@ Partial Module PlotModule
                     ' In file mode the end command goes into the file before it is closed.
                     Call PlotCtrl(CFGFileData.Command.ENDCommand)
                     FileClose(ElPltFile)
+                    bFileOpen = False
                     If EfFontFileOpen = True Then CommentProccess.FontFileClose()
                     ChDrive(Left(My.Application.Info.DirectoryPath, 1))
                     ChDir(My.Application.Info.DirectoryPath)
@@ -515,6 +518,7 @@ Partial Module PlotModule
             End If
 
         Catch e As Exception
+            If bFileOpen = True Then FileClose(ElPltFile)
             If dlgResult <> System.Windows.Forms.DialogResult.Cancel Then
                 MsgBox(Err.Description, vbCritical, My.Resources.str1190)
             End If

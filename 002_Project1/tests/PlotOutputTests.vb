@@ -94,6 +94,25 @@ Public Class PlotOutputTests
     End Sub
 
     <Fact>
+    Public Sub OutPlot_AllPen_WithToolNumbers_PressesWithThePensSlot()
+        ' Tools chosen by number; the pen (9001) sits in slot 2.
+        M_main.CFGFileData.Tool.ToolNameSelect = False
+        M_main.INIFileData.Plotter.Tool(1) = 9001
+        Dim tools = PlotModule.EiTool
+        PlotModule.EiTool = {1S, 9001S, 1S, 1S, 1S, 1S}
+        M_main.INIFileData.OutputSetting.AllPenOutputPress = 50
+        PlotModule.EfAllPen = True
+        Try
+            Dim lines = PlotToFile()
+            Assert.Contains("SP2", lines)
+            Assert.Contains("FS 50,2", lines)
+        Finally
+            PlotModule.EfAllPen = False
+            PlotModule.EiTool = tools
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub OutPlot_Comment_IsDrawnWithThePenAboveItsInsertionPoint_InClosedOutlines()
         ' A comment element's X1/Y1 is its insertion point; the screen (Draw1) draws the line above it.
         FreshMemory()
