@@ -289,8 +289,8 @@ Partial Module PlotModule
                 End If
 
             Else
+                ElSkipMimCounts = ElSkipMimCounts + 1
                 If Not EfTest Then
-                    ElSkipMimCounts = ElSkipMimCounts + 1
                     If Not EfTestComp Or (EfTestComp And Not EfTestBeforeAdr) Then
                         If EfComp Or EfAllPen Then
                             lMimCounter = lMimCounter + 1
@@ -551,7 +551,7 @@ Partial Module PlotModule
                     If (EfNoCutMinR Or EfNoCutPen) And (Not EfMimR And Not EfNowPen) Then
                         EfNoCutMinR = False
                         EfNoCutPen = False
-                        RestoreCond()
+                        If Not RestoreCond() Then Exit Function
                     End If
                     If (EfNowPen Or EfMimR Or EfNowRoller And Not IsRetryRoller) And lCutTotalCounter = 0 Then
                         If EfNowPen Then
@@ -635,26 +635,26 @@ Partial Module PlotModule
     ''' Resends the cut condition saved by CutCondSet. A zero press or speed is not sent.
     ''' </summary>
     Public Function RestoreCond() As Boolean
-        Dim Result As Boolean
 
         If EfAllPen Then
         Else
             MakePenSetStr("CUT")
-            Result = PlotCtrl(EsComBuf)
+            If Not PlotCtrl(EsComBuf) Then Exit Function
             If ElCutPress Then
 
                 MakePressString(ElCutPress, "CUT")
-                Result = PlotCtrl(EsComBuf)
+                If Not PlotCtrl(EsComBuf) Then Exit Function
             End If
             If ElCutspeed Then
 
                 MakeSpeedString(ElCutspeed, "CUT")
-                Result = PlotCtrl(EsComBuf)
+                If Not PlotCtrl(EsComBuf) Then Exit Function
             End If
 
             CutterLengthSet(NowCondition(ElCounter).CutDown, getToolSPFromResID(NowCondition(ElCounter).PenNo))
-            PlotCtrl(EsComBuf)
+            If Not PlotCtrl(EsComBuf) Then Exit Function
         End If
+        RestoreCond = True
 
     End Function
 
@@ -736,7 +736,7 @@ Partial Module PlotModule
         If Not NowCutCondition_grdCondSet.CircleCutCountFlag Then Exit Function
         If EtDrawDataElement.uiType <> 3 Then Exit Function
 
-        MimR = EtDrawDataElement.angle * 2 - 0.01
+        MimR = System.Math.Abs(EtDrawDataElement.angle) * 2 - 0.01
         ' This uses a strict less-than, unlike CheckMinR, and applies to type 3 only.
         If MimR < NowCutCondition_grdCondSet.CircleCutCountDiameter Then CheckPlusCut = True
 
