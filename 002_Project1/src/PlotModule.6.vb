@@ -209,6 +209,7 @@ Partial Module PlotModule
             End If
 
             If frm.FormDialogResult = RetryPlot.EnumDialogResult.Yes Then
+                frm.Dispose()
                 EfPlotCancel = False
                 ' Root 0 re-runs the whole plot. Any other value re-runs it layer by layer.
                 If Root = 0 Then
@@ -223,6 +224,7 @@ Partial Module PlotModule
                     Exit Do
                 End If
             Else
+                frm.Dispose()
                 frm = Nothing
                 Exit Do
             End If
@@ -482,9 +484,9 @@ IniError:
                         Case "DRAW"
                             If CFGFileData.Tool.ToolNameSelect = False Then
                                 For i = 0 To 5
-                                    ' The first slot holding tool type 4 is sent as a 1-based
-                                    ' number. For example, EiTool(2) = 4 sends "3".
-                                    If EiTool(i) = 4 Then
+                                    ' The first slot holding the pen, 9001, is sent as a 1-based
+                                    ' number. For example, EiTool(2) = 9001 sends "3".
+                                    If EiTool(i) = 9001 Then
                                         EsComBuf = EsComBuf & CStr(i + 1)
                                         Exit For
                                     End If
