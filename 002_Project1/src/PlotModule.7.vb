@@ -18,6 +18,7 @@ Partial Module PlotModule
         Dim WuffCount As Short
         Dim returnFreeSort As IntPtr
         Dim returnFreeSort2 As IntPtr
+        Dim readPtr As IntPtr
         Dim returnDbl As Double
         Dim s1(20) As String
 
@@ -216,18 +217,20 @@ Partial Module PlotModule
             ' フリー点図処理順ソート関数呼び出し
             MgFreeTomboSort(returnFreeSort, returnFreeSort2)
             ' データが格納されている構造体のポインタを移動
-            returnFreeSort2 = returnFreeSort2 + Marshal.SizeOf(lngMAXMOVEY)
+            readPtr = returnFreeSort2 + Marshal.SizeOf(lngMAXMOVEY)
             ' ポインタをバイト数で移動する
             For RecCnt2 = 0 To jele3(Eizumenid).TomboInfoStruct.FreeTomboCount * 2 - 1
 
-                lngMAXMOVEY = Marshal.ReadInt64(returnFreeSort2)
+                lngMAXMOVEY = Marshal.ReadInt64(readPtr)
                 ' Each 8-byte slot is reinterpreted bit for bit as a Double, not converted
                 ' numerically. Slots come back as X,Y pairs in the sorted order.
                 returnDbl = BitConverter.Int64BitsToDouble(lngMAXMOVEY)
                 buff2Points.point(RecCnt2) = returnDbl
-                returnFreeSort2 = returnFreeSort2 + Marshal.SizeOf(lngMAXMOVEY)
+                readPtr = readPtr + Marshal.SizeOf(lngMAXMOVEY)
 
             Next
+            Marshal.FreeHGlobal(returnFreeSort)
+            Marshal.FreeHGlobal(returnFreeSort2)
 
             WuffCount = 0
             For RecCnt2 = 0 To jele3(Eizumenid).TomboInfoStruct.FreeTomboCount - 1
@@ -404,8 +407,8 @@ Partial Module PlotModule
 
         EsComBuf = ""
         If CFGFileData.Tool.UnitSelect Then 'ユニット選択ならユニットの数分コマンド送信
-            ' Unit 1 never gets a command, and UnitNum 2 reads the Unit1Deg values. (UnitNum - 1)
-            ' * hedNo must stay at most 22 or deg2 indexing throws. deg2(21) is never filled and
+            ' Unit 1 never gets a command, and UnitNum 2 reads the Unit1Deg values. (UnitNum - 2)
+            ' * 7 + hedNo must stay at most 22 or deg2 indexing throws. deg2(21) is never filled and
             ' reads 0.
             If UnitNum <= 1 Then Exit Sub '1軸目は除外
             If CFGFileData.Config.ArcTheta And (NowCutCondition_grdCondSet.DegSetFlag) Then
@@ -434,9 +437,9 @@ Partial Module PlotModule
 
                 tmpRec = UnitNum
                 tmpRec = tmpRec - 2
-                ' tmpRec is the first deg2 index for this unit, (UnitNum - 2) * hedNo. deg2 is
-                ' packed seven per unit here, so unit boundaries line up only when hedNo is 7.
-                ' With hedNo 5 and UnitNum 3, indexes 5..9 mix Unit1Deg6-7 with Unit2Deg1-3.
+                ' tmpRec is the first block index for this unit, (UnitNum - 2) * hedNo, used for
+                ' TBL and HED. deg2 is packed seven per unit here, so ANG reads from
+                ' (UnitNum - 2) * 7. With hedNo 5 and UnitNum 3, ANG reads Unit2Deg1-5.
                 tmpRec = tmpRec * hedNo
                 Call GetToken(CFGFileData.Command.THETA, "%", s1, RecCnt1)
                 For RecCnt3 = tmpRec To tmpRec + (hedNo - 1)
@@ -444,7 +447,7 @@ Partial Module PlotModule
                     For RecCnt2 = 1 To RecCnt1 - 1
                         Select Case Microsoft.VisualBasic.Left(s1(RecCnt2), 3)
                             Case "ANG"
-                                EsComBuf = EsComBuf & deg2(RecCnt3)
+                                EsComBuf = EsComBuf & deg2(RecCnt3 - tmpRec + (UnitNum - 2) * 7)
                             Case "TBL" 'HEDが端数の時、角度テーブルと軸番号が大きくずれるので再計算
                                 ' Mod binds before +, so TBL runs 1..hedNo within the block and
                                 ' HED is the 1-based block number. For example, hedNo 7 and
