@@ -345,7 +345,7 @@ Partial Module PlotModule
 
 		'前の要素の座標求める
 		If EtTempElement.uiType = debug_m.ElementSpline Then
-			If IntPtrExtensions.Equals(EtTemp2Element.Lpafter, IntPtr.Zero) Then Exit Function
+			If IntPtrExtensions.Equals(EtTempElement.Lpafter, IntPtr.Zero) Then Exit Function
 			Call debug_m.GetMimData(EtTempElement.Lpafter, elSame)
 
 			' This walks forward through Lpafter to the next spline element. A null link ends the
