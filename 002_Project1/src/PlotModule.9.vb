@@ -48,8 +48,9 @@ Partial Module PlotModule
         FileOpen(1, CondSetFile, OpenMode.Input, , , )
 
         ' A failure before this point, such as a missing file, jumps to the label at the end and
-        ' leaves the grid with only the blank row. Errors after this point go to the caller.
-        On Error GoTo 0
+        ' leaves the grid with only the blank row. Errors after this point close the file and end
+        ' the load.
+        On Error GoTo CondSetReadError
 
         ' The first line is the title and is discarded.
         JData = LineInput(1)
@@ -85,6 +86,7 @@ Partial Module PlotModule
         Loop
 
         ' Close Cutting Conditions File
+CondSetReadError:
         FileClose(1)
 
 CondSetError:
@@ -216,8 +218,10 @@ CondSetError:
 
         ' Close Cutting Conditions File
         FileClose(1)
+        Exit Sub
 
 CutInputSaveError:
+        MsgBox(Err.Description)
 
     End Sub
 
@@ -257,6 +261,7 @@ CutInputSaveError:
 
         ' Open Joker Cutting Conditions File
         FileOpen(1, JokenFile, OpenMode.Input, , , )
+        On Error GoTo JokenReadError
 
         ' Line Input from File and Discard (Title of File)
         JData = LineInput(1)
@@ -288,6 +293,7 @@ CutInputSaveError:
         Loop
 
         ' Close Joker Cutting Conditions File
+JokenReadError:
         FileClose(1)
 
 JokenLoadError:
@@ -340,8 +346,10 @@ JokenLoadError:
 
         ' Close Joker Cutting Conditions File
         FileClose(1)
+        Exit Sub
 
 JokenSaveError:
+        MsgBox(Err.Description)
 
     End Sub
 
@@ -416,6 +424,7 @@ JokenSaveError:
 
         ' Open File
         FileOpen(1, PenFile, OpenMode.Input, , , )
+        On Error GoTo CutReadError
 
         ' Line Input from File and Discard (Title of File)
         PData = LineInput(1)
@@ -446,6 +455,7 @@ JokenSaveError:
         Loop
 
         ' Close File
+CutReadError:
         FileClose(1)
 
 NewFileError:
