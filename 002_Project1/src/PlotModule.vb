@@ -160,7 +160,7 @@ Partial Module PlotModule
 
     Public Declare Function GetLastError Lib "kernel32" () As Integer
 
-    Public Declare Function FlushFileBuffer Lib "kernel32" (ByVal hFile As Integer) As Integer
+    Public Declare Function FlushFileBuffer Lib "kernel32" Alias "FlushFileBuffers" (ByVal hFile As Integer) As Integer
 
 #End Region
 
@@ -681,8 +681,8 @@ Err_GetMaxcondno:
     End Function
 
     ''' <summary>
-    ''' Returns only once 0x11, the ASCII XON (DC1) byte, has been read. Any other byte read while
-    ''' waiting is dropped.
+    ''' Returns once 0x11, the ASCII XON (DC1) byte, has been read, or when a read fails. Any other
+    ''' byte read while waiting is dropped.
     ''' </summary>
     Public Sub GetXonSignal()
         Dim cnt As Short
@@ -696,6 +696,7 @@ Err_GetMaxcondno:
                 dataBuf(cnt) = 0
             Next
             BufFresh = ReadFile(ElUsePortHandle, dataBuf(0), 1, putted, tOverlap)
+            If Not BufFresh Then Exit Do
             If putted <> 0 Then
                 For cnt = 0 To putted
                     If dataBuf(cnt) = &H11 Then  'XON
@@ -774,7 +775,7 @@ CloseLPTEnd:
 
         strPortName = M_main.INIFileData.Communication.PortName
 
-        lMyPortHandle = ComOpen(strPortName)
+        lMyPortHandle = ComOpen("\\.\" & strPortName)
 
         If IntPtrExtensions.Equals(lMyPortHandle, IntPtr.Zero) Then
             MsgBox((My.Resources.str1168 & M_main.INIFileData.Communication.PortName), MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, My.Resources.str1166)
