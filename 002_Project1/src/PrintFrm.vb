@@ -220,7 +220,7 @@ L0:
 		' Kiteny is measured from the bottom, so it is flipped against the printable height.
 		Y = PrintVR - M_main.jele3(Eizumenid).Kiteny
 		If M_main.jele3(Eizumenid).WK_Flag = 1 Then  '用紙マスクが長円なら
-			EDrawObjGraphic.DrawEllipse(New Pen(ColorTranslator.FromOle(PrintColorCode)), CSng(VB6Compatibility.ToPixelsX(X, VB6Compatibility.ScaleMode.Millimeters)), CSng(VB6Compatibility.ToPixelsY((Y - Bukai_Wide), VB6Compatibility.ScaleMode.Millimeters)), CSng(VB6Compatibility.ToPixelsX(Bukai_High, VB6Compatibility.ScaleMode.Millimeters)), CSng(VB6Compatibility.ToPixelsY(Bukai_High, VB6Compatibility.ScaleMode.Millimeters)))
+			EDrawObjGraphic.DrawEllipse(New Pen(ColorTranslator.FromOle(PrintColorCode)), CSng(VB6Compatibility.ToPixelsX(X, VB6Compatibility.ScaleMode.Millimeters)), CSng(VB6Compatibility.ToPixelsY((Y - Bukai_High), VB6Compatibility.ScaleMode.Millimeters)), CSng(VB6Compatibility.ToPixelsX(Bukai_High, VB6Compatibility.ScaleMode.Millimeters)), CSng(VB6Compatibility.ToPixelsY(Bukai_High, VB6Compatibility.ScaleMode.Millimeters)))
 
 		Else
 
