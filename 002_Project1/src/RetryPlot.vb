@@ -13,7 +13,7 @@ Friend Class RetryPlot
 		no = MsgBoxResult.No
 	End Enum
 
-	Private mDialogResult As EnumDialogResult
+	Private mDialogResult As EnumDialogResult = EnumDialogResult.Cancel
 	Private mIsRoller As Boolean
 	ReadOnly Property FormDialogResult() As EnumDialogResult
 		Get
@@ -33,7 +33,7 @@ Friend Class RetryPlot
 
 		mDialogResult = EnumDialogResult.no
 		' Only the two buttons set the result; closing by the title bar's close box leaves it
-		' unassigned.
+		' as Cancel.
 		Me.Close()
 
 	End Sub
