@@ -250,8 +250,8 @@ Module Spline
         Dim sl As Single, dx As Single, dy As Single, dL As Single, i As Short
 
         sl = 0
-        ' Sums the sampled polyline from index 1 onward.
-        For i = 2 To SplineOutPoints
+        ' Sums the sampled polyline from index 0 onward.
+        For i = 1 To SplineOutPoints
             dx = SplineOut(i).X - SplineOut(i - 1).X
             dy = SplineOut(i).Y - SplineOut(i - 1).Y
             dL = Sqrt(dx * dx + dy * dy)
