@@ -89,7 +89,7 @@ Friend Class SelectAtusa
             ' current cell changes how many rows are searched.
             For i = 0 To CondSet.grdATU.CurrentCell.RowIndex
                 ' Matches by text; with duplicate thicknesses the last matching row's ID wins.
-                If tickList.Text = CondSet.grdATU(1, i).Value Then
+                If tickList.Text = CStr(CSng(Val(CondSet.grdATU(1, i).Value))) Then
                     EobjSetProp.SelAtuID = CShort(CondSet.grdATU(0, i).Value)
                 End If
             Next i
