@@ -51,10 +51,10 @@ Friend Class SelectCutter
         ' An empty name or the str1037 text leaves no item preselected.
         If EobjSetProp.TempCutterName <> "" And EobjSetProp.TempCutterName <> Buf Then
             iCount = 0
-            Do Until List1.Items(iCount) = EobjSetProp.TempCutterName
+            Do Until iCount >= List1.Items.Count OrElse List1.Items(iCount) = EobjSetProp.TempCutterName
                 iCount = iCount + 1
             Loop
-            List1.SelectedIndex = iCount
+            If iCount < List1.Items.Count Then List1.SelectedIndex = iCount
         End If
 	End Sub
 End Class

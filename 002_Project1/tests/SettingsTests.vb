@@ -273,4 +273,12 @@ Public Class SettingsTests
         Assert.Equal("SP1;FS 10, 1;VS10;1000,280,1000,680,200,680,200,280;", sent)
     End Sub
 
+    <Fact>
+    Public Sub CutterPickerOpensWhenTheRememberedCutterIsNoLongerListed()
+        debug_m.EobjSetProp.TempCutterName = "Gone"
+        RunDialog(Project1.My.MyProject.Forms.SelectCutter,
+            OnTop(Of SelectCutter)(Sub(f) f.Command2.PerformClick()))
+        Project1.My.MyProject.Forms.SelectCutter.Dispose()
+    End Sub
+
 End Class
