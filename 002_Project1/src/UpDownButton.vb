@@ -4,6 +4,11 @@ Imports System.Windows.Forms
 Public Class UpDownButton
     Inherits Button
     Private _UpDownKind, _UpDownOrientation As String
+    Private _painting As Boolean
+    ' While painting, the caption is only blanked and restored, so the change is not announced.
+    Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
+        If Not _painting Then MyBase.OnTextChanged(e)
+    End Sub
     Public Property UpDownKind() As UpDownButton.Kind
         Get
             Return _UpDownKind
@@ -26,6 +31,7 @@ Public Class UpDownButton
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
         Dim points As PointF() = Nothing
         Dim savedText = Me.Text
+        _painting = True
 
         ' Vertices are fractions of the current size, so the arrow scales with the button; a
         ' 100x40 horizontal Up button gets (30,12), (30,26), (65,20).
@@ -71,6 +77,7 @@ Public Class UpDownButton
         End Using
         ' Puts the caption back, so Text keeps its value outside painting.
         Me.Text = savedText
+        _painting = False
     End Sub
     Public Enum Kind
         Up
