@@ -81,7 +81,9 @@ Friend Class ViewWin
 			' warning and a cleared view.
 			If SsRitu < 0.02 Then
 				MsgBox(My.Resources.str1165)
-				Draw_m.EDrawObj.CreateGraphics.Clear(Color.White)
+				Using g As Graphics = Draw_m.EDrawObj.CreateGraphics
+					g.Clear(Color.White)
+				End Using
 			Else
 				
 				'Mouse_x, Mouse_y => クリックされたx,y座標
@@ -136,14 +138,14 @@ Friend Class ViewWin
 				
 				' Work-area and snap offsets are divided by the same ratio to stay aligned with
 				' the drawing; zero values stay untouched.
-				If jele3(0).WK_HL <> 0 And jele3(0).WK_VR <> 0 Then
+				If jele3(0).WK_HL <> 0 Or jele3(0).WK_VR <> 0 Then
 					
 					jele3(0).WK_HL = jele3(0).WK_HL / ZoomRitu
 					jele3(0).WK_VR = jele3(0).WK_VR / ZoomRitu
 					
 				End If
 				
-				If Draw_m.EDrawObj.ECatchHoseiX <> 0 And Draw_m.EDrawObj.ECatchHoseiY <> 0 Then
+				If Draw_m.EDrawObj.ECatchHoseiX <> 0 Or Draw_m.EDrawObj.ECatchHoseiY <> 0 Then
 					Draw_m.EDrawObj.ECatchHoseiX = Draw_m.EDrawObj.ECatchHoseiX / ZoomRitu
 					Draw_m.EDrawObj.ECatchHoseiY = Draw_m.EDrawObj.ECatchHoseiY / ZoomRitu
 				End If
@@ -152,7 +154,9 @@ Friend Class ViewWin
 			If SsRitu > 300 Then
 				
 				MsgBox(My.Resources.str1406)
-				Draw_m.EDrawObj.CreateGraphics.Clear(Color.White)
+				Using g As Graphics = Draw_m.EDrawObj.CreateGraphics
+					g.Clear(Color.White)
+				End Using
 			Else
 				
 				If DataEdit.D1x = Mouse_x And DataEdit.D1y = Mouse_y Then
