@@ -798,6 +798,7 @@ ErrorHandler:
         ChDir(My.Application.Info.DirectoryPath)
         Exit Sub
 ErrorHandler:
+        FileClose(DXF_m.FileNum)
         ChDir(My.Application.Info.DirectoryPath)
     End Sub
 
@@ -870,6 +871,7 @@ ErrorHandler:
         ChDir(My.Application.Info.DirectoryPath)
         Exit Sub
 ErrorHandler:
+        FileClose(DXF_m.FileNum)
         ChDir(My.Application.Info.DirectoryPath)
     End Sub
 
