@@ -229,6 +229,7 @@ Module Draw_m
         ' The previous Graphics is disposed before a new one is created.
         If Not IsNothing(EDrawObjGraphic) Then
             EDrawObjGraphic.Dispose()
+            EDrawObjGraphic = Nothing
         End If
 
         If TypeOf targetObj Is Form1 Then
@@ -364,12 +365,12 @@ Module Draw_m
     End Function
 
     ''' <summary>
-    ''' Applies the current group offset to Databuff1. For type 4, X2 and Y2 are semi-axes rather
-    ''' than a point, so only the centre moves. Reserve values are rounded to whole numbers by CInt.
+    ''' Applies the current group offset to Databuff1. For types 4 and 7, X2 and Y2 are sizes rather
+    ''' than a point, so only the anchor moves. Reserve values are rounded to whole numbers by CInt.
     ''' </summary>
     Private Sub GoroupChange()
         With Databuff1
-            If .uiType <> 4 Then
+            If .uiType <> 4 AndAlso .uiType <> 7 Then
                 .X1 = .X1 + E_Groupdata.OfsetX
                 .Y1 = .Y1 + E_Groupdata.OfsetY
                 .X2 = .X2 + E_Groupdata.OfsetX
@@ -606,7 +607,7 @@ Module Draw_m
             Temp2 = 2
             C1 = (SPy(k + 1) - SPy(k)) / (SPx(k + 1) - SPx(k))
             C2 = (SPy(k) - SPy(k - 1)) / (SPx(k) - SPx(k - 1))
-            C3 = (SPx(k + 1) - SPy(k)) / (SPx(k + 1) - SPx(k - 1))
+            C3 = (SPx(k + 1) - SPx(k)) / (SPx(k + 1) - SPx(k - 1))
             F = 6 * (C1 - C2) / (SPx(k + 1) - SPx(k - 1))
             SpA(k) = Temp2
             SpB(k) = F
@@ -901,7 +902,7 @@ L0:
                 ReDim SSplinePoint(DumyPoint(0).angle + 1)
                 SpDraw = True
             End If
-            SpPointCount = 1
+            SpPointCount = 0
         End If
         Exit Function
     End Function

@@ -80,4 +80,33 @@ Partial Public Class MenuEditTests
         SettingsTests.RunDialog(Sub() main.DoubleLine_edit_menu.PerformClick(), Answer("OK"))
         Assert.Equal(5, Lines().Count)
     End Sub
+
+    <Fact>
+    Public Sub ClickOnASplinesLastPoint_PicksIt()
+        ' A spline as stored: an opening marker (type 6, angle = number of pieces), its pieces
+        ' (type 5) through (10,10), (20,20), (30,10), (40,20), then the closing marker.
+        Dim pts = {10, 10, 20, 20, 30, 10, 40, 20}
+        Dim size = Runtime.InteropServices.Marshal.SizeOf(GetType(debug_m.DataElement))
+        Dim block = debug_m.GlobalAlloc(debug_m.GMEM_ZEROINIT, size * 5)
+        Try
+            For k = 0 To 4
+                Dim e As debug_m.DataElement
+                e.Initialize()
+                e.uiType = If(k = 0 OrElse k = 4, 6S, 5S)
+                If k = 0 Then e.angle = 3
+                If e.uiType = 5 Then e.X1 = pts(2 * k - 2) : e.Y1 = pts(2 * k - 1) : e.X2 = pts(2 * k) : e.Y2 = pts(2 * k + 1)
+                e.Lpafter = block + size * (k + 1)
+                debug_m.SetElementWrapper(block + size * k, e)
+            Next
+            Dim m As debug_m.M_MinData
+            m.Initialize()
+            m.Lpstart = block : m.uiCount = 5
+            debug_m.E_Groupdata = Nothing
+            Draw_m.SelectGosa = 2
+            Draw_m.SelDownx = 40 : Draw_m.SelDowny = 20
+            Assert.NotEqual(IntPtr.Zero, Draw_m.SMimSelect(m))
+        Finally
+            debug_m.GlobalFree(block)
+        End Try
+    End Sub
 End Class
