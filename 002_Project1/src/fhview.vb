@@ -300,6 +300,7 @@ EddRead2:
         GC.Collect()
         Call (New HPGLBase).hpglread(Text1.Text)
         If iReadcount = 0 Then
+            Me.Cursor = Windows.Forms.Cursors.Default
             Exit Sub
         End If
 
