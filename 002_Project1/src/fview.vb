@@ -310,6 +310,7 @@ L2:
         Draw_m.DrawOBJ = False
         Me.Cursor = Cursors.Default
         M_main.OldDxfReadCancel = False
+        DXF_m.BdClickFlag = False
     End Sub
     '*********************************************************
     '非同期処理中、ダブルクリックされるとエラーをおこすため追加
@@ -356,7 +357,10 @@ L2:
         DXF_m.DxfB = New DXFBase
         DXF_m.DxfB.dxfread(Text1.Text)
         ' With nothing read, the dialog stays open.
-        If DXF_m.iReadcount = 0 Then Exit Sub
+        If DXF_m.iReadcount = 0 Then
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
 
         Draw_m.DrawOBJ = True
         debug_m.ReadEleData = New debug_m.DataElement(DXF_m.iReadcount) {}
