@@ -186,8 +186,8 @@ Partial Module PlotModule
                     ' settings.
                     EfNoCutMinR = False
                     EfNoCutPen = False
-                    PlotCtrl(CFGFileData.Command.PENUP)
-                    Call CutCondSet()
+                    If PlotCtrl(CFGFileData.Command.PENUP) = False Then Return False
+                    If CutCondSet() = False Then Return False
                 End If
 
 
