@@ -171,11 +171,16 @@ Friend Class KihonDB
         grdSelCancel = True
 
         ' All four files are rewritten from the grids and overwrite what is on disk. Each writer
-        ' catches its own exceptions, so a failed write shows no message.
+        ' catches its own exceptions, shows the message and sets bError; the form then stays open.
+        bError = False
         MyPensRewrite()
         CondSetRewrite()
         JokenRewrite()
         CutConditionNameRewrite()
+        If bError Then
+            grdSelCancel = False
+            Exit Sub
+        End If
 
         System.Windows.Forms.Application.DoEvents()
 
@@ -346,6 +351,9 @@ Friend Class KihonDB
             u1 = grdMyPEN.Item(columnID, curRow - 1).Value
             grdMyPEN.Item(columnID, curRow - 1).Value = grdMyPEN.Item(columnID, curRow).Value
             grdMyPEN.Item(columnID, curRow).Value = u1
+            u1 = grdMyPEN.Item(columnID, curRow - 1).Tag
+            grdMyPEN.Item(columnID, curRow - 1).Tag = grdMyPEN.Item(columnID, curRow).Tag
+            grdMyPEN.Item(columnID, curRow).Tag = u1
         Next
         grdMyPEN.ClearSelection()
 
@@ -383,6 +391,9 @@ Friend Class KihonDB
             u1 = grdMyPEN.Item(columnID, curRow + 1).Value
             grdMyPEN.Item(columnID, curRow + 1).Value = grdMyPEN.Item(columnID, curRow).Value
             grdMyPEN.Item(columnID, curRow).Value = u1
+            u1 = grdMyPEN.Item(columnID, curRow + 1).Tag
+            grdMyPEN.Item(columnID, curRow + 1).Tag = grdMyPEN.Item(columnID, curRow).Tag
+            grdMyPEN.Item(columnID, curRow).Tag = u1
         Next
         grdMyPEN.ClearSelection()
 
@@ -479,6 +490,9 @@ Friend Class KihonDB
             u1 = grdCutConditionName.Item(columnID, curRow - 1).Value
             grdCutConditionName.Item(columnID, curRow - 1).Value = grdCutConditionName.Item(columnID, curRow).Value
             grdCutConditionName.Item(columnID, curRow).Value = u1
+            u1 = grdCutConditionName.Item(columnID, curRow - 1).Tag
+            grdCutConditionName.Item(columnID, curRow - 1).Tag = grdCutConditionName.Item(columnID, curRow).Tag
+            grdCutConditionName.Item(columnID, curRow).Tag = u1
         Next
 
 
@@ -519,6 +533,9 @@ Friend Class KihonDB
             u1 = grdCutConditionName.Item(columnID, curRow + 1).Value
             grdCutConditionName.Item(columnID, curRow + 1).Value = grdCutConditionName.Item(columnID, curRow).Value
             grdCutConditionName.Item(columnID, curRow).Value = u1
+            u1 = grdCutConditionName.Item(columnID, curRow + 1).Tag
+            grdCutConditionName.Item(columnID, curRow + 1).Tag = grdCutConditionName.Item(columnID, curRow).Tag
+            grdCutConditionName.Item(columnID, curRow).Tag = u1
         Next
 
 
@@ -596,34 +613,18 @@ Friend Class KihonDB
                     Dim OldCondNoText As String
                     Dim OldCondNo As Short
                     Dim NewCondNo As Short
-                    Dim TokenCount As Short
-                    Dim Pos As Integer
                     OldCondNoText = grdCutConditionName.Item(0, ChkRow).Value.ToString
                     NewCondNo = CShort(OldCondNoText)
                     NewCondNo = Int(Val(OldCondNoText))
 
-                    Dim ColNum As Short
-                    ColNum = grdCutConditionName.Columns.Count
-                    Dim Workstr(ColNum) As String
-
-                    Dim buf As String
-                    ' The old number is found by row position in the file on disk. That file still
-                    ' holds the order read at startup, because it is rewritten only on exit. Data
-                    ' row N of the file is matched to grid row N, and the header line is skipped
-                    ' first. For a row past the file's last record, OldCondNo stays 0.
-                    FileOpen(1, EsMyDocPlotterFolder & "\OutputConditionNameData.csv", OpenMode.Input)
-                    buf = LineInput(1)
-                    Pos = 0
-                    While Not EOF(1)
-                        buf = LineInput(1)
-                        Call GetToken(buf, ",", Workstr, TokenCount)
-                        If Pos = ChkRow Then
-                            OldCondNo = CShort(Workstr(0))
-                            Exit While
-                        End If
-                        Pos += 1
-                    End While
-                    FileClose(1)
+                    ' The old number is the ID the linked rows use, kept in the ID cell's Tag
+                    ' from loading and from the last check. Up and Down move it with the row. A
+                    ' new row has none and keeps its number.
+                    OldCondNo = NewCondNo
+                    If grdCutConditionName.Item(0, ChkRow).Tag IsNot Nothing Then
+                        OldCondNo = CShort(Int(Val(grdCutConditionName.Item(0, ChkRow).Tag.ToString)))
+                    End If
+                    grdCutConditionName.Item(0, ChkRow).Tag = CStr(NewCondNo)
 
                     ' ジョケン
                     Dim i As Integer
@@ -782,32 +783,17 @@ Friend Class KihonDB
                 Dim OldPenNoText As String
                 Dim OldPenNo As Short
                 Dim NewPenNo As Short
-                Dim TokenCount As Short
-                Dim Pos As Integer
                 OldPenNoText = grdMyPEN.Item(0, ChkRow).Value.ToString
                 NewPenNo = CShort(OldPenNoText)
                 NewPenNo = Int(Val(OldPenNoText))
 
-                Dim ColNum As Short
-                ColNum = grdMyPEN.Columns.Count
-                Dim Workstr(ColNum - 1) As String
-
-                Dim buf As String
-                ' MyPens.csv sits directly in EsMyDocFolder, not in the plotter subfolder.
-                ' EsMyDocFolder already ends with "\".
-                FileOpen(1, EsMyDocFolder & "MyPens.csv", OpenMode.Input)
-                buf = LineInput(1)
-                Pos = 0
-                While Not EOF(1)
-                    buf = LineInput(1)
-                    Call GetToken(buf, ",", Workstr, TokenCount)
-                    If Pos = ChkRow Then
-                        OldPenNo = CShort(Workstr(0))
-                        Exit While
-                    End If
-                    Pos += 1
-                End While
-                FileClose(1)
+                ' The old number is the ID the linked rows use, kept in the ID cell's Tag as
+                ' for the condition names.
+                OldPenNo = NewPenNo
+                If grdMyPEN.Item(0, ChkRow).Tag IsNot Nothing Then
+                    OldPenNo = CShort(Int(Val(grdMyPEN.Item(0, ChkRow).Tag.ToString)))
+                End If
+                grdMyPEN.Item(0, ChkRow).Tag = CStr(NewPenNo)
 
                 ' ジョケン
                 For i = 0 To grdJoken.Rows.Count - 1
@@ -952,10 +938,12 @@ Friend Class KihonDB
             For i = 0 To ColNum - 1
                 grdMyPEN.Item(i, Pos).Value = Workstr(i)
             Next
+            grdMyPEN.Item(0, Pos).Tag = Workstr(0)
         End While
         FileClose(1)
         Exit Sub
 FileErrorMyPens:
+        FileClose(1)
 
     End Sub
 
@@ -986,11 +974,13 @@ FileErrorMyPens:
             For i = 0 To ColNum - 1
                 grdCutConditionName.Item(i, Pos).Value = Workstr(i)
             Next
+            grdCutConditionName.Item(0, Pos).Tag = Workstr(0)
         End While
 
         FileClose(1)
         Exit Sub
 FileError:
+        FileClose(1)
 
     End Sub
 
@@ -1230,6 +1220,9 @@ FileError:
             FileClose(1)
 
         Catch ex As Exception
+            FileClose(1)
+            bError = True
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, AplName)
         End Try
 
     End Sub
@@ -1264,6 +1257,9 @@ FileError:
             FileClose(1)
 
         Catch ex As Exception
+            FileClose(1)
+            bError = True
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, AplName)
         End Try
     End Sub
 
@@ -1300,6 +1296,9 @@ FileError:
             FileClose(1)
 
         Catch ex As Exception
+            FileClose(1)
+            bError = True
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, AplName)
         End Try
     End Sub
 
@@ -1333,6 +1332,9 @@ FileError:
             FileClose(1)
 
         Catch ex As Exception
+            FileClose(1)
+            bError = True
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, AplName)
         End Try
     End Sub
 
@@ -1394,6 +1396,7 @@ FileError:
             FileClose(1)
             bError = False
         Catch ex As Exception
+            FileClose(1)
             bError = True
         End Try
     End Sub
@@ -1432,6 +1435,7 @@ FileError:
             FileClose(1)
             bError = False
         Catch ex As Exception
+            FileClose(1)
             bError = True
         End Try
     End Sub
@@ -1479,9 +1483,10 @@ FileError:
                 End If
                 grdCondSet.Rows.RemoveAt(rowID)
                 RowCnt -= 1
+                rowID -= 1
             End If
             rowID += 1
-        Loop Until rowID > RowCnt - 2
+        Loop Until rowID > RowCnt - 1
 
     End Function
 

@@ -108,4 +108,23 @@ Public Class KihonDBTests
         ' CUTTERNO (column 3) followed pen 3 to 7; pen 2 stayed.
         Assert.Equal({"2", "7"}, {CStr(form.grdJoken.Item(3, 0).Value), CStr(form.grdJoken.Item(3, 1).Value)})
     End Sub
+
+    <Fact>
+    Public Sub ConditionNumberChangedAfterAMoveCarriesItsOwnRows()
+        form.grdCutConditionName.Rows(1).Selected = True
+        Run("CutConditionName_Up_Button_Click", form.CutConditionName_Up_Button, EventArgs.Empty)
+        form.grdCutConditionName.Item(0, 0).Value = "9"
+        Assert.Equal("", Check("CutConditionNameLineCheck", 0))
+        ' Cardboard (2) moved to the top and became 9; Paper's rows keep 1.
+        Assert.Equal({"1", "9"}, {CStr(form.grdJoken.Item(0, 0).Value), CStr(form.grdJoken.Item(0, 1).Value)})
+        Assert.Equal({"1", "9"}, {CStr(form.grdCondSet.Item(0, 0).Value), CStr(form.grdCondSet.Item(0, 1).Value)})
+    End Sub
+
+    <Fact>
+    Public Sub AnEmptyPenFileLeavesTheConditionNamesLoading()
+        File.WriteAllText(Path.Combine(root, "MyPens.csv"), "")
+        Run("MyPensLoad")
+        Run("grdConditionNameLoad")
+        Assert.Equal({"Paper", "Cardboard"}, {CStr(form.grdCutConditionName.Item(1, 0).Value), CStr(form.grdCutConditionName.Item(1, 1).Value)})
+    End Sub
 End Class
