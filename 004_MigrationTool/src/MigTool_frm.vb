@@ -112,9 +112,10 @@ Public Class MigTool_frm
 
         Using FBD As New FolderBrowserDialog
             FBD.Description = My.Resources.str0201
-            If FBD.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                DBFolder_Text.Text = FBD.SelectedPath
+            If FBD.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
+                Exit Sub
             End If
+            DBFolder_Text.Text = FBD.SelectedPath
 
             '1.Materials.csv
             If VB.Dir(FBD.SelectedPath + "\Materials.csv", FileAttribute.Directory) = "" Then
@@ -176,8 +177,7 @@ Public Class MigTool_frm
 
         MyString = VB.Dir("*.cfg", FileAttribute.Normal)
 
-        ' With no .cfg files the combo box stays empty, and SelectedItem is Nothing for the
-        ' machine folder paths built later.
+        ' With no .cfg files the combo box stays empty, and OK then refuses to migrate.
         If MyString = "" Then
             MsgBox(My.Resources.str0202)
             Exit Sub
@@ -243,6 +243,11 @@ Public Class MigTool_frm
         '5.MyCondSet.csv
         If VB.Dir(DBFolder_Text.Text + "\MyCondSet.csv", FileAttribute.Directory) = "" Then
             MsgBox(My.Resources.str0203)
+            Exit Sub
+        End If
+
+        If PlotterName_ComboBox.SelectedItem Is Nothing Then
+            MsgBox(My.Resources.str0202)
             Exit Sub
         End If
 
@@ -466,9 +471,9 @@ Public Class MigTool_frm
                     If S_Mig(1, s) = S_Temp(1, i) + DupPenName Then
 
                         Dup_Cnt = Dup_Cnt + 1
-                        DupPenName = DupPenName + "-" + CStr(Dup_Cnt)
+                        DupPenName = "-" + CStr(Dup_Cnt)
 
-                        s = 0
+                        s = -1
                     End If
 
                 Next
