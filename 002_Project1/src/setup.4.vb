@@ -38,7 +38,7 @@ Partial Friend Class Setup
             Input_Str = CStr(DefSpeed)
         End If
         CommentSpeed = TextBox_CommentSpeed.Text
-        ' Japanese input may contain full-width digits, which IsNumeric and Val would not read as
+        ' Japanese input may contain full-width digits, which IsNumeric and CDbl would not read as
         ' a number.
         If M_main.AppLang = "JP" Then
             CommentSpeed = StrConv(CommentSpeed, VbStrConv.Narrow, 0)
@@ -50,16 +50,16 @@ Partial Friend Class Setup
         End If
         ' DecimalPoint is used as a scale factor and must not be zero. With DecimalPoint 10, 12.37
         ' becomes 123.7, then 123, then 12.3. Floor rounds negative values away from zero.
-        Dim tmp As Single = CSng(Val(CommentSpeed))
+        Dim tmp As Single = CSng(CDbl(CommentSpeed))
         tmp = tmp * DecimalPoint
         tmp = CSng(Math.Floor(CDbl(tmp)))
         tmp = tmp / DecimalPoint
         CommentSpeed = tmp.ToString()
         ' Clamping comes after truncation, so MaxSpeed and MinSpeed are stored exactly as they
         ' are, not cut.
-        If Val(CommentSpeed) > MaxSpeed Then
+        If CDbl(CommentSpeed) > MaxSpeed Then
             CommentSpeed = CStr(MaxSpeed)
-        ElseIf Val(CommentSpeed) < MinSpeed Then
+        ElseIf CDbl(CommentSpeed) < MinSpeed Then
             CommentSpeed = CStr(MinSpeed)
         End If
 
