@@ -18,7 +18,7 @@ Partial Public Class MakeCondition
 		End If
 
 		CurPosStr = MakeCond1timeZpos_Text.Text
-		' Full-width digits typed under Japanese input are narrowed so IsNumeric and Val accept
+		' Full-width digits typed under Japanese input are narrowed so IsNumeric and CDbl accept
 		' them.
 		If AppLang = "JP" Then _
 		CurPosStr = StrConv(CurPosStr, VbStrConv.Narrow, 0)
@@ -31,7 +31,7 @@ Partial Public Class MakeCondition
 		'DecimalPoint考慮
 		Dim dec_ As Short = CFGFileData.Config.WorkThicknessParam.DecimalPoint
 		Dim tmp As Single
-		tmp = Val(CurPosStr)
+		tmp = CDbl(CurPosStr)
 		' Truncates to the step set by DecimalPoint, used as a multiplier, e.g. 100 turns 1.237
 		' into 1.23.
 		tmp = tmp * dec_
@@ -40,7 +40,7 @@ Partial Public Class MakeCondition
 		CurPosStr = tmp.ToString
 		MakeCond1timeZpos_Text.Text = CurPosStr
 
-		If Not CondSet.checkParam(Val(CurPosStr), defMax, defMin, ovFlg) Then
+		If Not CondSet.checkParam(CDbl(CurPosStr), defMax, defMin, ovFlg) Then
 			If ovFlg Then
 				MakeCond1timeZpos_Text.Text = defMax
 			Else
