@@ -115,7 +115,7 @@ Partial Public Class MakeCondition
             box.Text = value
             Exit Sub
         End If
-        Dim tmp As Single = Val(s)
+        Dim tmp As Single = CDbl(s)
         tmp = Math.Floor(tmp * param.DecimalPoint) / param.DecimalPoint
         box.Text = tmp.ToString
         If Not CondSet.checkParam(tmp, param.MaxParam, param.MinParam, ovFlg) Then
