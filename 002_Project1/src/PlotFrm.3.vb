@@ -98,9 +98,9 @@ Partial Friend Class PlotFrm
             Exit Sub
         End If
 
-        ' Under Japanese, full-width characters are narrowed so Val sees half-width digits.
+        ' Under Japanese, full-width characters are narrowed so CDbl sees half-width digits.
         If AppLang = "JP" Then SpeedParamStr = StrConv(SpeedParamStr, VbStrConv.Narrow)
-        SpeedParam = CSng(Val(SpeedParamStr))
+        SpeedParam = CSng(CDbl(SpeedParamStr))
 
         ' Truncates rather than rounds to the step set by DecimalPoint: with DecimalPoint 10,
         ' 12.37 becomes 123.7, then 123, then 12.3. Math.Floor goes toward minus infinity, so
@@ -137,7 +137,7 @@ Partial Friend Class PlotFrm
         End If
 
         If AppLang = "JP" Then PressParamStr = StrConv(PressParamStr, VbStrConv.Narrow)
-        PressParam = CSng(Val(PressParamStr))
+        PressParam = CSng(CDbl(PressParamStr))
 
         PressParam = PressParam * CFGFileData.Tool.PenPressParam.DecimalPoint
         PressParam = Math.Floor(PressParam)
@@ -169,7 +169,7 @@ Partial Friend Class PlotFrm
         End If
 
         If AppLang = "JP" Then SpeedParamStr = StrConv(SpeedParamStr, VbStrConv.Narrow)
-        SpeedParam = CSng(Val(SpeedParamStr))
+        SpeedParam = CSng(CDbl(SpeedParamStr))
 
         SpeedParam = SpeedParam * CFGFileData.Tool.PenSpeedParam.DecimalPoint
         SpeedParam = Math.Floor(SpeedParam)
