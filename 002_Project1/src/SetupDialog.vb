@@ -703,7 +703,7 @@ ERR_NUMERIC:
             ' The value is cut, not rounded, to the step that iRet sets: with iRet 10, 12.37
             ' becomes 123.7, then 123, then 12.3. Math.Floor moves negatives down, so -1.25
             ' becomes -1.3.
-            DecimalPointsEdit = CSng(Val(EditData))  '小数点以下桁数対応 20001127
+            DecimalPointsEdit = CSng(CDbl(EditData))  '小数点以下桁数対応 20001127
             DecimalPointsEdit = DecimalPointsEdit * iRet
             DecimalPointsEdit = Math.Floor(DecimalPointsEdit)
             DecimalPointsEdit = DecimalPointsEdit / iRet
@@ -712,12 +712,12 @@ ERR_NUMERIC:
 
             ' Clamping comes after the cut, so a cut value outside the limits is replaced by Min
             ' or Max exactly. With Min 10 and Max 200, 250 becomes 200.
-            If Val(EditData) > Max Then
+            If CDbl(EditData) > Max Then
 
 
                 EditData = CStr(Max)
 
-            ElseIf Val(EditData) < Min Then
+            ElseIf CDbl(EditData) < Min Then
 
                 EditData = CStr(Min)
 
