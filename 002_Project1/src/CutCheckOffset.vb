@@ -60,8 +60,8 @@ Friend Class CutCheckOffset
             MsgBox(My.Resources.str1075)
             Exit Sub
         End If
-        EobjSetProp.CheckOffsetX = Val(x)
-        EobjSetProp.CheckOffsetY = Val(y)
+        EobjSetProp.CheckOffsetX = CDbl(x)
+        EobjSetProp.CheckOffsetY = CDbl(y)
         Me.Close()
     End Sub
 
