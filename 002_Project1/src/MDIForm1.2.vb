@@ -695,7 +695,10 @@ Partial Class MDIForm1
         ChDir(My.Application.Info.DirectoryPath)
         Exit Sub
 ErrorHandler:
-
+        Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
+        Call Shokika1()
+        ZumenLoadEditOn()
     End Sub
 
 End Class
