@@ -147,7 +147,7 @@ DriveErr2:
         Dim cptr As IntPtr
         Dim mx As Single
         Dim str(0) As TextDataType
-        Dim ReadErrFlag As Boolean
+        Dim ReadOkFlag As Boolean
 
 new_file1_select:
         TaniHenka = False
@@ -185,10 +185,10 @@ new_file1_select:
         TextCount = Textcountbuff
         DxfB = Nothing
         GC.Collect()
-        ReadErrFlag = (New HPGLBase).hpglread(Text1.Text)
+        ReadOkFlag = (New HPGLBase).hpglread(Text1.Text)
         CurViewFlag = True
         DoEventsFlag = False
-        If ReadErrFlag = True Then
+        If ReadOkFlag = True Then
             If iReadcount <> 0 Then
                 GoTo EddRead
             Else
@@ -255,7 +255,7 @@ EddRead:
         Exit Sub
 
 EddRead2:
-        If ReadErrFlag = True Then
+        If ReadOkFlag = True Then
             MsgBox(My.Resources.str1081)
         End If
 
