@@ -43,26 +43,26 @@ Partial Friend Class CondSet
                     ' An unknown tool name skips the cell settings below. The milling and V-cut
                     ' tab flags and the tab draw mode are still recomputed.
                     If toolIndex <> -1 Then
-                    Conditions_DataGrid_SetEnable(Blade_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).BladeSet)
-                    Conditions_DataGrid_SetEnable(Press_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).PressSet)
-                    Conditions_DataGrid_SetEnable(ZPos_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).ZPosSet)
-                    Conditions_DataGrid_SetEnable(Speed_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).SpeedSet)
-                    Conditions_DataGrid_SetEnable(CuttingCount_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).CuttingCountSet)
-                    Conditions_DataGrid_SetEnable(UpDownCut_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).UpDownCutSet)
-                    Conditions_DataGrid_SetEnable(Rpm_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).RpmSet)
-                    Conditions_DataGrid_SetEnable(ZSpeed_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).ZSpeedSet)
-                    Conditions_DataGrid_SetEnable(VUncut_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).VUncutSet)
-                    Conditions_DataGrid_SetEnable(VOffset_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).VOffsetSet)
-                    ' Defaults are filled only after the enable state is set. Only the columns
-                    ' this tool allows get values.
-                    conditionParamReset_ToolParamDefaultSet(changedRow)
-                    If CFGFileData.Tool.ToolData(toolIndex).PressTypeG = True Then 'G.工具スピードのプレス値
-                        ' The header belongs to the whole column, so it follows the last row whose
-                        ' tool was chosen by name. The tool-number branch does not change it.
-                        Conditions_DataGrid.Columns(Press_Column.Index).HeaderCell.Value = My.Resources.str0323
-                    Else
-                        Conditions_DataGrid.Columns(Press_Column.Index).HeaderCell.Value = My.Resources.str0336
-                    End If
+                        Conditions_DataGrid_SetEnable(Blade_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).BladeSet)
+                        Conditions_DataGrid_SetEnable(Press_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).PressSet)
+                        Conditions_DataGrid_SetEnable(ZPos_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).ZPosSet)
+                        Conditions_DataGrid_SetEnable(Speed_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).SpeedSet)
+                        Conditions_DataGrid_SetEnable(CuttingCount_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).CuttingCountSet)
+                        Conditions_DataGrid_SetEnable(UpDownCut_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).UpDownCutSet)
+                        Conditions_DataGrid_SetEnable(Rpm_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).RpmSet)
+                        Conditions_DataGrid_SetEnable(ZSpeed_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).ZSpeedSet)
+                        Conditions_DataGrid_SetEnable(VUncut_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).VUncutSet)
+                        Conditions_DataGrid_SetEnable(VOffset_Column.Index, changedRow, CFGFileData.Tool.ToolData(toolIndex).VOffsetSet)
+                        ' Defaults are filled only after the enable state is set. Only the columns
+                        ' this tool allows get values.
+                        conditionParamReset_ToolParamDefaultSet(changedRow)
+                        If CFGFileData.Tool.ToolData(toolIndex).PressTypeG = True Then 'G.工具スピードのプレス値
+                            ' The header belongs to the whole column, so it follows the last row whose
+                            ' tool was chosen by name. The tool-number branch does not change it.
+                            Conditions_DataGrid.Columns(Press_Column.Index).HeaderCell.Value = My.Resources.str0323
+                        Else
+                            Conditions_DataGrid.Columns(Press_Column.Index).HeaderCell.Value = My.Resources.str0336
+                        End If
                     End If
                 End If
             End If
