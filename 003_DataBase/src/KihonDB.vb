@@ -610,12 +610,12 @@ Friend Class KihonDB
                     CutConditionNameLineCheck = True
 
                     '条件NO更新
-                    Dim OldCondNoText As String
+                    Dim NewCondNoText As String
                     Dim OldCondNo As Short
                     Dim NewCondNo As Short
-                    OldCondNoText = grdCutConditionName.Item(0, ChkRow).Value.ToString
-                    NewCondNo = CShort(OldCondNoText)
-                    NewCondNo = Int(Val(OldCondNoText))
+                    NewCondNoText = grdCutConditionName.Item(0, ChkRow).Value.ToString
+                    NewCondNo = CShort(NewCondNoText)
+                    NewCondNo = Int(Val(NewCondNoText))
 
                     ' The old number is the ID the linked rows use, kept in the ID cell's Tag
                     ' from loading and from the last check. Up and Down move it with the row. A
@@ -780,12 +780,12 @@ Friend Class KihonDB
                 grdMyPEN_LineCheck = True
 
                 'ペン番号更新
-                Dim OldPenNoText As String
+                Dim NewPenNoText As String
                 Dim OldPenNo As Short
                 Dim NewPenNo As Short
-                OldPenNoText = grdMyPEN.Item(0, ChkRow).Value.ToString
-                NewPenNo = CShort(OldPenNoText)
-                NewPenNo = Int(Val(OldPenNoText))
+                NewPenNoText = grdMyPEN.Item(0, ChkRow).Value.ToString
+                NewPenNo = CShort(NewPenNoText)
+                NewPenNo = Int(Val(NewPenNoText))
 
                 ' The old number is the ID the linked rows use, kept in the ID cell's Tag as
                 ' for the condition names.
