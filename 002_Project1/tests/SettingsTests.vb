@@ -110,13 +110,7 @@ Public Class SettingsTests
         M_main.MakeMachineDBFile()
         Dim cs = Project1.My.MyProject.Forms.CondSet
         Dim editedPress As Object = Nothing
-        RunDialog(cs,
-            OnTop(Of CondSet)(Sub(f) f.AddCutCondition_Button.PerformClick()),
-            OnTop(Of AddCutConditionDialog)(Sub(d)
-                                                d.AddCutConditionName_TextBox.Text = "Felt"
-                                                d.MakeCond_Button.PerformClick()
-                                            End Sub),
-            OnTop(Of MakeCondition)(Sub(d) d.OK_Button.PerformClick()),
+        RunDialog(cs, AddFelt().Concat({
             OnTop(Of CondSet)(Sub(f)
                                   ' An out-of-range pressure typed into the grid is held to the tool's maximum.
                                   Dim g = f.Conditions_DataGrid
@@ -131,7 +125,7 @@ Public Class SettingsTests
                                                  d.AddCutConditionName_TextBox.Text = "FeltCopy"
                                                  d.OK_Button.PerformClick()
                                              End Sub),
-            OnTop(Of CondSet)(Sub(f) f.OK_Button.PerformClick(), Function(f) f.CutConditionComboBox.Text = "FeltCopy"))
+            OnTop(Of CondSet)(Sub(f) f.OK_Button.PerformClick(), Function(f) f.CutConditionComboBox.Text = "FeltCopy")}).ToArray())
         cs.Dispose()
 
         Assert.Equal("100", CStr(editedPress))
@@ -153,13 +147,7 @@ Public Class SettingsTests
         M_main.MakeMachineDBFile()
         Dim cs = Project1.My.MyProject.Forms.CondSet
         Dim shown As String = Nothing, stored As Object = Nothing
-        RunDialog(cs,
-            OnTop(Of CondSet)(Sub(f) f.AddCutCondition_Button.PerformClick()),
-            OnTop(Of AddCutConditionDialog)(Sub(d)
-                                                d.AddCutConditionName_TextBox.Text = "Felt"
-                                                d.MakeCond_Button.PerformClick()
-                                            End Sub),
-            OnTop(Of MakeCondition)(Sub(d) d.OK_Button.PerformClick()),
+        RunDialog(cs, AddFelt().Concat({
             OnTop(Of CondSet)(Sub(f)
                                   ' The grid holds mm/s; a cm/s machine shows a tenth of it.
                                   Dim row = PlotModule.FindCondSetID(1)
@@ -171,11 +159,21 @@ Public Class SettingsTests
                                   shown = f.FluteSpeed_Text.Text
                                   stored = f.grdCondSet(f.grdCondSet_FluteSpeed_Column.Index, row).Value
                                   f.OK_Button.PerformClick()
-                              End Sub, Function(f) f.CutConditionComboBox.Text = "Felt"))
+                              End Sub, Function(f) f.CutConditionComboBox.Text = "Felt")}).ToArray())
         cs.Dispose()
         Assert.Equal("5", shown)
         Assert.Equal(50.0F, CSng(stored))
     End Sub
+
+    ''' <summary>The steps that add a cut condition named Felt through CondSet's Add button and the condition builder.</summary>
+    Private Shared Function AddFelt() As Func(Of Form, Boolean)()
+        Return {OnTop(Of CondSet)(Sub(f) f.AddCutCondition_Button.PerformClick()),
+                OnTop(Of AddCutConditionDialog)(Sub(d)
+                                                    d.AddCutConditionName_TextBox.Text = "Felt"
+                                                    d.MakeCond_Button.PerformClick()
+                                                End Sub),
+                OnTop(Of MakeCondition)(Sub(d) d.OK_Button.PerformClick())}
+    End Function
 
     <Fact>
     Public Sub SetupOkKeepsTheSettingsAndCancelLeavesThem()
