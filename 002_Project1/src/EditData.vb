@@ -194,16 +194,7 @@ Friend Class EditData
                     End If
                     ' SeekData_Memory fills M_Hdc/G_Hdc from the one-group selection that
                     ' InOutData receives.
-                    If Not M_Hdc.Equals(IntPtr.Zero) Then
-                        GlobalUnlock(M_Hdc)
-                        GlobalFree(M_Hdc)
-                        M_Hdc = IntPtr.Zero
-                    End If
-                    If Not G_Hdc.Equals(IntPtr.Zero) Then
-                        GlobalUnlock(G_Hdc)
-                        GlobalFree(G_Hdc)
-                        G_Hdc = IntPtr.Zero
-                    End If
+                    FreeSeekMemory()
                     If Not SeekData_Memory() Then Exit Sub
                     InOutData(Etmemory(Eizumenid), M_Hdc, G_Hdc, SeekCount, SeekCountGroup)
                     i = i + 1
@@ -1739,6 +1730,19 @@ ErrorLine:
         '------------------------------------------------------------------------
         MDIForm1.toolStripStatusLabel2.Text = ""
         EditMode = ""
+        FreeSeekMemory()
+
+        ShokikaK()
+        Shokika1()
+
+
+    End Sub
+
+    ''' <summary>
+    ''' Releases the selection lists that SeekData_Memory allocates in M_Hdc and G_Hdc, and clears
+    ''' both handles.
+    ''' </summary>
+    Private Sub FreeSeekMemory()
         If Not M_Hdc.Equals(IntPtr.Zero) Then
             GlobalUnlock(M_Hdc)
             GlobalFree(M_Hdc)
@@ -1749,11 +1753,6 @@ ErrorLine:
             GlobalFree(G_Hdc)
             G_Hdc = IntPtr.Zero
         End If
-
-        ShokikaK()
-        Shokika1()
-
-
     End Sub
 
     ''' <summary>
