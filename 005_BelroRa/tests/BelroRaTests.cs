@@ -87,6 +87,12 @@ namespace BelroRa.Tests
         public bool Swallows(Keys k) { Message m = new Message(); return ProcessCmdKey(ref m, k); }
     }
 
+    class SortGrid : EllerenDataGridView
+    {
+        public SortGrid() : base(300, 100) { }
+        public void Compare(DataGridViewSortCompareEventArgs e) { OnSortCompare(e); }
+    }
+
     public class BelroRaTests : IfEllerenDataGridViewEvents
     {
         static readonly string Work = Path.Combine(Path.GetTempPath(), "belrora-tests");
@@ -189,6 +195,19 @@ namespace BelroRa.Tests
 
             Assert.Equal("port", grid.Rows[0].Cells[1].Value);
             Assert.Equal("3128", grid.Rows[0].Cells[2].Value);
+        }
+
+        [Fact]
+        public void Grid_SortsAValueColumnHoldingAnEmptyCell()
+        {
+            var grid = new SortGrid();
+            grid.SetupDataGridView(this, 2, new[] { "Item", "Value" });
+            grid.SetupOnOfColumn("On");
+
+            // as .NET's Sort raises it for a row whose Value cell is empty (Mono raises no SortCompare)
+            var e = new DataGridViewSortCompareEventArgs(grid.Columns[2], null, "3128", 0, 1);
+            grid.Compare(e);
+            Assert.True(e.SortResult < 0);
         }
 
         static Button Button(Control page, string literal)

@@ -115,7 +115,7 @@ namespace BelroRa.DataGridView
             }
             else
             {
-                e.SortResult = String.Compare( e.CellValue1.ToString() , e.CellValue2.ToString() );
+                e.SortResult = String.Compare( Convert.ToString(e.CellValue1) , Convert.ToString(e.CellValue2) );
             }
 
         }
