@@ -1066,6 +1066,11 @@ Friend Class SetSinP
         End If
         '-----------------------------------------
 
+        If HPGLJIKKOU Then
+            jele3(debug_m.Eizumenid).AutoGroup2 = iAutoGroup2
+        Else
+            jele3(debug_m.Eizumenid).AutoGroup = iAutoGroup2
+        End If
         Catch_Shokika()
 
     End Sub

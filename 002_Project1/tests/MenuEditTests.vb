@@ -91,6 +91,14 @@ Public Class MenuEditTests
     End Sub
 
     <Fact>
+    Public Sub ExplodeKeepsTheAutoGroupSetting()
+        M_main.HPGLJIKKOU = False
+        M_main.jele3(debug_m.Eizumenid).AutoGroup = 1
+        main.explode_out_menu.PerformClick()
+        Assert.Equal(CByte(1), M_main.jele3(debug_m.Eizumenid).AutoGroup)
+    End Sub
+
+    <Fact>
     Public Sub MoveByBaseAndTargetClicks_ThenUndoRedo()
         main.move_edit_menu.PerformClick()
         Assert.Equal(3.0F, fig.H_flag)
