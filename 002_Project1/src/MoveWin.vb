@@ -88,11 +88,11 @@ Friend Class MoveWin
             '開始点が設定されていたら図形を描く
             Using dragPen As New System.Drawing.Pen(ColorTranslator.FromOle(0))
                 EDrawObjGraphic.DrawLine(dragPen, _
-                    (CInt(0.5 + VB6.TwipsToPixelsX(P1x))), _
-                    (CInt(0.5 + VB6.TwipsToPixelsY(P1y))), _
-                    (CInt(0.5 + VB6.TwipsToPixelsX(X))), _
+                    (CInt(0.5 + VB6Compatibility.ToPixelsX(P1x, VB6Compatibility.ScaleMode.Millimeters))), _
+                    (CInt(0.5 + VB6Compatibility.ToPixelsY(P1y, VB6Compatibility.ScaleMode.Millimeters))), _
+                    (CInt(0.5 + VB6Compatibility.ToPixelsX(X, VB6Compatibility.ScaleMode.Millimeters))), _
                     (CInt(0.5 + CInt(EDrawObj.ClientRectangle.Height) - _
-                    (CInt(0.5 + VB6.TwipsToPixelsY(Y))))))
+                    (CInt(0.5 + VB6Compatibility.ToPixelsY(Y, VB6Compatibility.ScaleMode.Millimeters))))))
             End Using
 
         End If

@@ -27,6 +27,21 @@ Partial Public Class MenuEditTests
     End Sub
 
     <Fact>
+    Public Sub PanByClicks_DrawsTheGuideFromTheFirstClickToThePointer()
+        main.point_move_view_menu.PerformClick()
+        Click(0, 0)
+        Dim h = VB6Compatibility.FromPixelsY(fig.ClientRectangle.Height, VB6Compatibility.ScaleMode.Millimeters)
+        Dim px = Function(x As Single) CInt(VB6Compatibility.ToPixelsX(x + M_main.jele3(debug_m.Eizumenid).Kitenx, VB6Compatibility.ScaleMode.Millimeters))
+        Dim py = Function(y As Single) CInt(VB6Compatibility.ToPixelsY(h - y - M_main.jele3(debug_m.Eizumenid).Kiteny, VB6Compatibility.ScaleMode.Millimeters))
+        GetType(Form1).GetMethod("Form1_MouseMove", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(fig, {fig, New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.None, 0, px(30), py(20), 0)})
+        Dim img = CType(fig.LineBox.Image, Drawing.Bitmap)
+        ' The guide's midpoint (15, 10) is on neither crosshair line.
+        Dim dark = Enumerable.Range(-1, 3).Any(Function(d) img.GetPixel(px(15), py(10) + d).A = 255)
+        Click(30, 20)
+        Assert.True(dark)
+    End Sub
+
+    <Fact>
     Public Sub GridDialog_NeedsASpacingAndThenPansByIt()
         Dim id = debug_m.Eizumenid
         Try
