@@ -173,7 +173,7 @@ Friend Class PreviewForm
 
         Picture2.Width = VB6.ToPixelsX(MDIForm1.ComD1Print.PrinterSettings.DefaultPageSettings.PaperSize.Width * 25.4 / 100, VB6.ScaleMode.Millimeters)
 
-        Picture2.Height = VB6.ToPixelsY(MDIForm1.ComD1Print.PrinterSettings.DefaultPageSettings.PaperSize.Width * 25.4 / 100, VB6.ScaleMode.Millimeters)
+        Picture2.Height = VB6.ToPixelsY(MDIForm1.ComD1Print.PrinterSettings.DefaultPageSettings.PaperSize.Height * 25.4 / 100, VB6.ScaleMode.Millimeters)
 
 
         ' The ratio is set by whichever side overflows its paper size more, so the whole drawing
