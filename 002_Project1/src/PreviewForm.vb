@@ -40,7 +40,7 @@ Friend Class PreviewForm
         ' The shared draw target is redirected to Picture2 before drawing, and the previous target
         ' is kept in ObjectBuf for FormClosed.
         EDrawObj = Picture2
-        ' The bitmap takes Picture2's size at this point; later size changes do not replace it.
+        ' DrawPreview makes the bitmap again at Picture2's size before each drawing.
         Picture2.Image = New Bitmap(Picture2.Width, Picture2.Height)
         Call SetObjectGraphics(EDrawObj)
         '
@@ -138,6 +138,10 @@ Friend Class PreviewForm
             jele3(Eizumenid).Kiteny = 8
             '------------------------------------------------------------
         End If
+
+        'Picture2のサイズで描画先を作り直す(縮小を重ねて0ピクセルになっても1ピクセルは作る)
+        Picture2.Image = New Bitmap(Math.Max(Picture2.Width, 1), Math.Max(Picture2.Height, 1))
+        Call SetObjectGraphics(EDrawObj)
 
         'm_main(),M_JiCad()プレビュー図面描画
         Call Dataread2.MreadView(Eizumenid, SsRitu)

@@ -3,7 +3,8 @@ Imports Project1
 
 ''' <summary>
 ''' Runs in MenuEditTests (same start-up and drawing): the file menu's DXF read (data/sample.dxf: a
-''' 50 x 30 mm rectangle, a line and a circle of radius 10), MDT2 save, open and add-read, and close.
+''' 50 x 30 mm rectangle, a line and a circle of radius 10), MDT2 save, open and add-read, and close; the
+''' print preview form.
 ''' </summary>
 Partial Public Class MenuEditTests
     Private Shared ReadOnly dataDir As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "data"))
@@ -78,5 +79,20 @@ Partial Public Class MenuEditTests
             GetType(Form1).GetMethod("Form1_Activated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(fig, {fig, EventArgs.Empty})
             IO.Directory.Delete(dir, True)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub PrintPreviewZoomDrawsOnABitmapOfThePicturesSize()
+        Using p As New PreviewForm
+            p.SetPrintType(0)           ' actual scale: no printer is read
+            p.Show()
+            Try
+                p.CommandZoomUp.PerformClick()
+                Assert.Equal(p.Picture2.Size, p.Picture2.Image.Size)
+                For i = 1 To 8 : p.CommandZoomDown.PerformClick() : Next     ' down to a 0 px picture
+            Finally
+                p.Close()
+            End Try
+        End Using
     End Sub
 End Class
