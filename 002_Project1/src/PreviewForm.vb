@@ -9,6 +9,7 @@ Friend Class PreviewForm
 	'印刷プレビュー定義ファイル
 	Dim ObjectBuf As Object
     Dim PrintType As Short  '印刷対象区分  0:プレビューを行わない,1:全図印刷,2:選択範囲印刷
+    Dim ZoomRitu As Single = 1 '拡大・縮小ボタンの倍率(全図・選択範囲印刷の用紙に掛ける)
 	
     Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
         Me.Close()
@@ -18,8 +19,8 @@ Friend Class PreviewForm
         'Picture2のサイズ変更
         Picture2.Width = Picture2.Width / 2
         Picture2.Height = Picture2.Height / 2
-        ' The picture size and SsRitu change by the same factor.
-        SsRitu = SsRitu / 2 '拡大倍率セット
+        ' The picture size and ZoomRitu change by the same factor.
+        ZoomRitu = ZoomRitu / 2 '拡大倍率セット
         'プレビュー図面描画
         Call DrawPreview()
     End Sub
@@ -28,7 +29,7 @@ Friend Class PreviewForm
         'Picture2のサイズ変更
 		Picture2.Width = Picture2.Width * 2
 		Picture2.Height = Picture2.Height * 2
-		SsRitu = SsRitu * 2 '拡大倍率セット
+		ZoomRitu = ZoomRitu * 2 '拡大倍率セット
 		'プレビュー図面描画
 		DrawPreview()
 	End Sub
@@ -106,13 +107,13 @@ Friend Class PreviewForm
             WZumeRitu = PrintRituSettei(KyoriX, KyoriY) '縮小拡大倍率セット
             '-------------------v3.05変更----------------------
             jele3(Eizumenid).NowRitu = WZumeRitu
-            SsRitu = WZumeRitu
+            SsRitu = WZumeRitu / ZoomRitu
             ' SelectGosa always follows the new scale at twice its value.
             SelectGosa = 2 * SsRitu
             ' This moves the drawing's minimum corner to the 10/8 mm margin taken off in
-            ' PrintRituSettei.
-            jele3(Eizumenid).Kitenx = -EsMinix / SsRitu + 10
-            jele3(Eizumenid).Kiteny = -EsMiniy / SsRitu + 8
+            ' PrintRituSettei, zoomed with the paper.
+            jele3(Eizumenid).Kitenx = -EsMinix / SsRitu + 10 * ZoomRitu
+            jele3(Eizumenid).Kiteny = -EsMiniy / SsRitu + 8 * ZoomRitu
             '-------------------------------------------------
         ElseIf PrintType = 2 Then   '選択範囲印刷の場合
             If jele3(Eizumenid).WK_Flag = 0 Then
@@ -132,10 +133,10 @@ Friend Class PreviewForm
             End If
             '-------------------v3.05変更--------------------------------
             jele3(Eizumenid).NowRitu = WZumeRitu
-            SsRitu = WZumeRitu
+            SsRitu = WZumeRitu / ZoomRitu
             SelectGosa = 2 * SsRitu
-            jele3(Eizumenid).Kitenx = 10
-            jele3(Eizumenid).Kiteny = 8
+            jele3(Eizumenid).Kitenx = 10 * ZoomRitu
+            jele3(Eizumenid).Kiteny = 8 * ZoomRitu
             '------------------------------------------------------------
         End If
 
@@ -175,9 +176,9 @@ Friend Class PreviewForm
         Wx = Microsoft.VisualBasic.Left(MDIForm1.ComD1Print.PrinterSettings.DefaultPageSettings.PaperSize.Width * 25.4 / 100, 7) - 10
         Wy = Microsoft.VisualBasic.Left(MDIForm1.ComD1Print.PrinterSettings.DefaultPageSettings.PaperSize.Height * 25.4 / 100, 7) - 8
 
-        Picture2.Width = VB6.ToPixelsX(MDIForm1.ComD1Print.PrinterSettings.DefaultPageSettings.PaperSize.Width * 25.4 / 100, VB6.ScaleMode.Millimeters)
+        Picture2.Width = VB6.ToPixelsX(MDIForm1.ComD1Print.PrinterSettings.DefaultPageSettings.PaperSize.Width * 25.4 / 100 * ZoomRitu, VB6.ScaleMode.Millimeters)
 
-        Picture2.Height = VB6.ToPixelsY(MDIForm1.ComD1Print.PrinterSettings.DefaultPageSettings.PaperSize.Height * 25.4 / 100, VB6.ScaleMode.Millimeters)
+        Picture2.Height = VB6.ToPixelsY(MDIForm1.ComD1Print.PrinterSettings.DefaultPageSettings.PaperSize.Height * 25.4 / 100 * ZoomRitu, VB6.ScaleMode.Millimeters)
 
 
         ' The ratio is set by whichever side overflows its paper size more, so the whole drawing
@@ -211,8 +212,9 @@ Friend Class PreviewForm
 
 ErrorHandler:
         MsgBox(My.Resources.str1145)
-        ' On any failure the current SsRitu is kept, so the preview still draws at the last scale.
-        PrintRituSettei = SsRitu
+        ' On any failure the current SsRitu is kept (DrawPreview divides the zoom out again), so the
+        ' preview still draws at the last scale.
+        PrintRituSettei = SsRitu * ZoomRitu
 
     End Function
 
