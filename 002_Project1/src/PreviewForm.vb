@@ -51,7 +51,7 @@ Friend Class PreviewForm
     '
     Private Sub PreviewForm_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Resize
         'Picture2サイズ変更
-        Picture1.SetBounds(0, VB6.TwipsToPixelsY(600), Form1.Width - VScroll1.Width, Form1.Height - VB6.TwipsToPixelsY(600) - HScroll1.Height)
+        Picture1.SetBounds(0, VB6.TwipsToPixelsY(600), Me.ClientRectangle.Width - VScroll1.Width, Me.ClientRectangle.Height - VB6.TwipsToPixelsY(600) - HScroll1.Height)
         ' 600 twips is 40 px at 96 DPI, which leaves the row of buttons above the picture
         ' uncovered.
         VScroll1.SetBounds(Picture1.Width, VB6.TwipsToPixelsY(600), VScroll1.Width, Picture1.Height)

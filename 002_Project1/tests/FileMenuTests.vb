@@ -95,4 +95,13 @@ Partial Public Class MenuEditTests
             End Try
         End Using
     End Sub
+
+    <Fact>
+    Public Sub PrintPreviewPanelFollowsTheResizedForm()
+        Using p As New PreviewForm
+            p.Size = New Drawing.Size(700, 560)
+            Assert.Equal(p.ClientSize.Width, p.Picture1.Width + p.VScroll1.Width)
+            Assert.Equal(p.ClientSize.Height, p.HScroll1.Bottom)
+        End Using
+    End Sub
 End Class
