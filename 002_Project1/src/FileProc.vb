@@ -1946,7 +1946,7 @@ ErrorHandler:
         fName = UNewfig(Eizumenid).EsMDT2FilePath
         fHandle = CreateFile(fName, FILE_FLAG_OVERLAPPED, 0, 0, CREATE_ALWAYS, FILE_ATTRIBUTE_NORMAL, 0)
 
-        If fHandle.Equals(-1) = True Then
+        If fHandle.ToInt64.Equals(INVALID_HANDLE_VALUE) = True Then
             MsgBox(My.Resources.str1135)
             ChDrive(My.Application.Info.DirectoryPath)
             ChDir(My.Application.Info.DirectoryPath)

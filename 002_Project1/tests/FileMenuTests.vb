@@ -79,4 +79,15 @@ Partial Public Class MenuEditTests
             IO.Directory.Delete(dir, True)
         End Try
     End Sub
+
+    ''' <summary>File → save to a folder that is not there: "Could not create the file." comes up.</summary>
+    <Fact>
+    Public Sub Mdt2Save_WhereNoFileCanBeMade_SaysSo()
+        fig.EsMDT2FilePath = Path.Combine(Path.GetTempPath(), "p1none" & Guid.NewGuid().ToString("N"), "a.MDT2")
+        Try
+            SettingsTests.RunDialog(Sub() main.overwrite_file_menu.PerformClick(), Answer("OK"))
+        Finally
+            fig.EsMDT2FilePath = ""
+        End Try
+    End Sub
 End Class
