@@ -1964,7 +1964,15 @@ ErrorHandler:
         Call MDT2SaveInit()
         Call MDT2SaveHeader()
 
-        Call MDT2SaveData()
+        If MDT2SaveData() = False Then
+            MsgBox(My.Resources.str1135)
+            fClose(fHandle)
+            EDrawObj.Cursor = SaveCursor
+            ChDrive(My.Application.Info.DirectoryPath)
+            ChDir(My.Application.Info.DirectoryPath)
+            SaveLoad.Close()
+            Exit Function
+        End If
 
         Call MSaveAfter()
 
@@ -2114,7 +2122,7 @@ ErrorHandler:
                     Call MDT2Save_DrawingData(headerSetFlag)
                     headerSetFlag = True
                 Case DataID_FigureDataHeader
-                    Call MDT2Save_FigureData()
+                    If MDT2Save_FigureData() = False Then Exit Function
                 Case DataID_TextDataHeader
                     Call MDT2Save_TextData()
                 Case DataID_LayerTableDataHeader
@@ -2192,7 +2200,7 @@ ErrorHandler:
 
         WriteMDT2_figureDataHeader(fHandle, setFigureDataHeader, Marshal.SizeOf(GetType(MDT2_figureDataHeader)), bytes, 0)
 
-        MDT2Save_GroupData()
+        If MDT2Save_GroupData() = False Then Exit Function
         Call setFilePtrFileEnd()
         MDT2Save_FigureData = True
     End Function

@@ -90,4 +90,15 @@ Partial Public Class MenuEditTests
             fig.EsMDT2FilePath = ""
         End Try
     End Sub
+
+    ''' <summary>File → save to a full disk (/dev/full takes the file and refuses every byte): the save says so.</summary>
+    <Fact>
+    Public Sub Mdt2Save_ToAFullDisk_SaysSo()
+        fig.EsMDT2FilePath = "/dev/full"
+        Try
+            SettingsTests.RunDialog(Sub() main.overwrite_file_menu.PerformClick(), Answer("OK"))
+        Finally
+            fig.EsMDT2FilePath = ""
+        End Try
+    End Sub
 End Class
