@@ -1948,6 +1948,7 @@ ErrorHandler:
 
         If fHandle.ToInt64.Equals(INVALID_HANDLE_VALUE) = True Then
             MsgBox(My.Resources.str1135)
+            EDrawObj.FormSaveCheck = True
             ChDrive(My.Application.Info.DirectoryPath)
             ChDir(My.Application.Info.DirectoryPath)
             Exit Function
@@ -1966,6 +1967,7 @@ ErrorHandler:
 
         If MDT2SaveData() = False Then
             MsgBox(My.Resources.str1135)
+            EDrawObj.FormSaveCheck = True
             fClose(fHandle)
             EDrawObj.Cursor = SaveCursor
             ChDrive(My.Application.Info.DirectoryPath)

@@ -80,25 +80,31 @@ Partial Public Class MenuEditTests
         End Try
     End Sub
 
-    ''' <summary>File → save to a folder that is not there: "Could not create the file." comes up.</summary>
+    ''' <summary>File → save to a folder that is not there: "Could not create the file." comes up and
+    ''' the drawing stays unsaved.</summary>
     <Fact>
     Public Sub Mdt2Save_WhereNoFileCanBeMade_SaysSo()
         fig.EsMDT2FilePath = Path.Combine(Path.GetTempPath(), "p1none" & Guid.NewGuid().ToString("N"), "a.MDT2")
+        fig.FormSaveCheck = True
         Try
             SettingsTests.RunDialog(Sub() main.overwrite_file_menu.PerformClick(), Answer("OK"))
         Finally
             fig.EsMDT2FilePath = ""
         End Try
+        Assert.True(fig.FormSaveCheck)                ' still unsaved: closing asks to save
     End Sub
 
-    ''' <summary>File → save to a full disk (/dev/full takes the file and refuses every byte): the save says so.</summary>
+    ''' <summary>File → save to a full disk (/dev/full takes the file and refuses every byte): the save says so and
+    ''' the drawing stays unsaved.</summary>
     <Fact>
     Public Sub Mdt2Save_ToAFullDisk_SaysSo()
         fig.EsMDT2FilePath = "/dev/full"
+        fig.FormSaveCheck = True
         Try
             SettingsTests.RunDialog(Sub() main.overwrite_file_menu.PerformClick(), Answer("OK"))
         Finally
             fig.EsMDT2FilePath = ""
         End Try
+        Assert.True(fig.FormSaveCheck)                ' still unsaved: closing asks to save
     End Sub
 End Class
