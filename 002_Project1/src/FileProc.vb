@@ -654,7 +654,7 @@ Module FileProc
         fName = UNewfig(Eizumenid).EsMfilename
         fHandle = CreateFile(fName, FILE_FLAG_OVERLAPPED, 0, 0, CREATE_ALWAYS, FILE_ATTRIBUTE_NORMAL, 0)
 
-        If fHandle.Equals(-1) = True Then
+        If fHandle.ToInt64.Equals(INVALID_HANDLE_VALUE) = True Then
             MsgBox(My.Resources.str1135)
             ChDrive(My.Application.Info.DirectoryPath)
             ChDir(My.Application.Info.DirectoryPath)
@@ -1773,7 +1773,7 @@ ErrorHandler:
             fClose(fHandle)
 
             fHandle = CreateFile(My.Application.Info.DirectoryPath & "\" + ConvertTempFilename, FILE_FLAG_OVERLAPPED, 0, 0, CREATE_ALWAYS, FILE_ATTRIBUTE_NORMAL, 0)
-            If fHandle.Equals(-1) Then
+            If fHandle.ToInt64.Equals(INVALID_HANDLE_VALUE) Then
                 Return False
             End If
 

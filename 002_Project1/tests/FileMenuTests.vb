@@ -107,4 +107,17 @@ Partial Public Class MenuEditTests
         End Try
         Assert.True(fig.FormSaveCheck)                ' still unsaved: closing asks to save
     End Sub
+
+    ''' <summary>The old MDT save to a folder that is not there: "Could not create the file." and no success.</summary>
+    <Fact>
+    Public Sub MdtSave_WhereNoFileCanBeMade_SaysSoAndFails()
+        fig.EsMfilename = Path.Combine(Path.GetTempPath(), "p1none" & Guid.NewGuid().ToString("N"), "a.MDT")
+        Dim saved As Boolean = True
+        Try
+            SettingsTests.RunDialog(Sub() saved = FileProc.MSaveMain(True), Answer("OK"))
+        Finally
+            fig.EsMfilename = ""
+        End Try
+        Assert.False(saved)
+    End Sub
 End Class
