@@ -3134,7 +3134,7 @@ ErrorHandler:
 
         setFigureGroupStartAddress = tmp_figureDataHeader.groupStartAddress
         setFigureLayerStartAddress = tmp_figureDataHeader.layerStartAddress
-        flagElementAddressSet = Not (flagMimFirst = flagGroupFirst = flagLayerFirst)
+        flagElementAddressSet = False
         If IntPtr.Equals(Etmemory(Eizumenid).Sog, IntPtr.Zero) Then
             flagGroupFirst = True
         Else
