@@ -817,6 +817,7 @@ ErrorHandler:
                 CEle = E_Mindata.uiCount
 
                 If E_Mindata.Reserve(0) = 1 Then
+                    GMinAdr = HMinAdr
                     GoTo NextConts
                 End If
 
