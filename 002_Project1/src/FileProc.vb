@@ -654,7 +654,7 @@ Module FileProc
         fName = UNewfig(Eizumenid).EsMfilename
         fHandle = CreateFile(fName, FILE_FLAG_OVERLAPPED, 0, 0, CREATE_ALWAYS, FILE_ATTRIBUTE_NORMAL, 0)
 
-        If fHandle.Equals(-1) = True Then
+        If fHandle.ToInt64.Equals(INVALID_HANDLE_VALUE) = True Then
             MsgBox(My.Resources.str1135)
             ChDrive(My.Application.Info.DirectoryPath)
             ChDir(My.Application.Info.DirectoryPath)
@@ -817,6 +817,7 @@ ErrorHandler:
                 CEle = E_Mindata.uiCount
 
                 If E_Mindata.Reserve(0) = 1 Then
+                    GMinAdr = HMinAdr
                     GoTo NextConts
                 End If
 
@@ -1773,7 +1774,7 @@ ErrorHandler:
             fClose(fHandle)
 
             fHandle = CreateFile(My.Application.Info.DirectoryPath & "\" + ConvertTempFilename, FILE_FLAG_OVERLAPPED, 0, 0, CREATE_ALWAYS, FILE_ATTRIBUTE_NORMAL, 0)
-            If fHandle.Equals(-1) Then
+            If fHandle.ToInt64.Equals(INVALID_HANDLE_VALUE) Then
                 Return False
             End If
 
@@ -1946,8 +1947,9 @@ ErrorHandler:
         fName = UNewfig(Eizumenid).EsMDT2FilePath
         fHandle = CreateFile(fName, FILE_FLAG_OVERLAPPED, 0, 0, CREATE_ALWAYS, FILE_ATTRIBUTE_NORMAL, 0)
 
-        If fHandle.Equals(-1) = True Then
+        If fHandle.ToInt64.Equals(INVALID_HANDLE_VALUE) = True Then
             MsgBox(My.Resources.str1135)
+            EDrawObj.FormSaveCheck = True
             ChDrive(My.Application.Info.DirectoryPath)
             ChDir(My.Application.Info.DirectoryPath)
             Exit Function
@@ -1964,7 +1966,16 @@ ErrorHandler:
         Call MDT2SaveInit()
         Call MDT2SaveHeader()
 
-        Call MDT2SaveData()
+        If MDT2SaveData() = False Then
+            MsgBox(My.Resources.str1135)
+            EDrawObj.FormSaveCheck = True
+            fClose(fHandle)
+            EDrawObj.Cursor = SaveCursor
+            ChDrive(My.Application.Info.DirectoryPath)
+            ChDir(My.Application.Info.DirectoryPath)
+            SaveLoad.Close()
+            Exit Function
+        End If
 
         Call MSaveAfter()
 
@@ -2114,7 +2125,7 @@ ErrorHandler:
                     Call MDT2Save_DrawingData(headerSetFlag)
                     headerSetFlag = True
                 Case DataID_FigureDataHeader
-                    Call MDT2Save_FigureData()
+                    If MDT2Save_FigureData() = False Then Exit Function
                 Case DataID_TextDataHeader
                     Call MDT2Save_TextData()
                 Case DataID_LayerTableDataHeader
@@ -2192,7 +2203,7 @@ ErrorHandler:
 
         WriteMDT2_figureDataHeader(fHandle, setFigureDataHeader, Marshal.SizeOf(GetType(MDT2_figureDataHeader)), bytes, 0)
 
-        MDT2Save_GroupData()
+        If MDT2Save_GroupData() = False Then Exit Function
         Call setFilePtrFileEnd()
         MDT2Save_FigureData = True
     End Function
@@ -3124,7 +3135,7 @@ ErrorHandler:
 
         setFigureGroupStartAddress = tmp_figureDataHeader.groupStartAddress
         setFigureLayerStartAddress = tmp_figureDataHeader.layerStartAddress
-        flagElementAddressSet = Not (flagMimFirst = flagGroupFirst = flagLayerFirst)
+        flagElementAddressSet = False
         If IntPtr.Equals(Etmemory(Eizumenid).Sog, IntPtr.Zero) Then
             flagGroupFirst = True
         Else

@@ -104,4 +104,45 @@ Partial Public Class MenuEditTests
             Assert.Equal(p.ClientSize.Height, p.HScroll1.Bottom)
         End Using
     End Sub
+
+    ''' <summary>File → save to a folder that is not there: "Could not create the file." comes up and
+    ''' the drawing stays unsaved.</summary>
+    <Fact>
+    Public Sub Mdt2Save_WhereNoFileCanBeMade_SaysSo()
+        fig.EsMDT2FilePath = Path.Combine(Path.GetTempPath(), "p1none" & Guid.NewGuid().ToString("N"), "a.MDT2")
+        fig.FormSaveCheck = True
+        Try
+            SettingsTests.RunDialog(Sub() main.overwrite_file_menu.PerformClick(), Answer("OK"))
+        Finally
+            fig.EsMDT2FilePath = ""
+        End Try
+        Assert.True(fig.FormSaveCheck)                ' still unsaved: closing asks to save
+    End Sub
+
+    ''' <summary>File → save to a full disk (/dev/full takes the file and refuses every byte): the save says so and
+    ''' the drawing stays unsaved.</summary>
+    <Fact>
+    Public Sub Mdt2Save_ToAFullDisk_SaysSo()
+        fig.EsMDT2FilePath = "/dev/full"
+        fig.FormSaveCheck = True
+        Try
+            SettingsTests.RunDialog(Sub() main.overwrite_file_menu.PerformClick(), Answer("OK"))
+        Finally
+            fig.EsMDT2FilePath = ""
+        End Try
+        Assert.True(fig.FormSaveCheck)                ' still unsaved: closing asks to save
+    End Sub
+
+    ''' <summary>The old MDT save to a folder that is not there: "Could not create the file." and no success.</summary>
+    <Fact>
+    Public Sub MdtSave_WhereNoFileCanBeMade_SaysSoAndFails()
+        fig.EsMfilename = Path.Combine(Path.GetTempPath(), "p1none" & Guid.NewGuid().ToString("N"), "a.MDT")
+        Dim saved As Boolean = True
+        Try
+            SettingsTests.RunDialog(Sub() saved = FileProc.MSaveMain(True), Answer("OK"))
+        Finally
+            fig.EsMfilename = ""
+        End Try
+        Assert.False(saved)
+    End Sub
 End Class
