@@ -651,7 +651,7 @@ Friend Class CutCheck
 		Dim pw As Single
 		Dim ph As Single
 		pw = INIFileData.Plotter.UserWidth
-		ph = INIFileData.Plotter.UserWidth
+		ph = INIFileData.Plotter.UserHeight
 		If PlotShapeValue = 2 Then
 			If s1 > pw Or s2 > ph Then
 				MsgBox(My.Resources.str1065)  'Etext1065 = "値が大きすぎます。"

@@ -237,23 +237,7 @@ Public Class SettingsTests
 
     <Fact>
     Public Sub TestCutAsksForTheOffsetAndSendsTheShapeToTheSerialPort()
-        Dim portDir = Path.Combine(docFolder, "ports")
-        Directory.CreateDirectory(portDir)
-        File.WriteAllText(Path.Combine(portDir, "COM1"), "")
-        Environment.SetEnvironmentVariable("CAMLINK_PORT_DIR", portDir)
-        M_main.CFGFileRead("HPGL")
-        ReDim M_main.jele3(0)                   ' an open drawing (no work area of its own)
-        ReDim debug_m.Etmemory(0)
-        M_main.jele3(0).Initialize()
-        debug_m.Eizumenid = 0
-        With M_main.INIFileData
-            .Plotter.UserWidth = 1000 : .Plotter.UserHeight = 2000 : .Plotter.Origin = 0
-            .Communication.PortType = "Serial" : .Communication.PortName = "COM1"
-            .Communication.Baudrate = 9600 : .Communication.DataBit = 8
-        End With
-        PlotModule.TempCondition(0) = New PlotModule.CUTCONDITION_grdJoken With {.Press = 10, .Number = 1, .PenNo = 1, .Speed = 10}
-        PlotModule.TempCondition(1) = New PlotModule.CUTCONDITION_grdJoken
-        debug_m.EobjSetProp.TestZukei = 2 : debug_m.EobjSetProp.TestHaba = 20 : debug_m.EobjSetProp.TestTakasa = 10
+        Dim port = TestCutOnCom1(1000, 2000, 10)
         RunDialog(Project1.My.MyProject.Forms.CutCheck,
             OnTop(Of CutCheck)(Sub(f) f.Command1.PerformClick()),
             OnTop(Of CutCheckOffset)(Sub(d)
@@ -265,11 +249,50 @@ Public Class SettingsTests
         Project1.My.MyProject.Forms.CutCheck.Dispose()
 
         Assert.Equal(5.0F, debug_m.EobjSetProp.CheckOffsetX)
-        Dim sent = File.ReadAllText(Path.Combine(portDir, "COM1"))
+        Dim sent = File.ReadAllText(port)
         ' Tool, pressure and speed of the condition, then the 20 x 10 mm rectangle from the offset
         ' (5, 7) mm, in 0.025 mm units.
         Assert.Equal("SP1;FS 10, 1;VS10;1000,280,1000,680,200,680,200,280;", sent)
     End Sub
+
+    <Fact>
+    Public Sub TestCutRefusesARectangleLongerThanThePlotter()
+        Dim port = TestCutOnCom1(2000, 1000, 1500)          ' within the width, beyond the length
+        RunDialog(Project1.My.MyProject.Forms.CutCheck,
+            OnTop(Of CutCheck)(Sub(f) f.Command1.PerformClick()),
+            Function(top As Form)           ' the message that it is too long; the offset is asked only for a shape that fits
+                If TypeOf top Is CutCheckOffset Then top.BeginInvoke(Sub() DirectCast(top, CutCheckOffset).OK_Button.PerformClick()) : Return True
+                Return MenuEditTests.Answer("OK")(top)
+            End Function,
+            OnTop(Of CutCheck)(Sub(f) f.Command2.PerformClick()))
+        Project1.My.MyProject.Forms.CutCheck.Dispose()
+        Assert.Equal("", File.ReadAllText(port))
+    End Sub
+
+    ''' <summary>
+    ''' The test cut on a width x height mm plotter at COM1 (a file, returned), with an open drawing,
+    ''' one condition and a rectangle 20 mm wide and length mm long.
+    ''' </summary>
+    Private Function TestCutOnCom1(ByVal width As Single, ByVal height As Single, ByVal length As Single) As String
+        Dim portDir = Path.Combine(docFolder, "ports")
+        Directory.CreateDirectory(portDir)
+        File.WriteAllText(Path.Combine(portDir, "COM1"), "")
+        Environment.SetEnvironmentVariable("CAMLINK_PORT_DIR", portDir)
+        M_main.CFGFileRead("HPGL")
+        ReDim M_main.jele3(0)                   ' an open drawing (no work area of its own)
+        ReDim debug_m.Etmemory(0)
+        M_main.jele3(0).Initialize()
+        debug_m.Eizumenid = 0
+        With M_main.INIFileData
+            .Plotter.UserWidth = width : .Plotter.UserHeight = height : .Plotter.Origin = 0
+            .Communication.PortType = "Serial" : .Communication.PortName = "COM1"
+            .Communication.Baudrate = 9600 : .Communication.DataBit = 8
+        End With
+        PlotModule.TempCondition(0) = New PlotModule.CUTCONDITION_grdJoken With {.Press = 10, .Number = 1, .PenNo = 1, .Speed = 10}
+        PlotModule.TempCondition(1) = New PlotModule.CUTCONDITION_grdJoken
+        debug_m.EobjSetProp.TestZukei = 2 : debug_m.EobjSetProp.TestHaba = 20 : debug_m.EobjSetProp.TestTakasa = length
+        Return Path.Combine(portDir, "COM1")
+    End Function
 
     <Fact>
     Public Sub CutterPickerOpensWhenTheRememberedCutterIsNoLongerListed()
