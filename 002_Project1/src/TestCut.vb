@@ -272,9 +272,8 @@ Friend Class TestCut
             End If
         Loop
         delno = 0
-        ' Rows 0 to 99 are always added, whatever their Press; past index 99 a row is added only
-        ' while its Press is non-zero.
-        Do While TempCondition(delno).Press <> 0 Or delno < 100
+        ' Rows are added from row 0 up to the first one with Press 0, at most rows 0 to 99.
+        Do While TempCondition(delno).Press <> 0 And delno < 100
             AddJyoken((TempCondition(delno).Press), (TempCondition(delno).Number), (Etmemory(Eizumenid).CondNo), TempCondition(delno).CutNo, TempCondition(delno).Speed, TempCondition(delno).PenNo, (TempCondition(delno).CutDown), TempCondition(delno).CutDir, TempCondition(delno).Rpm, TempCondition(delno).ZSpeed, TempCondition(delno).VUncut, TempCondition(delno).VOffset)
             delno = delno + 1
         Loop

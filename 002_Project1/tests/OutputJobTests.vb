@@ -234,6 +234,28 @@ Partial Public Class MenuEditTests
     End Sub
 
     <Fact>
+    Public Sub TestCut_StoresOnlyTheConditionRowsItListed()
+        Plotter("LAN", "plotter1")
+        PlotModule.dbOpen()
+        PlotModule.DefaultCondition(0) = New PlotModule.CUTCONDITION_grdJoken With {.Press = 100, .Number = 1, .PenNo = 1, .Speed = 10}
+        PlotModule.DefaultCondition(1) = New PlotModule.CUTCONDITION_grdJoken
+        debug_m.Etmemory(debug_m.Eizumenid).CondNo = 1
+        ' One row (pressure 100) is listed and cut, then stored under the drawing's condition 1.
+        SettingsTests.RunDialog(Sub() Project1.My.MyProject.Forms.TestCut.ShowDialog(),
+            SettingsTests.OnTop(Of TestCut)(Sub(f) f.Command2.PerformClick()),
+            SettingsTests.OnTop(Of TestCut)(Sub(f) f.Command3.PerformClick(), Function(f) f.Command3.Visible AndAlso f.Command3.Enabled),
+            SettingsTests.OnTop(Of JokenKakunin)(Sub(d)
+                                                     Clicked(d.UpdateDatabaseIcon)
+                                                     d.Command4.PerformClick()
+                                                 End Sub))
+        Project1.My.MyProject.Forms.TestCut.Dispose()
+        PlotModule.PortClose()          ' the test cut leaves the port open for its caller
+        Dim rows = Project1.My.MyProject.Forms.CondSet.grdJoken.Rows.Cast(Of DataGridViewRow).Where(Function(r) CStr(r.Cells(0).Value) = "1").ToList()
+        ReDim PlotModule.DefaultCondition(PlotModule.MaxCondParam) : PlotModule.dbOpen()   ' as the other tests find them
+        Assert.Equal("100", CStr(Assert.Single(rows).Cells(1).Value))
+    End Sub
+
+    <Fact>
     Public Sub SendAPltFile_ToThePlotter()
         Dim port = Plotter("LAN", "plotter1")
         Dim plt = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "data", "sample.plt"))
