@@ -109,13 +109,7 @@ Partial Public Class MenuEditTests
     ''' the drawing stays unsaved.</summary>
     <Fact>
     Public Sub Mdt2Save_WhereNoFileCanBeMade_SaysSo()
-        fig.EsMDT2FilePath = Path.Combine(Path.GetTempPath(), "p1none" & Guid.NewGuid().ToString("N"), "a.MDT2")
-        fig.FormSaveCheck = True
-        Try
-            SettingsTests.RunDialog(Sub() main.overwrite_file_menu.PerformClick(), Answer("OK"))
-        Finally
-            fig.EsMDT2FilePath = ""
-        End Try
+        SaveMdt2AnsweringTheMessage(Path.Combine(Path.GetTempPath(), "p1none" & Guid.NewGuid().ToString("N"), "a.MDT2"))
         Assert.True(fig.FormSaveCheck)                ' still unsaved: closing asks to save
     End Sub
 
@@ -123,14 +117,19 @@ Partial Public Class MenuEditTests
     ''' the drawing stays unsaved.</summary>
     <Fact>
     Public Sub Mdt2Save_ToAFullDisk_SaysSo()
-        fig.EsMDT2FilePath = "/dev/full"
+        SaveMdt2AnsweringTheMessage("/dev/full")
+        Assert.True(fig.FormSaveCheck)                ' still unsaved: closing asks to save
+    End Sub
+
+    ''' <summary>File → save of the changed drawing to the given path, answering the message that comes up.</summary>
+    Private Sub SaveMdt2AnsweringTheMessage(filePath As String)
+        fig.EsMDT2FilePath = filePath
         fig.FormSaveCheck = True
         Try
             SettingsTests.RunDialog(Sub() main.overwrite_file_menu.PerformClick(), Answer("OK"))
         Finally
             fig.EsMDT2FilePath = ""
         End Try
-        Assert.True(fig.FormSaveCheck)                ' still unsaved: closing asks to save
     End Sub
 
     ''' <summary>The old MDT save to a folder that is not there: "Could not create the file." and no success.</summary>
